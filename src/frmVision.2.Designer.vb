@@ -1,0 +1,52 @@
+Partial Class frmVision
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents wbMap As System.Windows.Forms.WebBrowser
+    Friend WithEvents pnlSetup As System.Windows.Forms.Panel
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents ToolStripStatusLabel1 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblPower As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents pnlPower As System.Windows.Forms.Panel
+    Friend WithEvents ContextMenuPowerGraph As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents PeakSearchToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents DeleteSelectionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TrimToSelectionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DeleteAllToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents TimerRecalcLocation As System.Windows.Forms.Timer
+    Friend WithEvents pnlColorScale As VisionHunter.ThePanel
+    Friend WithEvents lblGPSLocation As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents TimerGetData As System.Windows.Forms.Timer
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents bttnTrace As System.Windows.Forms.Button
+    Friend WithEvents bttnClear As System.Windows.Forms.Button
+    Friend WithEvents bttnPause As System.Windows.Forms.Button
+    Friend WithEvents bttnRunSurvey As System.Windows.Forms.Button
+    Friend WithEvents pnlPowerNow As VisionHunter.ThePanel
+    Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents SettingsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblPowerBar As System.Windows.Forms.Label
+    Friend WithEvents pnlTrace As System.Windows.Forms.Panel
+    Friend WithEvents TimerSpeech As System.Windows.Forms.Timer
+    Friend WithEvents AudioPromptsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents bttnMinus As System.Windows.Forms.Button
+    Friend WithEvents bttnPlus As System.Windows.Forms.Button
+    Friend WithEvents lblDriveTime As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblTestTime As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents LogDataWhileStopedToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents AudioTonesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblSelectionIndex As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblDataCounter As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ShowButtonCaptionsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents VoiceSelectionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ViewHelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents AboutRendalorVisionMobileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblRunPause As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+End Class
