@@ -121,7 +121,7 @@ Partial Public Class frmVision
 
         EstimationCircleToolStripMenuItem.Enabled = Not (OperationMode = Modes.SurveyDriving)
         TemperaturePlotToolStripMenuItem.Enabled = Not (OperationMode = Modes.SurveyDriving)
-        ClearLocationEstimateToolStripMenuItem.Enabled = Not (Estimate.EstimationMode = Estimation.EstimationModes.None)
+        ClearLocationEstimateToolStripMenuItem.Enabled = Not (Estimate.EstimationMode = Estimation.Modes.None)
 
     End Sub
     Friend Sub GrowingBreadcrumbsToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles GrowingBreadcrumbsToolStripMenuItem.Click

@@ -71,7 +71,7 @@ Partial Public Class frmVision
 #End Region
 
     Private Sub GetMapBounds()
-        If MapSource = MapSources.BingMaps OrElse MapSource = MapSources.Baidu Then
+        If MapSource = MapSources.Google OrElse MapSource = MapSources.Baidu Then
             boolWaitForGoogle = True
             bSkipRedraw = True
             If wbMap.IsDisposed = False Then

@@ -102,7 +102,7 @@ Partial Public Class frmVision
         If Not ImageList1.Images.Count = 0 Then
 
             'Draw Fingerprints
-            If (OperationMode = Modes.MonitorListening) OrElse _
+            If (OperationMode = Modes.SingleEmitter) OrElse _
             (OperationMode = Modes.SurveyDriving) Then
 
                 If ((MetersPerDegreeLat > 0.000001) AndAlso (MetersPerDegreeLng > 0.000001)) AndAlso _
@@ -767,8 +767,7 @@ Partial Public Class frmVision
             ' the icon and map-coverage warnings are skipped.
             If MobileLatitude <> -1 And MobileLongitude <> -1 Then
                 'Plots the snap display icon on the map 
-                If (MapSource = MapSources.None) OrElse _
-                   (MapSource = MapSources.Baidu) OrElse _
+                If (MapSource = MapSources.Baidu) OrElse _
                    (MapSource = MapSources.ImageFile) OrElse _
                    (easyGISMap.ShapeFileCount > 0) Then
                     PosLat = MobileLatitude * 180 / Math.PI

@@ -289,7 +289,7 @@ Partial Public Class frmVision
             Dim ms As Integer = srkRegKey.GetValue("MapSource", MapSource)
             ' An unset source is treated as OpenSource, and any unknown value falls through to
             ' Google.
-            If ms = MapSources.NotSet Then ms = MapSources.OpenSource
+            If srkRegKey.GetValue("MapSource") Is Nothing Then ms = MapSources.OpenSource
             If ms = MapSources.OpenSource Then
                 MapSource = MapSources.OpenSource
                 MapFiles = srkRegKey.GetValue("MapFiles", MapFiles)

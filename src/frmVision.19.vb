@@ -44,6 +44,7 @@ Partial Public Class frmVision
         DefaultColors
         GreenToRed
         RedToGreen
+        BW_White_Hot
     End Enum
 
     Friend Enum ColorScaling

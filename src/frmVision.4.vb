@@ -140,7 +140,7 @@ Partial Public Class frmVision
             ' The error is shown on a separate thread so form load carries on without waiting for
             ' the message to be dismissed.
             Dim X As New Thread(Sub()
-                                    Sam.ShowMessage(ex.ToString)
+                                    Sam.ShowMessage(ex.ToString, MsgBoxStyle.Critical, Sam.AppName)
                                 End Sub)
             X.Start()
         End Try

@@ -286,7 +286,7 @@ Partial Public Class frmVision
             ' are used.
             Application.DoEvents()
             ' Calculate new location:
-            If OperationMode = Modes.Pointing OrElse
+            If OperationMode = Modes.SingleEmitter OrElse
                 OperationMode = Modes.SurveyDriving Then
                 GetMapBounds()
                 GetMetersPerPixel()

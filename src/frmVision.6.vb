@@ -55,7 +55,7 @@ Partial Public Class frmVision
             Dim MaxPowerNum As Integer = GetMaxPowerPoint()
 
             Select Case OperationMode
-                Case Modes.Point, Modes.SurveyDriving
+                Case Modes.SingleEmitter, Modes.SurveyDriving
                     'Draw bars
                     Dim powerAmount As Single
                     Xpos = 2
@@ -353,7 +353,7 @@ Partial Public Class frmVision
         If ColorScale = ColorScaling.CustomScaling Then
             Me.MaxPower = ScaleUpperLimit
             Me.MinPower = ScaleLowerLimit
-        ElseIf ColorScale = ColorScaling.AbsoluteScaling Then
+        ElseIf ColorScale = ColorScaling.DefaultScaling Then
             Me.MaxPower = 0
             Me.MinPower = -100
         End If
@@ -409,7 +409,7 @@ Partial Public Class frmVision
             Dim ColorBoxBackColor As Brush = Brushes.White
             ' Relies on enum order: colour maps declared after BW_White_Hot get black lower labels
             ' instead of white.
-            If ColorMap > ColorMaps.BW_White_Hot Then
+            If ColorMap > ColorMapping.BW_White_Hot Then
                 ColorBoxBackColor = Brushes.Black
             End If
 

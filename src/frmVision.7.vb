@@ -408,7 +408,7 @@ Partial Public Class frmVision
     Private Function MapIsGood() As Boolean
         ' Web map sources count as ready only once a document is loaded; an unknown source is
         ' never ready.
-        If MapSource = MapSources.GoogleMaps Then
+        If MapSource = MapSources.Google Then
             Return wbMap.IsDisposed = False AndAlso Not IsNothing(wbMap.Document)
 
         ElseIf MapSource = MapSources.Baidu Then
@@ -867,7 +867,7 @@ Partial Public Class frmVision
     End Sub
 
     Private Sub CreateADriveRouteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CreateADriveRouteToolStripMenuItem.Click
-        If MapSource = MapSources.GoogleMaps Then
+        If MapSource = MapSources.Google Then
             ' If TDOA gets in the way, ask Vision to hide it
             TDOA.Hide()
 

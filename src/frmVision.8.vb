@@ -11,7 +11,7 @@ Partial Public Class frmVision
     Private Sub StartDataCollection()
         ' With an external GPS and no fix, Yes opens the configuration and aborts, No switches to
         ' the internal GPS and continues, and Cancel aborts.
-        If SAM.GPSReceiver = SAM.GPSSource.[External] AndAlso CInt(Sam.GPS.Status) < CInt(GPSStatus.GOOD_FIX) Then
+        If SAM.GPSReceiver = SAM.GPSSource.[External] AndAlso CInt(Sam.GPS.Status) < CInt(GPSStatus.Fix2D) Then
             Dim yesno As MsgBoxResult = MsgBox("GPS is set to EXTERNAL, and you do not have a GPS fix." & vbCrLf & vbCrLf & "Use the GPS Configuration dialog found under the Settings menu to verify or correct your GPS receiver settings." & vbCrLf & vbCrLf & "Select 'Yes' to open the GPS configuration dialog." & vbCrLf & vbCrLf & "Select 'No' to turn off external GPS.", CType(MsgBoxStyle.Information + MsgBoxStyle.YesNoCancel, MsgBoxStyle), SAM.AppName)
             If yesno = MsgBoxResult.Yes Then
                 Me.GPSConfigurationToolStripMenuItem.PerformClick()
@@ -272,7 +272,7 @@ Partial Public Class frmVision
     Friend Sub TimerGetData_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerGetData.Tick
         TimerGetData.Stop() 'This will allow the timer interval to include the time it takes
         If Not Connected Then Return
-        If MinMaxHold = MinMax.Disabled Then
+        If MinMaxHold = MinMax.Normal Then
             GetNextValueNormalTrace()
         Else
             GetNextValueMinMaxTrace()
@@ -303,12 +303,12 @@ Partial Public Class frmVision
             If RetVal2 Then
                 Call StoreDataPoint()
             End If
-        ElseIf CountAudioSamples = 2 AndAlso PowerMode = PowerModes.TracePower Then
+        ElseIf CountAudioSamples = 2 AndAlso PowerMode = 1 Then
             sTraceData = SAM.GetTracesFromUnit()
             pnlTrace.Tag = sTraceData
             pnlTrace.BackgroundImage = SAM.DrawTrace(sTraceData, pnlTrace.ClientSize.Width, pnlTrace.ClientSize.Height, False, True, "", False)
             RetVal2 = DisplayDataPoint()
-            If PowerMode = PowerModes.TracePower Then
+            If PowerMode = 1 Then
                 If RetVal2 Then
                     Call StoreDataPoint()
                 End If
@@ -348,7 +348,7 @@ Partial Public Class frmVision
             Else
                 WarningMessage = ""
             End If
-            If PowerMode = PowerModes.TracePower Then
+            If PowerMode = 1 Then
                 sTraceData = SAM.GetTracesFromUnit()
                 pnlTrace.BackgroundImage = SAM.DrawTrace(sTraceData, pnlTrace.ClientSize.Width, pnlTrace.ClientSize.Height, False, True, "", False)
             End If

@@ -218,7 +218,7 @@ Partial Public Class frmVision
             End If
             'OK, we need to recalculate the full map
             Select Case Me.MapSource
-                Case MapSources.Baidu, MapSources.GoogleMap
+                Case MapSources.Baidu, MapSources.Google
                     ' When the page map is not ready, only the zoom is sent and False is returned.
                     If MapIsGood() Then
                         wbMap.Document.InvokeScript("PanMap", New Object() {180 * MobileLatitude / Math.PI, 180 * MobileLongitude / Math.PI, MapZoomLevel})
@@ -243,7 +243,7 @@ Partial Public Class frmVision
                 Case MapSources.ImageFile
                     Dim NewCenterPoint As New PointD(180 * MobileLongitude / Math.PI, 180 * MobileLatitude / Math.PI)
                     For i = 0 To 0
-                        Dim ExistingCenterPt As PointD = Me.MapFileViewer.MapCenter
+                        Dim ExistingCenterPt As PointF = Me.MapFileViewer.MapCenter
                         MapFileViewer.MapCenter = New System.Drawing.PointF(NewCenterPoint.X, NewCenterPoint.Y)
                         Pause(0.02)
                     Next i
@@ -258,7 +258,7 @@ Partial Public Class frmVision
         'We will assume that a full recalcualtion is always needed--Ignore easyMap_CenterChanged()
         Dim Success As Boolean = False
         Select Case Me.MapSource
-            Case MapSources.Baidu, MapSources.GoogleMap
+            Case MapSources.Baidu, MapSources.Google
                 If MapIsGood() Then
                     ' Web maps are always reset to zoom 12 here.
                     Me.MapZoomLevel = 12
