@@ -2,7 +2,7 @@
 ' There is no microphone or recogniser here: SpeechRecognizer keeps the grammars it is given, and nothing
 ' is ever recognised, so its SpeechRecognized event exists but is never raised.
 
-Namespace Global.System.Speech.Recognition
+Namespace System.Speech.Recognition
 
     Public Class Choices
         Friend ReadOnly Phrases As New List(Of String)

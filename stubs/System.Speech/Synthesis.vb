@@ -11,7 +11,7 @@ Imports System.IO
 Imports System.Text
 Imports System.Threading.Tasks
 
-Namespace Global.System.Speech.Synthesis
+Namespace System.Speech.Synthesis
 
     Public Class VoiceInfo
         Private ReadOnly _name As String

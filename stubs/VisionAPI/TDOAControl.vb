@@ -130,8 +130,9 @@ Namespace VisionAPI
         End Property
 
         ''' <summary>The hyperbola of the given probe (1..3) as up to points lng/lat points; none without a measurement.</summary>
+        ' No probe has measured, so there is no hyperbola: Nothing, which the caller skips.
         Public Function GetHyperbola(sensor As Integer, points As Integer) As PointF()
-            Return New PointF() {}
+            Return Nothing
         End Function
 
         Private Sub ShowSettings()
