@@ -1,6 +1,6 @@
 ' Stand-in for the spectrum analyzer, a device these machines do not have: the console program.
 ' It reads the options, starts the Simulator (Simulator.vb) on its loopback address and port 9001,
-' and serves the program's SCPI commands until Enter, Ctrl+C or kill.
+' and serves the program's SCPI commands until Enter (when run in the foreground), Ctrl+C or kill.
 '   mono Analyzer.exe [--address 127.0.0.2] [--port 9001] [--model MS2090A] [--emitter lat,lon]
 '                     [--start lat,lon] [--nofix] [--step m] [--pass m] [--eirp dBm] [--verbose]
 Imports System.Globalization
@@ -93,6 +93,20 @@ Namespace Analyzer
     End Class
 
     Public Module Program
+        Private Declare Function tcgetpgrp Lib "libc" (fd As Integer) As Integer
+        Private Declare Function getpgrp Lib "libc" () As Integer
+
+        ' A background job that reads its terminal is stopped (SIGTTIN), and so would stop serving:
+        ' the input is read only when it is no terminal or the job is in the foreground.
+        Private Function MayReadInput() As Boolean
+            Try
+                Dim owner = tcgetpgrp(0)
+                Return owner = -1 OrElse owner = getpgrp()
+            Catch ex As Exception    ' no libc (Windows): read the console
+                Return True
+            End Try
+        End Function
+
         Public Function Main(args As String()) As Integer
             Dim options As AnalyzerOptions
             Try
@@ -102,16 +116,16 @@ Namespace Analyzer
                     sim.Start()
                     Console.WriteLine("Analyzer stand-in: {0} {1} ({2} profile) listening on {3}:{4}. Enter or Ctrl+C stops it.",
                                       "Rendalor", options.Model, sim.Profile, options.Address, sim.Port)
+                    ' Enter stops it; at the end of the input (started with no terminal) or as a
+                    ' background job it runs until Ctrl+C or kill, which end the process.
                     Dim done As New ManualResetEvent(False)
-                    AddHandler Console.CancelKeyPress, Sub(sender, e)
-                                                           e.Cancel = True
-                                                           done.Set()
-                                                       End Sub
-                    ' Enter stops it; at end of input (e.g. started with no terminal) it runs until killed.
-                    Dim reader As New Thread(Sub()
-                                                 If Console.ReadLine() IsNot Nothing Then done.Set()
-                                             End Sub) With {.IsBackground = True}
-                    reader.Start()
+                    If MayReadInput() Then
+                        Dim input As New IO.StreamReader(Console.OpenStandardInput())
+                        Dim reader As New Thread(Sub()
+                                                     If input.ReadLine() IsNot Nothing Then done.Set()
+                                                 End Sub) With {.IsBackground = True}
+                        reader.Start()
+                    End If
                     done.WaitOne()
                 End Using
                 Return 0

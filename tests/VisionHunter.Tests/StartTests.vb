@@ -1,0 +1,27 @@
+Imports Microsoft.Win32
+Imports VisionHunter
+
+Public Class StartTests
+
+    <Fact>
+    Public Sub MainWindowLoadsToTheEndAndClosingSavesTheSettings()
+        Dim main As frmVision = Ui.StartMainWindow()
+        ' The last lines of Form1_Load ran: the recent-settings list, the unit and update timers, the
+        ' hidden licence-server menus.
+        Assert.NotNull(Ui.Field(main, "m_MruList"))
+        Assert.True(main.TimerCheck4Unit.Enabled)
+        Assert.True(main.UpdateTimer.Enabled)
+        Assert.False(main.RetrieveNetworkLicenseToolStripMenuItem.Available)
+        Assert.False(main.LicenseServerSetupToolStripMenuItem.Available)
+
+        main.SquelchLimit = -77.5!
+        Assert.Empty(Ui.CloseMainWindow(main))
+        Dim saved As String = Registry.CurrentUser.OpenSubKey("Software\Vision\Hunter").GetValue("SquelchLimit")
+        Assert.Equal(-77.5, CDbl(saved), 3)
+
+        main = Ui.StartMainWindow()
+        Assert.Equal(-77.5!, main.SquelchLimit)
+        Ui.CloseMainWindow(main)
+    End Sub
+
+End Class

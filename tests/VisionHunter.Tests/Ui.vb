@@ -1,0 +1,90 @@
+Imports System.Reflection
+Imports System.Threading
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Drives the program's windows from a test under an X display: starts the main window as the
+''' program does, answers the modal dialogs it opens and reaches its private fields.
+''' </summary>
+Friend Module Ui
+
+    ''' <summary>
+    ''' The main window as My.Application starts it (its default instance), shown so Form1_Load runs.
+    ''' </summary>
+    Function StartMainWindow() As VisionHunter.frmVision
+        Dim main As VisionHunter.frmVision = VisionHunter.My.MyProject.Forms.frmVision
+        main.Show()
+        Pump()
+        Return main
+    End Function
+
+    ''' <summary>Closes the main window, answering its prompts with the given button.</summary>
+    Function CloseMainWindow(main As Form, Optional button As String = "Yes") As List(Of String)
+        Return WithDialogs(Sub() main.Close(), Sub(f) Click(f, button))
+    End Function
+
+    ''' <summary>Processes pending window messages for the given time.</summary>
+    Sub Pump(Optional milliseconds As Integer = 200)
+        Dim until As Date = Now.AddMilliseconds(milliseconds)
+        Do
+            Application.DoEvents()
+            Thread.Sleep(10)
+        Loop While Now < until
+    End Sub
+
+    ''' <summary>
+    ''' Runs the action while each modal dialog that opens is handed to answer, which closes it.
+    ''' Returns each dialog's title and text, in the order they opened.
+    ''' </summary>
+    Function WithDialogs(action As Action, answer As Action(Of Form)) As List(Of String)
+        Dim seen As New List(Of String)
+        Dim handled As New HashSet(Of Form)
+        Using watcher As New Windows.Forms.Timer With {.Interval = 50}
+            AddHandler watcher.Tick,
+                Sub()
+                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                        If f.Modal AndAlso f.Visible AndAlso handled.Add(f) Then
+                            seen.Add(f.Text & ": " & AllText(f))
+                            answer(f)
+                        End If
+                    Next
+                End Sub
+            watcher.Start()
+            action()
+        End Using
+        Return seen
+    End Function
+
+    ''' <summary>Clicks the button whose text (without '&amp;') or name is the given one.</summary>
+    Sub Click(parent As Control, button As String)
+        Dim b As Button = Controls(parent).OfType(Of Button)().First(
+            Function(c) c.Visible AndAlso (c.Text.Replace("&", "") = button OrElse c.Name = button))
+        b.PerformClick()
+    End Sub
+
+    Function Controls(parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(Controls(c)))
+    End Function
+
+    Function AllText(parent As Control) As String
+        Return String.Join(" ", Controls(parent).Where(Function(c) TypeOf c Is Label OrElse TypeOf c Is TextBoxBase).Select(Function(c) c.Text))
+    End Function
+
+    ''' <summary>A private field of the object (or of a module, when obj is a Type).</summary>
+    Function Field(obj As Object, name As String) As Object
+        Return FieldInfo(obj, name).GetValue(If(TypeOf obj Is Type, Nothing, obj))
+    End Function
+
+    Sub SetField(obj As Object, name As String, value As Object)
+        FieldInfo(obj, name).SetValue(If(TypeOf obj Is Type, Nothing, obj), value)
+    End Sub
+
+    Private Function FieldInfo(obj As Object, name As String) As FieldInfo
+        Dim t As Type = If(TypeOf obj Is Type, DirectCast(obj, Type), obj.GetType())
+        Const All As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.IgnoreCase
+        ' A WithEvents variable is kept in a field named with a leading underscore.
+        Return If(t.GetField(name, All), t.GetField("_" & name, All))
+    End Function
+
+End Module
