@@ -56,6 +56,22 @@ Friend Module Ui
         Return seen
     End Function
 
+    ''' <summary>
+    ''' An answer for an open or save file dialog that picks the given file; any other dialog is
+    ''' answered with its button of the given text.
+    ''' </summary>
+    Function ChooseFile(path As String, Optional otherwise As String = "OK") As Action(Of Form)
+        Return Sub(f)
+                   Dim fileName As ComboBox = Controls(f).OfType(Of ComboBox)().FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                   If fileName Is Nothing Then
+                       Click(f, otherwise)
+                   Else
+                       fileName.Text = path
+                       Click(f, If(f.Text = "Save", "Save", "Open"))
+                   End If
+               End Sub
+    End Function
+
     ''' <summary>Clicks the button whose text (without '&amp;') or name is the given one.</summary>
     Sub Click(parent As Control, button As String)
         Dim b As Button = Controls(parent).OfType(Of Button)().First(
