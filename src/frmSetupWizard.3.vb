@@ -8,7 +8,7 @@ Partial Public Class frmSetupWizard
 #Region "Form Screen Controls"
 
 
-    Private Sub frmSetupWizard_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub frmSetupWizard_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
 #Region "Populate Screens with settings"
         ' A failure while reading voices only leaves the list short or empty; button styling and
@@ -48,14 +48,17 @@ Partial Public Class frmSetupWizard
         pnlConnectionSetup.Left = 6 : pnlConnectionSetup.Top = 12
         pnlUnitSetup1.Left = 6 : pnlUnitSetup1.Top = 12
 
-        ' Page 1 is set before SetPanel is called below.
+        ' Page 1 is set before SetPanel is called below; Next stays enabled up to page 8.
         CurrentPanel = 1
+        MaxPanels = 8
 
         ' These USB controls are enabled only when the current connection mode is USB.
         Label28.Enabled = (Sam.ConnectionMode = Sam.ConnectionTypes.USB)
         radioUSB.Enabled = (Sam.ConnectionMode = Sam.ConnectionTypes.USB)
         lblUSBConnectString.Enabled = (Sam.ConnectionMode = Sam.ConnectionTypes.USB)
         radioEthernet.Enabled = CBool(Sam.ConnectionMode)
+        radioUSB.Checked = (Sam.ConnectionMode = Sam.ConnectionTypes.USB)
+        radioEthernet.Checked = (Sam.ConnectionMode = Sam.ConnectionTypes.Ethernet)
 
         SetPanel()
 #End Region

@@ -151,7 +151,7 @@ Partial Public Class frmSetupWizard
         updnSpectrumClearingThreshold.Enabled = radioSpectrumClearing.Checked
         chkSpectrumClearingSaveImages.Enabled = radioSpectrumClearing.Checked
     End Sub
-    Private Sub TrackBar1_Scroll(sender As System.Object, e As System.EventArgs) Handles TrackBar1.Scroll
+    Private Sub TrackBar1_Scroll(sender As System.Object, e As System.EventArgs) Handles TrackBar1.ValueChanged
         Select Case TrackBar1.Value
             Case 0 : lblSensitivity.Text = "Full Sensitivity (No Averaging)"
             Case 1 : lblSensitivity.Text = "Rural (High Sensitivity)"
@@ -161,12 +161,22 @@ Partial Public Class frmSetupWizard
             Case 5 : lblSensitivity.Text = "Dense Urban (Low Sensitivity)"
         End Select
     End Sub
-    Private Sub TrackBar2_Scroll(sender As System.Object, e As System.EventArgs) Handles TrackBar2.Scroll
+    Private Sub TrackBar2_Scroll(sender As System.Object, e As System.EventArgs) Handles TrackBar2.ValueChanged
         Select Case TrackBar2.Value
             Case 2 : lblPeakDetectThreshold.Text = "High (Usually Set To High)"
             Case 1 : lblPeakDetectThreshold.Text = "Medium (Usually Set To High)"
             Case 0 : lblPeakDetectThreshold.Text = "Low (Usually Set To High)"
         End Select
+    End Sub
+    Private Sub radioTraceMinHold_CheckedChanged(sender As System.Object, e As System.EventArgs) _
+                Handles radioTraceMinHold.CheckedChanged, radioTraceMaxHold.CheckedChanged
+        ' As the main window's SetMinMaxHoldState: the hold period shows only while a hold is chosen.
+        Dim bHold As Boolean = radioTraceMinHold.Checked OrElse radioTraceMaxHold.Checked
+        tbMinMaxPeriod.Visible = bHold : lblMinMaxTime.Visible = bHold
+        lblMinMaxTime.Text = String.Format("{0} s", tbMinMaxPeriod.Value)
+    End Sub
+    Private Sub tbMinMaxPeriod_Scroll(sender As System.Object, e As System.EventArgs) Handles tbMinMaxPeriod.Scroll
+        lblMinMaxTime.Text = tbMinMaxPeriod.Value.ToString("#0 s")
     End Sub
 
     Private Function GetUnitScreen(ByRef pctBox As System.Windows.Forms.PictureBox) As Boolean
@@ -633,7 +643,8 @@ Partial Public Class frmSetupWizard
 
     End Sub
     Private Sub UpdateHelpText(ByVal Index As Integer)
-        wbHelpViewer.Navigate("about:blank") : wbHelpViewer.Document.Write(String.Empty)
+        ' Document stays Nothing where the browser has no engine (Mono); the text is then not shown.
+        wbHelpViewer.Navigate("about:blank") : wbHelpViewer.Document?.Write(String.Empty)
         ' If WizardText is Nothing or shorter than Index, the viewer stays blank.
         If Not IsNothing(WizardText) AndAlso WizardText.Length > Index Then
             wbHelpViewer.DocumentText = WizardText(Index)
@@ -647,6 +658,79 @@ Partial Public Class frmSetupWizard
         ' CInt throw.
         CurrentPanel = CInt(bttn.Tag)
         SetPanel()
+    End Sub
+    Private Sub radioUSB_CheckedChanged(sender As System.Object, e As System.EventArgs) _
+                Handles radioUSB.CheckedChanged, radioEthernet.CheckedChanged
+        ' The checked radio is the connection the program uses. The USB resource is looked up
+        ' without the licence check.
+        If radioUSB.Checked Then
+            Sam.ConnectionMode = Sam.ConnectionTypes.USB
+            lblUSBConnectString.Text = Sam.GetUSBDevice(False)
+        ElseIf radioEthernet.Checked Then
+            Sam.ConnectionMode = Sam.ConnectionTypes.Ethernet
+        End If
+    End Sub
+    Private Sub txtIPAddress_TextChanged(sender As System.Object, e As System.EventArgs) _
+                Handles txtIPAddress.TextChanged, lblUSBConnectString.TextChanged
+        ' A changed address or USB resource has not been tested yet.
+        lblTestStatus.Text = "" : lblTestResult.Text = ""
+    End Sub
+    Private Sub txtIPAddress_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles txtIPAddress.KeyPress
+        ' Only digits, dots and Backspace enter the address.
+        If Not IsNumeric(e.KeyChar) AndAlso e.KeyChar <> "." AndAlso e.KeyChar <> ControlChars.Back Then
+            e.Handled = True
+        End If
+    End Sub
+    Private Sub txtIPAddress_LostFocus(sender As Object, e As System.EventArgs) Handles txtIPAddress.LostFocus
+        ' A full dotted address becomes the connection address. Anything else is refused: the box
+        ' shows the connection address again and the status line says why.
+        Dim addr As Net.IPAddress = Nothing
+        If Net.IPAddress.TryParse(txtIPAddress.Text, addr) AndAlso txtIPAddress.Text.Split(".").Length = 4 Then
+            Sam.ConnectionIP = txtIPAddress.Text
+        ElseIf txtIPAddress.Text <> Sam.ConnectionIP Then
+            Dim sRefused As String = txtIPAddress.Text
+            txtIPAddress.Text = Sam.ConnectionIP
+            lblTestStatus.Text = "Not a valid IP address: " & sRefused
+        End If
+    End Sub
+    Private Sub bttnTestConnection_Click(sender As System.Object, e As System.EventArgs) Handles bttnTestConnection.Click
+        ' *IDN? shows whether an analyzer answers; unlike LicenseIsValid it asks for no licence.
+        Dim idn As String = ""
+        If radioEthernet.Checked Then txtIPAddress_LostFocus(sender, e)
+        lblTestStatus.Text = "Testing ..." : lblTestResult.Text = "" : Refresh()
+        If Sam.CanTalk2Unit(True) AndAlso Sam.GetPlatform(idn) Then
+            lblTestStatus.Text = idn : lblTestResult.Text = "Connection OK"
+        Else
+            lblTestStatus.Text = idn : lblTestResult.Text = "No Rendalor spectrum analyzer answered."
+        End If
+    End Sub
+    Private Sub bttnGetIP_Click(sender As System.Object, e As System.EventArgs) Handles bttnGetIP.Click
+        ' Reads the analyzer's own LAN address, for example over USB.
+        If Sam.CanTalk2Unit(False) Then
+            Dim sIP As String = Sam.SendSCPI(":SYSTem:COMMunicate:LAN:IP?", True, 3000, False).Replace("""", "")
+            If sIP.Length > 0 Then txtIPAddress.Text = sIP : txtIPAddress_LostFocus(sender, e)
+        End If
+    End Sub
+    Private Sub bttnSetIP_Click(sender As System.Object, e As System.EventArgs) Handles bttnSetIP.Click
+        ' Gives the analyzer the address in the box as a fixed address, behind this PC's gateway.
+        Dim gateway As Net.IPAddress = Sam.GetDefaultGateway()
+        If Sam.CanTalk2Unit(False) Then
+            Sam.SendSCPI(":SYSTem:COMMunicate:LAN:DHCP OFF", False, 3000, False)
+            Sam.SendSCPI(":SYSTem:COMMunicate:LAN:IP " & txtIPAddress.Text, False, 3000, False)
+            If gateway IsNot Nothing Then Sam.SendSCPI(":SYSTem:COMMunicate:LAN:GATEway " & gateway.ToString, False, 3000, False)
+        End If
+    End Sub
+    Private Sub bttnSetDHCP_Click(sender As System.Object, e As System.EventArgs) Handles bttnSetDHCP.Click
+        ' The analyzer takes its address from a DHCP server; Get IP reads it afterwards.
+        If Sam.CanTalk2Unit(False) Then Sam.SendSCPI(":SYSTem:COMMunicate:LAN:DHCP ON", False, 3000, False)
+    End Sub
+    Private Sub LinkLabel1_LinkClicked(sender As Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
+        ' The MS2760A has its own PC program; the other analyzers serve their interface to a browser.
+        If Sam.CurrentPlatform = Sam.SupportedPlatforms.Jacuzzi Then
+            System.Diagnostics.Process.Start(Environment.GetFolderPath(Environment.SpecialFolder.ProgramFilesX86) & "\Rendalor\MS2760A_Software\MS2760A_Software.exe")
+        Else
+            System.Diagnostics.Process.Start("http://" & Sam.ConnectionIP)
+        End If
     End Sub
     Private Sub CreateRoundedButton(ByVal bttn As Button)
         ' The circle uses the width for both axes and is inset 1 pixel. A 40-wide button gets a

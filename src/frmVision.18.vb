@@ -87,7 +87,7 @@ Partial Public Class frmVision
         ' NumericUpDown and TrackBar throw if Value is outside Minimum..Maximum, so stored
         ' settings are clamped into each control's range first.
         frmWizard.updnMultipleEmitterThreshold.Value = Min(Max(CInt(MultiEmitterThreshold), frmWizard.updnMultipleEmitterThreshold.Minimum), frmWizard.updnMultipleEmitterThreshold.Maximum)
-        frmWizard.updnSpectrumClearingThreshold.Value = Min(Max(CInt(SpectrumClearingThreshold), frmWizard.updnMultipleEmitterThreshold.Minimum), frmWizard.updnSpectrumClearingThreshold.Maximum)
+        frmWizard.updnSpectrumClearingThreshold.Value = Min(Max(CInt(SpectrumClearingThreshold), frmWizard.updnSpectrumClearingThreshold.Minimum), frmWizard.updnSpectrumClearingThreshold.Maximum)
 
         frmWizard.TrackBar1.Value = Min(Max(Sensitivity, 0), frmWizard.TrackBar1.Maximum)
         frmWizard.TrackBar2.Value = Min(Max(PeakDetectThreshold, 0), frmWizard.TrackBar2.Maximum)
