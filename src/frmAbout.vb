@@ -87,7 +87,7 @@ Public NotInheritable Class frmAbout
     Private Sub HideExpired()
         ' First pass: keys with no expiry are removed; expiry text starting with "NEV" in any case
         ' is kept without a date check.
-        For Each lItem As ListViewItem In Me.lvKeys.Items
+        For Each lItem As ListViewItem In Me.lvKeys.Items.Cast(Of ListViewItem).ToList()
             Dim k As KeyInfo = DecodeKey(lItem.SubItems(2).Text)
             If IsNothing(k.Expires) Then
                 lItem.Remove()
@@ -147,7 +147,7 @@ Public NotInheritable Class frmAbout
                 Next
             End If
         Next
-        For Each item As ListViewItem In Me.lvKeys.Items
+        For Each item As ListViewItem In Me.lvKeys.Items.Cast(Of ListViewItem).ToList()
             If item.SubItems(2).Text.Length = 0 Then item.Remove()
         Next
     End Sub

@@ -678,11 +678,11 @@ Partial Public Class frmVision
             ' DoEvents lets the status text repaint during long saves. The form is disabled, so
             ' clicks cannot start a second save meanwhile.
             Application.DoEvents()
-            ' Each point is one tab-separated line of GPSMobile, GPSMobileCal and Power. It may be
+            ' Each point is one tab-separated line of GPSMobile, GPSMobileCal and RawPwr. It may be
             ' followed by a TraceImage line (base64 PNG) and a TraceData line.
             FileInfo = MeasPoints(indx).GPSMobile & vbTab & _
                        MeasPoints(indx).GPSMobileCal & vbTab & _
-                       MeasPoints(indx).Power & vbCrLf
+                       MeasPoints(indx).RawPwr & vbCrLf
             ' if image is part of meas point then save it
             If Not IsNothing(MeasPoints(indx).Image) AndAlso Not IsNothing(MeasPoints(indx).TraceData) Then
                 Dim bmpStream As New MemoryStream()

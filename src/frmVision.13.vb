@@ -518,8 +518,8 @@ Partial Public Class frmVision
         sr.Close()
 
         ' If no "Map Source:" line exists, sline holds the last line read, or is empty for an
-        ' empty file, and nothing is restored.
-        If sline.StartsWith("Map Source:", StringComparison.CurrentCultureIgnoreCase) Then
+        ' empty file, and nothing is restored; nor is it for a log saved with no map.
+        If sline.StartsWith("Map Source:", StringComparison.CurrentCultureIgnoreCase) AndAlso sline.Substring("Map Source:".Length).Trim.Length > 0 Then
             Dim index As Integer = "Map Source:".Length
             Dim test As String = sline.Substring(index).Trim
             test = test.Split(vbTab)(0)
@@ -670,7 +670,7 @@ Partial Public Class frmVision
                 If Not AlreadyLoaded Then
                     ' A trace is attached only when PointCounter is the last array slot, so traces
                     ' that follow a point dropped for missing GPS are ignored.
-                    If ReadData AndAlso PointCounter = MeasPoints.Count - 1 AndAlso Pos > Offset And Pos < ReadLimit Then
+                    If ReadData AndAlso PointCounter = MeasPoints.Count - 1 AndAlso Pos > Offset And Pos <= ReadLimit Then
                         'Point to Image
                         TraceImageChunk = strLine.Substring("<TraceImage".Length)
                         ' Drops the two closing characters of the tag; chunks of three characters
@@ -685,7 +685,7 @@ Partial Public Class frmVision
                 End If
             ElseIf strLine.StartsWith("<TraceData") Then
                 If Not AlreadyLoaded Then
-                    If ReadData AndAlso PointCounter = MeasPoints.Count - 1 AndAlso Pos > Offset And Pos < ReadLimit Then
+                    If ReadData AndAlso PointCounter = MeasPoints.Count - 1 AndAlso Pos > Offset And Pos <= ReadLimit Then
                         'Point to TraceData
                         TraceDataChunk = strLine.Substring("<TraceData".Length)
                         If TraceDataChunk.Length > 3 Then TraceDataChunk = TraceDataChunk.Substring(0, TraceDataChunk.Length - 2).Trim
@@ -746,7 +746,7 @@ Partial Public Class frmVision
                             OperationMode = Modes.SpectrumClearing
                         ElseIf StrArray(1).StartsWith("Multiple") Then
                             OperationMode = Modes.MultipleEmitter
-                        ElseIf StrArray(1).StartsWith("Perimeter") Then
+                        ElseIf StrArray(1).StartsWith("Perimeter") OrElse StrArray(1).StartsWith("Survey") Then
                             OperationMode = Modes.SurveyDriving
                         Else ' "Single Emitter"
                             OperationMode = Modes.SingleEmitter

@@ -487,7 +487,11 @@ Partial Public Class frmVision
             Filename = FileNameBase & "(" & index.ToString & ").png"
             index += 1
         End While
-        capture.Save(Filename, System.Drawing.Imaging.ImageFormat.Png)
+        ' Written through a file stream so the path takes the same file layer as the folder
+        ' checks above (GDI+ given a path name does not, under Mono).
+        Using PngFile As FileStream = File.Create(Filename)
+            capture.Save(PngFile, System.Drawing.Imaging.ImageFormat.Png)
+        End Using
         capture.Dispose()
         CaptureGraphic.Dispose()
     End Sub

@@ -274,7 +274,7 @@ Partial Public Class frmVision
         ' 800x600 control (1,000 px diagonal) that gives 5 m per pixel.
         MetersPerPixel = (MetersPerDegreeLng + MetersPerDegreeLat) / 2 * _
           (Sqrt((MapUY - MapLY) ^ 2 + (MapUX - MapLX) ^ 2)) / _
-          (Sqrt((wbMap.Width ^ 2 + wbMap.Height ^ 2)))
+          (Sqrt((MapRect.Width ^ 2 + MapRect.Height ^ 2)))
     End Sub
 
     Friend Sub CalcLocation(Optional ByVal RedrawElements As Boolean = True)

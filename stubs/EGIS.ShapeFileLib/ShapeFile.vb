@@ -33,7 +33,10 @@ Namespace EGIS.ShapeFileLib
         Friend Sub New(path As String)
             Dim rows As New List(Of String())
             Dim fieldNames As String()
-            Using reader As Esri.Shapefiles.Readers.ShapefileReader = Esri.Shapefile.OpenRead(path, New Esri.Shapefiles.Readers.ShapefileReaderOptions())
+            ' Shapes are taken as stored, as EGIS draws them: a ring that passes through a point more
+            ' than once (Import Base Stations writes such rings) is kept, not rejected.
+            Dim options As New Esri.Shapefiles.Readers.ShapefileReaderOptions() With {.GeometryBuilderMode = Esri.Shapefiles.Readers.GeometryBuilderMode.IgnoreInvalidShapes}
+            Using reader As Esri.Shapefiles.Readers.ShapefileReader = Esri.Shapefile.OpenRead(path, options)
                 fieldNames = reader.Fields.Select(Function(f) f.Name).ToArray()
                 Dim deleted As Boolean
                 While reader.Read(deleted)

@@ -3,7 +3,8 @@
 ' .pgw/.jgw/.wld or .pngw/.jpgw: pixel width, two rotations, pixel height (negative), then longitude and
 ' latitude of the top-left pixel centre; rotations are taken as 0). Zoom (1 = whole image, each step
 ' doubles) and MapCenter (X = longitude, Y = latitude) choose what is seen; MapBounds is what is seen and
-' MapChanged is raised whenever it changes. The other designer properties are kept as set.
+' MapChanged is raised whenever it changes and when an image is loaded. The other designer properties are
+' kept as set.
 Imports System.Drawing
 Imports System.Globalization
 Imports System.IO
@@ -66,7 +67,8 @@ Namespace VisionAPI
             Set(value As String)
                 _filename = If(value, "")
                 LoadMap()
-                UpdateView()
+                ' A loaded image is a new view: MapChanged is raised even when its bounds are the last ones.
+                UpdateView(_image IsNot Nothing)
             End Set
         End Property
 
@@ -224,10 +226,10 @@ Namespace VisionAPI
             Return ClientSize.Height / 2 + (lat - ViewCenter().Y) * s / _pixelY
         End Function
 
-        Private Sub UpdateView()
+        Private Sub UpdateView(Optional always As Boolean = False)
             Invalidate()
             Dim b As RectangleD = MapBounds
-            If b.Left = _lastBounds.Left AndAlso b.Right = _lastBounds.Right AndAlso
+            If Not always AndAlso b.Left = _lastBounds.Left AndAlso b.Right = _lastBounds.Right AndAlso
                b.Top = _lastBounds.Top AndAlso b.Bottom = _lastBounds.Bottom Then Return
             _lastBounds = b
             RaiseEvent MapChanged(b)

@@ -1,0 +1,206 @@
+Imports Microsoft.Win32
+Imports VisionHunter
+
+''' <summary>
+''' File > Save Current Settings / Recall Saved Settings / Recent Settings (.mih files) and
+''' Settings > GPS Configuration.
+''' </summary>
+Public Class SettingsTests
+
+    <Fact>
+    Public Sub SettingsAndAnalyzerParametersAreSavedAndRecalledThroughTheFileMenu()
+        Dim file As String = Path.Combine(TempFolder(), "field.mih")
+        Using kept As New KeptSettings, analyzer As New Analyzer.Simulator()
+            analyzer.Start()
+            Dim main As frmVision = Ui.StartMainWindow()
+            Sam.ConnectionIP = "127.0.0.2"
+            Try
+                main.SquelchLimit = -66.5!
+                Ui.SetField(main, "HalfGridWidth", 8000)
+                analyzer.Execute(":SENSe:FREQuency:CENTer 915000000")
+                Ui.WithDialogs(Sub() main.SaveCurrentSettingsToolStripMenuItem.PerformClick(), Pick(file))
+                Dim saved As String() = IO.File.ReadAllLines(file)
+                Assert.Contains("SquelchLimit: -66.5", saved)
+                Assert.Contains("HalfGridWidth: 8000", saved)
+                Assert.Contains("CenterFrequency: 915000000", saved)
+                Assert.Contains("ReferenceLevel: -20.00", saved)
+
+                main.SquelchLimit = -10
+                Ui.SetField(main, "HalfGridWidth", 2000)
+                analyzer.Execute(":SENSe:FREQuency:CENTer 100000000")
+                analyzer.Execute(":DISPlay:WINDow:TRACe:Y:SCALe:RLEVel -50")
+                Ui.WithDialogs(Sub() main.RecallSavedSettingsToolStripMenuItem.PerformClick(), Pick(file))
+                Assert.Equal(-66.5!, main.SquelchLimit)
+                Assert.Equal(8000, Ui.Field(main, "HalfGridWidth"))
+                Assert.Equal("915000000", analyzer.GetSetting(":SENSe:FREQuency:CENTer"))
+                Assert.Equal("-20.00", analyzer.GetSetting(":DISPlay:WINDow:TRACe:Y:SCALe:RLEVel"))
+                Assert.Equal(file, main.RecentSettingsToolStripMenuItem.DropDownItems(0).Tag)
+            Finally
+                Sam.ConnectionIP = kept.ConnectionIP
+                Ui.CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EveryProgramKeyOfAMihFileIsReadBackAndHeldToItsRange()
+        Dim file As String = Path.Combine(TempFolder(), "keys.mih")
+        IO.File.WriteAllLines(file, {"Mobile InterferenceHunter Configuration 1.0", "ButtonSize: 300", "MenuFontSize: 4",
+            "VoicePrompts: False", "Tones: True", "MinMaxHold: Min", "Squelch: True", "SquelchLimit: -71.5",
+            "GrowingBreadCrumbs: True", "LogWhileStopped: True", "Sensitivity: 9", "PeakDetectThreshold: -3",
+            "SpectrumClearingThreshold: -85.3", "SpectrunClearingSaveImage: True", "MultipleEmitterThreshold: 3.5",
+            "AutoCentering: True", "GPSInDecimal: True", "boolShowBaseStationsOnMap: False", "ShowCrossHairs: False",
+            "ShowTemperatureGrid: False", "ShowLevelAdjustment: True", "HalfGridWidth: 16000", "ShowLineEstimate: True"})
+        Using kept As New KeptSettings
+            Dim main As frmVision = Ui.StartMainWindow()
+            Try
+                Ui.WithDialogs(Sub() main.RecallSavedSettingsToolStripMenuItem.PerformClick(), Pick(file))
+                Assert.Equal(128, Sam.ButtonSize)
+                Assert.Equal(9, Sam.MenuFontSize)
+                Assert.Equal(5, Ui.Field(main, "Sensitivity"))
+                Assert.Equal(0, Ui.Field(main, "PeakDetectThreshold"))
+                Assert.Equal(-85.0!, Ui.Field(main, "SpectrumClearingThreshold"))
+                Assert.Equal(3.5!, Ui.Field(main, "MultiEmitterThreshold"))
+                Assert.Equal(-71.5!, main.SquelchLimit)
+                Assert.Equal(16000, Ui.Field(main, "HalfGridWidth"))
+                Assert.Equal("Min", Ui.Field(main, "MinMaxHold").ToString())
+                For Each name In {"PlayAudioTones", "boolSquelchData", "GrowBreadCrumbs", "boolLogWhileStopped", "SpectrunClearingSaveImage",
+                                  "AutoCentering", "boolGPSinDecimal", "ShowLevelAdjustment", "ShowLineEstimate"}
+                    Assert.True(CBool(Ui.Field(main, name)), name)
+                Next
+                For Each name In {"boolSpeak", "boolShowBaseStationsOnMap", "ShowCrossHairs", "ShowTemperatureGrid"}
+                    Assert.False(CBool(Ui.Field(main, name)), name)
+                Next
+            Finally
+                Ui.CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RecentSettingsKeepTheTenNewestAcrossStartsAndTheirEntriesRecallThem()
+        Dim folder As String = TempFolder()
+        Dim files As New List(Of String)
+        For i As Integer = 1 To 11
+            files.Add(Path.Combine(folder, "s" & i & ".mih"))
+            IO.File.WriteAllText(files.Last(), "SquelchLimit: -" & i & vbNewLine)
+        Next
+        Using kept As New KeptSettings
+            Dim main As frmVision = Ui.StartMainWindow()
+            Try
+                For Each f In files
+                    Ui.WithDialogs(Sub() main.RecallSavedSettingsToolStripMenuItem.PerformClick(), Pick(f))
+                Next
+            Finally
+                Ui.CloseMainWindow(main)
+            End Try
+
+            main = Ui.StartMainWindow()
+            Try
+                Dim entries = Function() main.RecentSettingsToolStripMenuItem.DropDownItems.Cast(Of ToolStripItem)().Select(Function(it) CStr(it.Tag)).ToList()
+                Assert.Equal(Enumerable.Range(2, 10).Reverse().Select(Function(i) files(i - 1)), entries())
+                Assert.Equal(-11.0!, main.SquelchLimit)
+                main.RecentSettingsToolStripMenuItem.DropDownItems(2).PerformClick()
+                Assert.Equal(-9.0!, main.SquelchLimit)
+                Assert.Equal({files(8), files(10), files(9), files(7)}, entries().Take(4))
+                Assert.Equal(10, entries().Count)
+            Finally
+                Ui.CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub GpsConfigurationFindsNoAdapterAndKeepsTheChosenReceiver()
+        Using kept As New KeptSettings
+            Dim main As frmVision = Ui.StartMainWindow()
+            Dim status As Sam.GPSStatus = Sam.GPS.Status
+            Try
+                Dim shown As String = Nothing
+                Ui.WithDialogs(Sub() main.GPSConfigurationToolStripMenuItem.PerformClick(),
+                    Sub(f)
+                        Dim gps = DirectCast(f, frmGPSConfig)
+                        Assert.True(gps.radioInternalGPS.Checked)
+                        gps.radioExternalGPS.Checked = True
+                        ' No USB-to-serial adapter: the empty port name is refused, so no reader starts.
+                        gps.bttnTest.PerformClick()
+                        Ui.Pump(1500)
+                        shown = gps.lblDeviceName.Text & "|" & gps.bttnTest.Text & "|" & gps.lblGPSFix.Text & "|" & Sam.Comport.IsOpen
+                        Ui.Click(f, "Ok")
+                    End Sub)
+                Assert.Equal("Supported device not found|Start|GPS is not active|False", shown)
+                Assert.Equal(Sam.GPSStatus.Missing, Sam.GPS.Status)
+                Assert.Equal(Sam.GPSSource.External, Sam.GPSReceiver)
+
+                Ui.WithDialogs(Sub() main.GPSConfigurationToolStripMenuItem.PerformClick(),
+                    Sub(f)
+                        Dim gps = DirectCast(f, frmGPSConfig)
+                        Assert.True(gps.radioExternalGPS.Checked)
+                        gps.radioInternalGPS.Checked = True
+                        Ui.Click(f, "Ok")
+                    End Sub)
+                Assert.Equal(Sam.GPSSource.Internal, Sam.GPSReceiver)
+            Finally
+                Sam.GPSReceiver = kept.GPSReceiver
+                Sam.StopExternalGPS = True
+                Sam.GPS.Status = status
+                Ui.CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+    Friend Shared Function TempFolder() As String
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "vh-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(folder)
+        Return folder
+    End Function
+
+    ''' <summary>
+    ''' Ui.ChooseFile for file dialogs with titles of their own: picks the file with Save or Open,
+    ''' whichever the dialog has; a message box is answered with Ok.
+    ''' </summary>
+    Friend Shared Function Pick(path As String) As Action(Of Form)
+        Return Sub(f)
+                   Dim name As ComboBox = Ui.Controls(f).OfType(Of ComboBox)().FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                   If name Is Nothing Then Ui.Click(f, "Ok") : Return
+                   name.Text = path
+                   Ui.Click(f, If(Ui.Controls(f).OfType(Of Button)().Any(Function(b) b.Visible AndAlso b.Text.Replace("&", "") = "Save"), "Save", "Open"))
+               End Sub
+    End Function
+
+    ''' <summary>
+    ''' Keeps the program's registry settings, its recent-settings list and the Sam fields these
+    ''' tests change, and puts them back when disposed (after the main window has saved its own).
+    ''' </summary>
+    Friend Class KeptSettings
+        Implements IDisposable
+        Private Shared ReadOnly Keys As String() = {"Software\Vision\Hunter", "Software\VB and VBA Program Settings\" & Sam.AppName & "\MRUList"}
+        Private ReadOnly Values As New List(Of Dictionary(Of String, Object))
+        Friend ReadOnly ConnectionIP As String = Sam.ConnectionIP
+        Friend ReadOnly GPSReceiver As Sam.GPSSource = Sam.GPSReceiver
+        Private ReadOnly ButtonSize As Integer = Sam.ButtonSize, MenuFontSize As Integer = Sam.MenuFontSize
+
+        Sub New()
+            For Each k In Keys
+                Using key = Registry.CurrentUser.OpenSubKey(k)
+                    Values.Add(If(key Is Nothing, Nothing, key.GetValueNames().ToDictionary(Function(n) n, Function(n) key.GetValue(n))))
+                End Using
+            Next
+        End Sub
+
+        Overridable Sub Dispose() Implements IDisposable.Dispose
+            Sam.ConnectionIP = ConnectionIP : Sam.GPSReceiver = GPSReceiver
+            Sam.ButtonSize = ButtonSize : Sam.MenuFontSize = MenuFontSize
+            For i As Integer = 0 To Keys.Length - 1
+                Registry.CurrentUser.DeleteSubKeyTree(Keys(i), False)
+                If Values(i) Is Nothing Then Continue For
+                Using key = Registry.CurrentUser.CreateSubKey(Keys(i))
+                    For Each kv In Values(i)
+                        key.SetValue(kv.Key, kv.Value)
+                    Next
+                End Using
+            Next
+        End Sub
+    End Class
+
+End Class
