@@ -489,14 +489,14 @@ Partial Public Class frmVision
         If DecVal.Length = 2 Then
             DV4Calc = {DecVal(0), DecVal(1)}
             Convert2Decimal(DV4Calc)
-            tLocation1.Longitude = DV4Calc(0)
-            tLocation1.Latitude = DV4Calc(1)
+            tLocation1.Longitude = DV4Calc(1)
+            tLocation1.Latitude = DV4Calc(0)
             DecVal = Location2.Split(";")
             If DecVal.Length = 2 Then
                 DV4Calc = {DecVal(0), DecVal(1)}
                 Convert2Decimal(DV4Calc)
-                tlocation2.Longitude = DV4Calc(0)
-                tlocation2.Latitude = DV4Calc(1)
+                tlocation2.Longitude = DV4Calc(1)
+                tlocation2.Latitude = DV4Calc(0)
                 ' Flat approximation using the meters-per-degree values from GetMetersPerPixel,
                 ' which must already have run. Example: a difference of 0.001 degrees of latitude
                 ' at 111,000 m/degree is 111 m.

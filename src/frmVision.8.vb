@@ -374,7 +374,7 @@ Partial Public Class frmVision
             ' -200 is also the rsVal fallback. Because the accepted range excludes -200, an
             ' unparsable field is never treated as a reading.
             Dim PwrValue As Double = -200
-            If SAM.PowerDetectionMode = SAM.PowerModes.dBm Then
+            If SAM.PowerDetectionMode = SAM.PowerModes.ChannelPower Then
                 ' The decimal point is replaced with the system separator so parsing works where
                 ' the culture uses a comma.
                 FetchChPwr = FetchChPwr.Split(CType(",", Char))(0).Replace(".", SAM.SystemDot)

@@ -56,7 +56,7 @@ Public Class GraphTests
 
         ' Closing offers to save the edited data.
         LogHelp.Restore()
-        Dim seen = Ui.WithDialogs(Sub() main.Close(), Sub(f) If f.Text = "Save Log File" Then LogHelp.Pick(log)(f) Else Ui.Click(f, "Yes"))
+        Dim seen = Ui.WithDialogs(Sub() main.Close(), Sub(f) If f.Text = "Save Log File" Then Ui.ChooseFile(log)(f) Else Ui.Click(f, "Yes"))
         Assert.Contains(seen, Function(s) s.Contains("unsaved data"))
         Assert.Equal({"-59", "-54", "-53"}, File.ReadAllLines(log).Where(Function(l) l.Split(vbTab).Length = 3).Select(Function(l) l.Split(vbTab)(2)))
     End Sub
@@ -183,18 +183,6 @@ Friend NotInheritable Class LogHelp
         Next
     End Sub
 
-    ''' <summary>Answers a file dialog with the path (and the "Files of type" entry of that index).</summary>
-    Shared Function Pick(path As String, Optional filter As Integer = 0) As Action(Of Form)
-        Return Sub(f)
-                   Dim boxes = Ui.Controls(f).OfType(Of ComboBox)().Where(Function(c) c.GetType() Is GetType(ComboBox)).ToList()
-                   Dim name As ComboBox = boxes.FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
-                   If name Is Nothing Then Ui.Click(f, "OK") : Return
-                   boxes.First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDownList).SelectedIndex = filter
-                   name.Text = path
-                   Ui.Controls(f).OfType(Of Button)().First(Function(b) b.Visible AndAlso (b.Text = "Save" OrElse b.Text = "Open")).PerformClick()
-               End Sub
-    End Function
-
     ''' <summary>Raises a control's event through its protected On... method.</summary>
     Shared Sub Raise(target As Control, method As String, e As EventArgs)
         GetType(Control).GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(target, {e})
@@ -226,7 +214,7 @@ Friend NotInheritable Class LogHelp
     End Sub
 
     Shared Function Run(item As ToolStripItem, path As String, Optional filter As Integer = 0) As List(Of String)
-        Return Ui.WithDialogs(Sub() item.PerformClick(), Pick(path, filter))
+        Return Ui.WithDialogs(Sub() item.PerformClick(), Ui.ChooseFile(path, filter))
     End Function
 
 End Class

@@ -22,7 +22,7 @@ Public Class LicenceTests
         Using kept As New KeptLicences(folder)
             Dim main As frmVision = Ui.StartMainWindow()
             Try
-                Dim seen = Ui.WithDialogs(Sub() main.ImportMachineLIcensesToolStripMenuItem.PerformClick(), SettingsTests.Pick(list))
+                Dim seen = Ui.WithDialogs(Sub() main.ImportMachineLIcensesToolStripMenuItem.PerformClick(), Ui.ChooseFile(list))
                 Assert.Contains(seen, Function(s) s.Contains("Imported 2 Licenses."))
                 Dim stored As String = IO.File.ReadAllText(Sam.LicenseFile)
                 Assert.StartsWith("ABLF", stored)
@@ -34,11 +34,11 @@ Public Class LicenceTests
                     {New DragEventArgs(New DataObject(DataFormats.FileDrop, {dropped}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)}),
                     Sub(f) Ui.Click(f, "Ok"))
                 Assert.Contains(seen, Function(s) s.Contains("Imported 1 Licenses."))
-                seen = Ui.WithDialogs(Sub() main.ImportMachineLIcensesToolStripMenuItem.PerformClick(), SettingsTests.Pick(notOurs))
+                seen = Ui.WithDialogs(Sub() main.ImportMachineLIcensesToolStripMenuItem.PerformClick(), Ui.ChooseFile(notOurs))
                 Assert.Contains(seen, Function(s) s.Contains("does not contain Rendalor licenses"))
                 Assert.Equal({"Rendalor MX280007A License File - Version 2.0", Other, Machine, Network}, ReadList())
 
-                Ui.WithDialogs(Sub() main.ExportLicensesToolStripMenuItem.PerformClick(), SettingsTests.Pick(exported))
+                Ui.WithDialogs(Sub() main.ExportLicensesToolStripMenuItem.PerformClick(), Ui.ChooseFile(exported))
                 Assert.Equal({"Rendalor MX280007A License File - Version 2.0", Other, Machine}, IO.File.ReadAllLines(exported))
             Finally
                 Ui.CloseMainWindow(main)

@@ -117,7 +117,7 @@ Public Class LogTests
         For Each choice As String In {"bttnCancel", "radioLoadNoTraces"}
             Dim seen = Ui.WithDialogs(Sub() main.OpenLogFileToolStripMenuItem.PerformClick(),
                 Sub(f)
-                    If TypeOf f IsNot frmLargeFile Then LogHelp.Pick(big)(f) : Return
+                    If TypeOf f IsNot frmLargeFile Then Ui.ChooseFile(big)(f) : Return
                     Dim c As Control = Ui.Controls(f).First(Function(x) x.Name = choice)
                     If TypeOf c Is RadioButton Then DirectCast(c, RadioButton).Checked = True : Ui.Click(f, "bttnOk") Else Ui.Click(f, choice)
                 End Sub)

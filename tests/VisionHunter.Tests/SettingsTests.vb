@@ -18,7 +18,7 @@ Public Class SettingsTests
                 main.SquelchLimit = -66.5!
                 Ui.SetField(main, "HalfGridWidth", 8000)
                 analyzer.Execute(":SENSe:FREQuency:CENTer 915000000")
-                Ui.WithDialogs(Sub() main.SaveCurrentSettingsToolStripMenuItem.PerformClick(), Pick(file))
+                Ui.WithDialogs(Sub() main.SaveCurrentSettingsToolStripMenuItem.PerformClick(), Ui.ChooseFile(file))
                 Dim saved As String() = IO.File.ReadAllLines(file)
                 Assert.Contains("SquelchLimit: -66.5", saved)
                 Assert.Contains("HalfGridWidth: 8000", saved)
@@ -29,7 +29,7 @@ Public Class SettingsTests
                 Ui.SetField(main, "HalfGridWidth", 2000)
                 analyzer.Execute(":SENSe:FREQuency:CENTer 100000000")
                 analyzer.Execute(":DISPlay:WINDow:TRACe:Y:SCALe:RLEVel -50")
-                Ui.WithDialogs(Sub() main.RecallSavedSettingsToolStripMenuItem.PerformClick(), Pick(file))
+                Ui.WithDialogs(Sub() main.RecallSavedSettingsToolStripMenuItem.PerformClick(), Ui.ChooseFile(file))
                 Assert.Equal(-66.5!, main.SquelchLimit)
                 Assert.Equal(8000, Ui.Field(main, "HalfGridWidth"))
                 Assert.Equal("915000000", analyzer.GetSetting(":SENSe:FREQuency:CENTer"))
@@ -54,7 +54,7 @@ Public Class SettingsTests
         Using kept As New KeptSettings
             Dim main As frmVision = Ui.StartMainWindow()
             Try
-                Ui.WithDialogs(Sub() main.RecallSavedSettingsToolStripMenuItem.PerformClick(), Pick(file))
+                Ui.WithDialogs(Sub() main.RecallSavedSettingsToolStripMenuItem.PerformClick(), Ui.ChooseFile(file))
                 Assert.Equal(128, Sam.ButtonSize)
                 Assert.Equal(9, Sam.MenuFontSize)
                 Assert.Equal(5, Ui.Field(main, "Sensitivity"))
@@ -89,7 +89,7 @@ Public Class SettingsTests
             Dim main As frmVision = Ui.StartMainWindow()
             Try
                 For Each f In files
-                    Ui.WithDialogs(Sub() main.RecallSavedSettingsToolStripMenuItem.PerformClick(), Pick(f))
+                    Ui.WithDialogs(Sub() main.RecallSavedSettingsToolStripMenuItem.PerformClick(), Ui.ChooseFile(f))
                 Next
             Finally
                 Ui.CloseMainWindow(main)
@@ -153,19 +153,6 @@ Public Class SettingsTests
         Dim folder As String = Path.Combine(Path.GetTempPath(), "vh-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(folder)
         Return folder
-    End Function
-
-    ''' <summary>
-    ''' Ui.ChooseFile for file dialogs with titles of their own: picks the file with Save or Open,
-    ''' whichever the dialog has; a message box is answered with Ok.
-    ''' </summary>
-    Friend Shared Function Pick(path As String) As Action(Of Form)
-        Return Sub(f)
-                   Dim name As ComboBox = Ui.Controls(f).OfType(Of ComboBox)().FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
-                   If name Is Nothing Then Ui.Click(f, "Ok") : Return
-                   name.Text = path
-                   Ui.Click(f, If(Ui.Controls(f).OfType(Of Button)().Any(Function(b) b.Visible AndAlso b.Text.Replace("&", "") = "Save"), "Save", "Open"))
-               End Sub
     End Function
 
     ''' <summary>

@@ -9,6 +9,20 @@ Imports System.Threading
 ''' </summary>
 Friend Module Ui
 
+    Private Declare Function XOpenDisplay Lib "libX11.so.6" (name As IntPtr) As IntPtr
+    Private Declare Function XCloseDisplay Lib "libX11.so.6" (display As IntPtr) As Integer
+
+    ''' <summary>
+    ''' Waits until the X display takes connections: WinForms tries only once per process.
+    ''' </summary>
+    Sub New()
+        For attempt As Integer = 1 To 100
+            Dim display As IntPtr = XOpenDisplay(IntPtr.Zero)
+            If display <> IntPtr.Zero Then XCloseDisplay(display) : Return
+            Thread.Sleep(100)
+        Next
+    End Sub
+
     ''' <summary>
     ''' The main window as My.Application starts it (its default instance), shown so Form1_Load runs.
     ''' </summary>
@@ -57,25 +71,25 @@ Friend Module Ui
     End Function
 
     ''' <summary>
-    ''' An answer for an open or save file dialog that picks the given file; any other dialog is
-    ''' answered with its button of the given text.
+    ''' An answer for an open or save file dialog that picks the file (and the "Files of type"
+    ''' entry of that index, when one is given); any other dialog is answered with its button of
+    ''' the given text.
     ''' </summary>
-    Function ChooseFile(path As String, Optional otherwise As String = "OK") As Action(Of Form)
+    Function ChooseFile(path As String, Optional filter As Integer = -1, Optional otherwise As String = "OK") As Action(Of Form)
         Return Sub(f)
-                   Dim fileName As ComboBox = Controls(f).OfType(Of ComboBox)().FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
-                   If fileName Is Nothing Then
-                       Click(f, otherwise)
-                   Else
-                       fileName.Text = path
-                       Click(f, If(f.Text = "Save", "Save", "Open"))
-                   End If
+                   Dim boxes = Controls(f).OfType(Of ComboBox)().Where(Function(c) c.GetType() Is GetType(ComboBox)).ToList()
+                   Dim fileName As ComboBox = boxes.FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                   If fileName Is Nothing Then Click(f, otherwise) : Return
+                   If filter >= 0 Then boxes.First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDownList).SelectedIndex = filter
+                   fileName.Text = path
+                   Controls(f).OfType(Of Button)().First(Function(b) b.Visible AndAlso (b.Text = "Save" OrElse b.Text = "Open")).PerformClick()
                End Sub
     End Function
 
     ''' <summary>Clicks the button whose text (without '&amp;') or name is the given one.</summary>
     Sub Click(parent As Control, button As String)
         Dim b As Button = Controls(parent).OfType(Of Button)().First(
-            Function(c) c.Visible AndAlso (c.Text.Replace("&", "") = button OrElse c.Name = button))
+            Function(c) c.Visible AndAlso (String.Equals(c.Text.Replace("&", ""), button, StringComparison.OrdinalIgnoreCase) OrElse c.Name = button))
         b.PerformClick()
     End Sub
 
