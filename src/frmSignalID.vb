@@ -31,7 +31,8 @@ Public Class frmSignalID
                 Files2.Sort()
 
                 For Each fileName As String In Files2
-                    Dim bmp As New Bitmap(fileName)
+                    ' GDI+ gets the full path: under Mono it does not read the "\" of a relative one.
+                    Dim bmp As New Bitmap(Path.GetFullPath(fileName))
 
                     Dim ASCII As New System.Text.ASCIIEncoding()
                     Dim PropItems As PropertyItem() = bmp.PropertyItems
@@ -88,7 +89,7 @@ Public Class frmSignalID
 
     Private Sub ListView1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ListView1.SelectedIndexChanged
         If ListView1.SelectedItems.Count = 1 Then
-            pbSlide.BackgroundImage = Image.FromFile(ListView1.SelectedItems(0).Tag)
+            pbSlide.BackgroundImage = Image.FromFile(Path.GetFullPath(ListView1.SelectedItems(0).Tag))
         End If
     End Sub
 
