@@ -123,8 +123,8 @@ Public Class SignalIdTests
     End Function
 
     Public Overrides Sub Dispose()
-        MyBase.Dispose()
         If current IsNot Nothing Then Environment.CurrentDirectory = current
+        MyBase.Dispose()
     End Sub
 
     ' Opens Help > Signal Identification, runs the action on the viewer and closes it.
@@ -173,15 +173,15 @@ End Class
 
 ''' <summary>
 ''' Starts the main window for a test (with the given registry settings) and closes it after; the
-''' registry (which closing writes) and the Sam fields the View menu sets are put back.
+''' registry (which closing writes) and the Sam fields the View menu and an opened log set are put back.
 ''' </summary>
 Public MustInherit Class MainWindowTest
     Implements IDisposable
 
-    Private main As frmVision, saved As Dictionary(Of String, Object), sizes As Integer()
+    Private main As frmVision, saved As Dictionary(Of String, Object), globals As Object(), folders As New List(Of String)
 
     Protected Function Start(Optional settings As Dictionary(Of String, Object) = Nothing) As frmVision
-        sizes = {Sam.ButtonSize, Sam.MenuFontSize}
+        globals = {Sam.ButtonSize, Sam.MenuFontSize, Sam.DataFolder, Sam.TraceCenter, Sam.TraceSpan}
         Using key As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\Vision\Hunter")
             saved = key.GetValueNames().ToDictionary(Function(n) n, Function(n) key.GetValue(n))
             For Each setting In If(settings, New Dictionary(Of String, Object))
@@ -203,12 +203,15 @@ Public MustInherit Class MainWindowTest
                 key.SetValue(value.Key, value.Value)
             Next
         End Using
-        Sam.ButtonSize = sizes(0)
-        Sam.MenuFontSize = sizes(1)
+        Sam.ButtonSize = globals(0) : Sam.MenuFontSize = globals(1)
+        Sam.DataFolder = globals(2) : Sam.TraceCenter = globals(3) : Sam.TraceSpan = globals(4)
+        folders.ForEach(Sub(folder) Directory.Delete(folder, True))
     End Sub
 
-    Protected Shared Function TempFolder() As String
-        Return Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "VisionHunter.Tests." & Guid.NewGuid().ToString("N"))).FullName
+    ' A new empty folder, deleted when the test ends.
+    Protected Function TempFolder() As String
+        folders.Add(Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "VisionHunter.Tests." & Guid.NewGuid().ToString("N"))).FullName)
+        Return folders.Last()
     End Function
 
     ' Calls a control's protected On... method, as the window system would.

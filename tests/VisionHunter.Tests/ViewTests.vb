@@ -3,6 +3,7 @@ Imports VisionHunter
 ''' <summary>
 ''' Audio tones, voice prompts and voices, the volume slider; the View and colour-scale menus; the
 ''' squelch and threshold dialogs, sensitivity, peak threshold, search grid, log while stopped.
+''' (MainWindowTest, in SignalIdTests.vb, starts and closes the main window.)
 ''' </summary>
 Public Class ViewTests
     Inherits MainWindowTest
