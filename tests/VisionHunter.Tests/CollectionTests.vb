@@ -158,13 +158,12 @@ Public Class CollectionTests
         Assert.Equal(Color.LightGreen, main.lblPower.BackColor)
 
         ' Spectrum clearing: a point over the threshold sounds the alarm and saves the screen.
-        Sam.ScreenFolder = IO.Path.Combine(IO.Path.GetTempPath(), "collect-" & Guid.NewGuid().ToString("N"))
+        Sam.ScreenFolder = Ui.TempFolder()
         Threshold(main.SpectrumClearingToolStripMenuItem, power - 10, "OK")
         Collect(4, 8)
         Assert.Equal(4, main.PointCounter)
         Dim folder = IO.Path.Combine(Sam.ScreenFolder, CStr(Ui.Field(main, "SpectrumClearingSubfolder")))
         Assert.Single(IO.Directory.GetFiles(folder, "*.png"))
-        IO.Directory.Delete(Sam.ScreenFolder, True)
     End Sub
 
     <Fact>

@@ -3,12 +3,6 @@ Imports VisionHunter
 
 ''' <summary>The power graph, its keys and buttons, and the trace panel (issue 7).</summary>
 Public Class GraphTests
-    Implements IDisposable
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        LogHelp.Tidy()
-    End Sub
-
     ''' <summary>Points some metres apart going north, with the given powers.</summary>
     Private Shared Function Track(powers As Double()) As Double(,)
         Dim pts(powers.Length - 1, 2) As Double
@@ -26,11 +20,11 @@ Public Class GraphTests
     Private Shared Sub DragSelect(main As frmVision, a As Integer, b As Integer)
         Dim w As Single = Math.Min(10.0!, (main.pnlPower.Width - 8) / main.PointCounter)
         Dim x = Function(i As Integer) CInt(w * i + w / 2 + 2)
-        LogHelp.Raise(main.pnlPower, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, x(a), 20, 0))
+        Ui.Raise(main.pnlPower, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, x(a), 20, 0))
         For Each xi In {x(a) + 1, x(b)}
-            LogHelp.Raise(main.pnlPower, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, xi, 21, 0))
+            Ui.Raise(main.pnlPower, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, xi, 21, 0))
         Next
-        LogHelp.Raise(main.pnlPower, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, x(b), 21, 0))
+        Ui.Raise(main.pnlPower, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, x(b), 21, 0))
     End Sub
 
     Private Shared Sub Menu(main As frmVision, item As ToolStripMenuItem)
@@ -42,7 +36,7 @@ Public Class GraphTests
 
     <Fact>
     Public Sub SelectionIsDeletedOrTrimmedAndTheEditIsSavedOnExit()
-        Dim log As String = Path.Combine(LogHelp.Temp(), "exit.log")
+        Dim log As String = Path.Combine(Ui.TempFolder(), "exit.log")
         Dim main As frmVision = LogHelp.Start()
         LogHelp.Fill(main, Track(Enumerable.Range(0, 10).Select(Function(i) -60.0 + i).ToArray()), False)
         Ui.SetField(main, "PointSelector", -1)
@@ -91,7 +85,7 @@ Public Class GraphTests
 
     <Fact>
     Public Sub TracePanelCopiesAndSavesItsImagesAndShowsTheFullTraceAndWaterfall()
-        Dim d As String = LogHelp.Temp()
+        Dim d As String = Ui.TempFolder()
         Dim main As frmVision = LogHelp.Start()
         LogHelp.Fill(main, Track({-60, -60, -60, -60, -60, -60}), True)
         main.bttnTrace.PerformClick()
@@ -113,7 +107,7 @@ Public Class GraphTests
             End Using
         Next
 
-        LogHelp.Raise(main.pnlTrace, "OnDoubleClick", EventArgs.Empty)
+        Ui.Raise(main.pnlTrace, "OnDoubleClick", EventArgs.Empty)
         Assert.True(main.pctrFullScreenTrace.Visible)
         Assert.NotNull(main.pctrFullScreenTrace.BackgroundImage)
         LogHelp.Press(main, Keys.Home)
@@ -135,20 +129,6 @@ End Class
 
 ''' <summary>Helpers for the log and graph tests (LogTests.vb, GraphTests.vb).</summary>
 Friend NotInheritable Class LogHelp
-
-    Shared Function Temp() As String
-        Dim d As String = Path.Combine(Path.GetTempPath(), "vh-logs-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(d)
-        Folders.Add(d)
-        Return d
-    End Function
-
-    Private Shared ReadOnly Folders As New List(Of String)
-
-    Shared Sub Tidy()
-        For Each d As String In Folders : Directory.Delete(d, True) : Next
-        Folders.Clear()
-    End Sub
 
     ''' <summary>Fills MeasPoints and PointCounter the way StoreDataPoint does.</summary>
     Shared Sub Fill(main As frmVision, pts As Double(,), trace As Boolean)
@@ -183,13 +163,8 @@ Friend NotInheritable Class LogHelp
         Next
     End Sub
 
-    ''' <summary>Raises a control's event through its protected On... method.</summary>
-    Shared Sub Raise(target As Control, method As String, e As EventArgs)
-        GetType(Control).GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(target, {e})
-    End Sub
-
     Shared Sub Press(main As Form, key As Keys)
-        Raise(main, "OnKeyDown", New KeyEventArgs(key))
+        Ui.Raise(main, "OnKeyDown", New KeyEventArgs(key))
     End Sub
 
     Friend Shared Restore As Action

@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports VisionHunter
 
 ''' <summary>
@@ -13,13 +12,13 @@ Public Class LicenceTests
 
     <Fact>
     Public Sub LicencesAreImportedIntoTheEncryptedFileAndExportedWithoutNetworkLicences()
-        Dim folder As String = SettingsTests.TempFolder()
+        Dim folder As String = Ui.TempFolder()
         Dim list As String = Path.Combine(folder, "machine.license"), dropped As String = Path.Combine(folder, "dropped.license")
         Dim notOurs As String = Path.Combine(folder, "other.license"), exported As String = Path.Combine(folder, "export.license")
         IO.File.WriteAllLines(list, {"Rendalor License Key File", Machine, Network})
         IO.File.WriteAllLines(dropped, {"Rendalor License Key File", Other})
         IO.File.WriteAllLines(notOurs, {"Some other licences", Other})
-        Using kept As New KeptLicences(folder)
+        Using kept As Ui.Kept = KeepLicences(folder)
             Dim main As frmVision = Ui.StartMainWindow()
             Try
                 Dim seen = Ui.WithDialogs(Sub() main.ImportMachineLIcensesToolStripMenuItem.PerformClick(), Ui.ChooseFile(list))
@@ -30,8 +29,8 @@ Public Class LicenceTests
                 Assert.DoesNotContain("AB12-CD34", stored)
                 Assert.True(IO.File.Exists(Sam.atcFile))
 
-                seen = Ui.WithDialogs(Sub() GetType(Control).GetMethod("OnDragDrop", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main,
-                    {New DragEventArgs(New DataObject(DataFormats.FileDrop, {dropped}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)}),
+                seen = Ui.WithDialogs(Sub() Ui.Raise(main, "OnDragDrop",
+                    New DragEventArgs(New DataObject(DataFormats.FileDrop, {dropped}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)),
                     Sub(f) Ui.Click(f, "Ok"))
                 Assert.Contains(seen, Function(s) s.Contains("Imported 1 Licenses."))
                 seen = Ui.WithDialogs(Sub() main.ImportMachineLIcensesToolStripMenuItem.PerformClick(), Ui.ChooseFile(notOurs))
@@ -48,7 +47,7 @@ Public Class LicenceTests
 
     <Fact>
     Public Sub ViewLicensesListsTheKeysAndHideExpiredDropsKeysWithoutAnExpiry()
-        Using kept As New KeptLicences(SettingsTests.TempFolder())
+        Using kept As Ui.Kept = KeepLicences(Ui.TempFolder())
             Directory.CreateDirectory(Path.GetDirectoryName(Sam.atcFile))
             Sam.WriteLicenseFile({Machine, Other, "not a licence line"})
             Dim main As frmVision = Ui.StartMainWindow()
@@ -59,8 +58,8 @@ Public Class LicenceTests
                     Sub(f)
                         Dim about = DirectCast(f, frmAbout)
                         Dim clickLink = Sub()
-                                            GetType(LinkLabel).GetMethod("OnLinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(about.lnkRemoveExpired,
-                                                {New LinkLabelLinkClickedEventArgs(about.lnkRemoveExpired.Links(0))})
+                                            Ui.Raise(about.lnkRemoveExpired, "OnLinkClicked",
+                                                New LinkLabelLinkClickedEventArgs(about.lnkRemoveExpired.Links(0)))
                                             rows.Add(about.lvKeys.Items.Count)
                                             links.Add(about.lnkRemoveExpired.Text)
                                         End Sub
@@ -80,7 +79,7 @@ Public Class LicenceTests
 
     <Fact>
     Public Sub TamperingDropsNetworkLicencesAndRejectedKeysPassNoCheck()
-        Using kept As New KeptLicences(SettingsTests.TempFolder()), analyzer As New Analyzer.Simulator()
+        Using kept As Ui.Kept = KeepLicences(Ui.TempFolder()), analyzer As New Analyzer.Simulator()
             Directory.CreateDirectory(Path.GetDirectoryName(Sam.atcFile))
             Sam.WriteLicenseFile({Machine, Network})
             Dim before As String = IO.File.ReadAllText(Sam.LicenseFile)
@@ -106,7 +105,6 @@ Public Class LicenceTests
                 Assert.False(valid)
                 Assert.Contains(seen, Function(s) s.Contains("Cannot locate a valid license"))
             Finally
-                Sam.ConnectionIP = kept.ConnectionIP
                 Sam.CurrentPlatform = platform
                 Ui.CloseMainWindow(main)
             End Try
@@ -121,21 +119,12 @@ Public Class LicenceTests
         Return lines
     End Function
 
-    ''' <summary>Points the licence and check-key files into the folder; puts the real ones back when disposed.</summary>
-    Private Class KeptLicences
-        Inherits SettingsTests.KeptSettings
-        Private ReadOnly LicenseFile As String = Sam.LicenseFile, AtcFile As String = Sam.atcFile
-        Private ReadOnly Hide As Boolean = Sam.HideExpiredLicenses
-
-        Sub New(folder As String)
-            Sam.LicenseFile = Path.Combine(folder, "Rendalor.license")
-            Sam.atcFile = Path.Combine(folder, "Evvotia", "atcsrv.sys")
-        End Sub
-
-        Overrides Sub Dispose()
-            Sam.LicenseFile = LicenseFile : Sam.atcFile = AtcFile : Sam.HideExpiredLicenses = Hide
-            MyBase.Dispose()
-        End Sub
-    End Class
+    ''' <summary>Points the licence and check-key files into the folder; the real ones come back when disposed.</summary>
+    Private Shared Function KeepLicences(folder As String) As Ui.Kept
+        Dim kept As New Ui.Kept(SettingsTests.KeptFields.Concat({"LicenseFile", "atcFile", "HideExpiredLicenses"}).ToArray())
+        Sam.LicenseFile = Path.Combine(folder, "Rendalor.license")
+        Sam.atcFile = Path.Combine(folder, "Evvotia", "atcsrv.sys")
+        Return kept
+    End Function
 
 End Class

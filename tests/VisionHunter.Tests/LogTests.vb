@@ -4,15 +4,9 @@ Imports VisionHunter
 
 ''' <summary>Log files, replay, KML export, location estimates and screen capture (issue 7).</summary>
 Public Class LogTests
-    Implements IDisposable
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        LogHelp.Tidy()
-    End Sub
-
     <Fact>
     Public Sub SaveWritesALogThatOpenReadsBackWithItsHeaderPointsAndTraces()
-        Dim d As String = LogHelp.Temp(), log As String = Path.Combine(d, "a.log"), map As String = Path.Combine(d, "map.png")
+        Dim d As String = Ui.TempFolder(), log As String = Path.Combine(d, "a.log"), map As String = Path.Combine(d, "map.png")
         Using b As New Bitmap(10, 10) : b.Save(map) : End Using
         File.WriteAllText(Path.Combine(d, "map.pgw"), "0.001" & vbLf & "0" & vbLf & "0" & vbLf & "-0.001" & vbLf & "-0.13" & vbLf & "51.51")
         Dim main As frmVision = LogHelp.Start()
@@ -45,7 +39,7 @@ Public Class LogTests
 
     <Fact>
     Public Sub ReplayStepsThroughThePointsAndItsKeysPauseStepBackResumeAndStop()
-        Dim log As String = Path.Combine(LogHelp.Temp(), "r.log")
+        Dim log As String = Path.Combine(Ui.TempFolder(), "r.log")
         Dim pts = {{51.5, -0.12, -60}, {51.501, -0.121, -55}, {51.502, -0.122, -50}, {51.503, -0.123, -45}, {51.504, -0.124, -40}}
         File.WriteAllText(log, "Mode:" & vbTab & "SingleEmitter" & vbCrLf & "Map Source: " & vbCrLf & String.Concat(Enumerable.Range(0, 5).Select(Function(i) Line(pts(i, 0), pts(i, 1), pts(i, 2)))))
         Dim main As frmVision = LogHelp.Start()
@@ -81,14 +75,14 @@ Public Class LogTests
 
     <Fact>
     Public Sub DroppedLogFollowsTheParsingRulesAndOpenAppendAddsItsPointsAgain()
-        Dim log As String = Path.Combine(LogHelp.Temp(), "drop.log")
+        Dim log As String = Path.Combine(Ui.TempFolder(), "drop.log")
         File.WriteAllLines(log, {"Mode:" & vbTab & "SpectrumClearing", "Threshold:" & vbTab & "-55,5", "CenterFreq:" & vbTab & "433,5",
                           "Map Source: ", "not a point", "51,5; -0,12" & vbTab & "x" & vbTab & "-60", "51.501, -0.121" & vbTab & "x" & vbTab & "-55,5",
                           "0; 0" & vbTab & "x" & vbTab & "-40", "<TraceData -1.5,-2.5 />", "51.6; -0.13" & vbTab & "x" & vbTab & "-200",
                           "51.7; -0.14" & vbTab & "x" & vbTab & "strong", "51° 30' 10.80"" S; 0° 7' 22.80"" E" & vbTab & "x" & vbTab & "-45",
                           "<TraceData -80.5,-81.5 />"})
         Dim main As frmVision = LogHelp.Start()
-        LogHelp.Raise(main, "OnDragDrop", New DragEventArgs(New DataObject(DataFormats.FileDrop, {log}), 0, 10, 10, DragDropEffects.Copy, DragDropEffects.Copy))
+        Ui.Raise(main, "OnDragDrop", New DragEventArgs(New DataObject(DataFormats.FileDrop, {log}), 0, 10, 10, DragDropEffects.Copy, DragDropEffects.Copy))
         Assert.Equal({frmVision.Modes.SpectrumClearing, -55.5!, 433.5!}, {Ui.Field(main, "OperationMode"), Ui.Field(main, "SpectrumClearingThreshold"), Sam.TraceCenter})
         ' Decimal commas, ", " between latitude and longitude, DMS text with S/E; the point with no
         ' position, the one at -200 dBm and the one with no number are left out, and so is the
@@ -107,7 +101,7 @@ Public Class LogTests
     <Fact>
     Public Sub LogAboveTheSizeLimitAsksHowToLoadIt()
         ' ProcessLogFile's limit is 76,000,000 bytes; the gap inside the trace line is left sparse.
-        Dim big As String = Path.Combine(LogHelp.Temp(), "big.log")
+        Dim big As String = Path.Combine(Ui.TempFolder(), "big.log")
         Using fs As New StreamWriter(big)
             fs.Write(Line(51.5, -0.12, -60) & "<TraceData ") : fs.Flush()
             fs.BaseStream.Seek(76000000, SeekOrigin.Begin)
@@ -130,7 +124,7 @@ Public Class LogTests
 
     <Fact>
     Public Sub KmlHoldsOnePlacemarkPerPointWithItsCoordinatesAndPower()
-        Dim kml As String = Path.Combine(LogHelp.Temp(), "a.kml")
+        Dim kml As String = Path.Combine(Ui.TempFolder(), "a.kml")
         Dim main As frmVision = LogHelp.Start()
         LogHelp.Fill(main, {{51.5, -0.12, -60.25}, {51.501, -0.121, -55}, {51.502, -0.122, -100}}, False)
         main.MeasPoints(1).LatDeg = 95  ' out of range: left out
@@ -147,7 +141,7 @@ Public Class LogTests
 
     <Fact>
     Public Sub ImportLocationEstimateSetsEachModeAndClearRemovesIt()
-        Dim loc As String = Path.Combine(LogHelp.Temp(), "e.loc")
+        Dim loc As String = Path.Combine(Ui.TempFolder(), "e.loc")
         Dim main As frmVision = LogHelp.Start()
         Dim est As Object = Ui.Field(main, "Estimate")
         Dim import = Sub(xml As String)
@@ -178,7 +172,7 @@ Public Class LogTests
 
     <Fact>
     Public Sub CaptureScreenWritesAPngInTheScreenFolder()
-        Dim shots As String = Path.Combine(LogHelp.Temp(), "shots")
+        Dim shots As String = Path.Combine(Ui.TempFolder(), "shots")
         Dim main As frmVision = LogHelp.Start()
         Sam.ScreenFolder = shots
         main.CaptureScreenToolStripMenuItem.PerformClick()

@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports Microsoft.Win32
 Imports NetTopologySuite.Geometries
 Imports NetTopologySuite.IO.Esri
@@ -11,7 +10,7 @@ Imports VisionHunter
 Public Class MapTests
 
     ' The test's map folder (Sam.MapFolder), with a map of 10-10.2 E, 50-50.1 N in Town.
-    Private ReadOnly folder As String = Path.Combine(Path.GetTempPath(), "VisionHunterMaps" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly folder As String = Ui.TempFolder()
     Private ReadOnly town As String = Path.Combine(folder, "Town")
 
     ' The map settings closing saves; they are put back before closing.
@@ -34,7 +33,6 @@ Public Class MapTests
             Next
             Ui.CloseMainWindow(main)
             Sam.MapFolder = savedFolder
-            Directory.Delete(folder, True)
         End Try
     End Sub
 
@@ -99,7 +97,7 @@ Public Class MapTests
             ' A drag moves the map; the overlay's bounds follow at the next mouse move.
             Dim left As Double = Sam.MapUX
             For Each e In {("OnMouseDown", MouseButtons.Left, 100), ("OnMouseMove", MouseButtons.Left, 200), ("OnMouseUp", MouseButtons.Left, 200), ("OnMouseMove", MouseButtons.None, 201)}
-                GetType(Control).GetMethod(e.Item1, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(map, {New MouseEventArgs(e.Item2, 1, e.Item3, 100, 0)})
+                Ui.Raise(map, e.Item1, New MouseEventArgs(e.Item2, 1, e.Item3, 100, 0))
             Next
             Assert.Equal(left - 100 / map.ZoomLevel, Sam.MapUX, 9)
         End Sub)

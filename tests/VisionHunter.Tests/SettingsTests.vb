@@ -9,8 +9,8 @@ Public Class SettingsTests
 
     <Fact>
     Public Sub SettingsAndAnalyzerParametersAreSavedAndRecalledThroughTheFileMenu()
-        Dim file As String = Path.Combine(TempFolder(), "field.mih")
-        Using kept As New KeptSettings, analyzer As New Analyzer.Simulator()
+        Dim file As String = Path.Combine(Ui.TempFolder(), "field.mih")
+        Using kept As New Ui.Kept(KeptFields), analyzer As New Analyzer.Simulator()
             analyzer.Start()
             Dim main As frmVision = Ui.StartMainWindow()
             Sam.ConnectionIP = "127.0.0.2"
@@ -36,7 +36,6 @@ Public Class SettingsTests
                 Assert.Equal("-20.00", analyzer.GetSetting(":DISPlay:WINDow:TRACe:Y:SCALe:RLEVel"))
                 Assert.Equal(file, main.RecentSettingsToolStripMenuItem.DropDownItems(0).Tag)
             Finally
-                Sam.ConnectionIP = kept.ConnectionIP
                 Ui.CloseMainWindow(main)
             End Try
         End Using
@@ -44,14 +43,14 @@ Public Class SettingsTests
 
     <Fact>
     Public Sub EveryProgramKeyOfAMihFileIsReadBackAndHeldToItsRange()
-        Dim file As String = Path.Combine(TempFolder(), "keys.mih")
+        Dim file As String = Path.Combine(Ui.TempFolder(), "keys.mih")
         IO.File.WriteAllLines(file, {"Mobile InterferenceHunter Configuration 1.0", "ButtonSize: 300", "MenuFontSize: 4",
             "VoicePrompts: False", "Tones: True", "MinMaxHold: Min", "Squelch: True", "SquelchLimit: -71.5",
             "GrowingBreadCrumbs: True", "LogWhileStopped: True", "Sensitivity: 9", "PeakDetectThreshold: -3",
             "SpectrumClearingThreshold: -85.3", "SpectrunClearingSaveImage: True", "MultipleEmitterThreshold: 3.5",
             "AutoCentering: True", "GPSInDecimal: True", "boolShowBaseStationsOnMap: False", "ShowCrossHairs: False",
             "ShowTemperatureGrid: False", "ShowLevelAdjustment: True", "HalfGridWidth: 16000", "ShowLineEstimate: True"})
-        Using kept As New KeptSettings
+        Using kept As New Ui.Kept(KeptFields)
             Dim main As frmVision = Ui.StartMainWindow()
             Try
                 Ui.WithDialogs(Sub() main.RecallSavedSettingsToolStripMenuItem.PerformClick(), Ui.ChooseFile(file))
@@ -79,13 +78,13 @@ Public Class SettingsTests
 
     <Fact>
     Public Sub RecentSettingsKeepTheTenNewestAcrossStartsAndTheirEntriesRecallThem()
-        Dim folder As String = TempFolder()
+        Dim folder As String = Ui.TempFolder()
         Dim files As New List(Of String)
         For i As Integer = 1 To 11
             files.Add(Path.Combine(folder, "s" & i & ".mih"))
             IO.File.WriteAllText(files.Last(), "SquelchLimit: -" & i & vbNewLine)
         Next
-        Using kept As New KeptSettings
+        Using kept As New Ui.Kept(KeptFields)
             Dim main As frmVision = Ui.StartMainWindow()
             Try
                 For Each f In files
@@ -112,7 +111,7 @@ Public Class SettingsTests
 
     <Fact>
     Public Sub GpsConfigurationFindsNoAdapterAndKeepsTheChosenReceiver()
-        Using kept As New KeptSettings
+        Using kept As New Ui.Kept(KeptFields)
             Dim main As frmVision = Ui.StartMainWindow()
             Dim status As Sam.GPSStatus = Sam.GPS.Status
             Try
@@ -141,7 +140,6 @@ Public Class SettingsTests
                     End Sub)
                 Assert.Equal(Sam.GPSSource.Internal, Sam.GPSReceiver)
             Finally
-                Sam.GPSReceiver = kept.GPSReceiver
                 Sam.StopExternalGPS = True
                 Sam.GPS.Status = status
                 Ui.CloseMainWindow(main)
@@ -149,45 +147,8 @@ Public Class SettingsTests
         End Using
     End Sub
 
-    Friend Shared Function TempFolder() As String
-        Dim folder As String = Path.Combine(Path.GetTempPath(), "vh-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(folder)
-        Return folder
-    End Function
 
-    ''' <summary>
-    ''' Keeps the program's registry settings, its recent-settings list and the Sam fields these
-    ''' tests change, and puts them back when disposed (after the main window has saved its own).
-    ''' </summary>
-    Friend Class KeptSettings
-        Implements IDisposable
-        Private Shared ReadOnly Keys As String() = {"Software\Vision\Hunter", "Software\VB and VBA Program Settings\" & Sam.AppName & "\MRUList"}
-        Private ReadOnly Values As New List(Of Dictionary(Of String, Object))
-        Friend ReadOnly ConnectionIP As String = Sam.ConnectionIP
-        Friend ReadOnly GPSReceiver As Sam.GPSSource = Sam.GPSReceiver
-        Private ReadOnly ButtonSize As Integer = Sam.ButtonSize, MenuFontSize As Integer = Sam.MenuFontSize
-
-        Sub New()
-            For Each k In Keys
-                Using key = Registry.CurrentUser.OpenSubKey(k)
-                    Values.Add(If(key Is Nothing, Nothing, key.GetValueNames().ToDictionary(Function(n) n, Function(n) key.GetValue(n))))
-                End Using
-            Next
-        End Sub
-
-        Overridable Sub Dispose() Implements IDisposable.Dispose
-            Sam.ConnectionIP = ConnectionIP : Sam.GPSReceiver = GPSReceiver
-            Sam.ButtonSize = ButtonSize : Sam.MenuFontSize = MenuFontSize
-            For i As Integer = 0 To Keys.Length - 1
-                Registry.CurrentUser.DeleteSubKeyTree(Keys(i), False)
-                If Values(i) Is Nothing Then Continue For
-                Using key = Registry.CurrentUser.CreateSubKey(Keys(i))
-                    For Each kv In Values(i)
-                        key.SetValue(kv.Key, kv.Value)
-                    Next
-                End Using
-            Next
-        End Sub
-    End Class
+    ' The Sam fields these tests change (kept with the registry by Ui.Kept).
+    Friend Shared ReadOnly KeptFields As String() = {"ConnectionIP", "GPSReceiver", "ButtonSize", "MenuFontSize"}
 
 End Class

@@ -1,5 +1,5 @@
-Imports System.ComponentModel
 Imports System.Reflection
+Imports System.ComponentModel
 Imports Microsoft.Win32
 Imports VisionHunter
 
@@ -65,11 +65,11 @@ Public Class SignalIdTests
                 ' No move past either end; the arrows step through the slides.
                 Select1(slides, 0)
                 slides.MoveSlideUpToolStripMenuItem.PerformClick()
-                Raise(slides.pbRight, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+                Ui.Raise(slides.pbRight, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
                 Assert.Equal(1, slides.ListView1.SelectedIndices(0))
                 Select1(slides, 2)
                 slides.MoveSlideDownToolStripMenuItem.PerformClick()
-                Raise(slides.pbLeft, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+                Ui.Raise(slides.pbLeft, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
                 Assert.Equal(1, slides.ListView1.SelectedIndices(0))
                 Assert.Equal({"A=" & a, "B=" & b, "Gone=" & gone}, Titles(slides))
 
@@ -118,7 +118,7 @@ Public Class SignalIdTests
     ' looked for in .\Help) until the test ends.
     Private Function InFolder() As String
         current = Environment.CurrentDirectory
-        Environment.CurrentDirectory = TempFolder()
+        Environment.CurrentDirectory = Ui.TempFolder()
         Return Environment.CurrentDirectory
     End Function
 
@@ -148,7 +148,7 @@ Public Class SignalIdTests
         Dim at As Point = slides.ListView1.PointToScreen(If(onto Is Nothing, New Point(5, slides.ListView1.Height - 5), onto.Bounds.Location + New Size(2, 2)))
         Dim data As New DataObject(DataFormats.FileDrop, files)
         Dim answers As New Queue(Of String)(titles)
-        Ui.WithDialogs(Sub() Raise(slides.ListView1, "OnDragDrop", New DragEventArgs(data, 0, at.X, at.Y, DragDropEffects.Copy, DragDropEffects.Copy)),
+        Ui.WithDialogs(Sub() Ui.Raise(slides.ListView1, "OnDragDrop", New DragEventArgs(data, 0, at.X, at.Y, DragDropEffects.Copy, DragDropEffects.Copy)),
                        Sub(f) If f IsNot slides Then Answer(f, answers.Dequeue()))
     End Sub
 
@@ -178,12 +178,11 @@ End Class
 Public MustInherit Class MainWindowTest
     Implements IDisposable
 
-    Private main As frmVision, saved As Dictionary(Of String, Object), globals As Object(), folders As New List(Of String)
+    Private main As frmVision, kept As Ui.Kept
 
     Protected Function Start(Optional settings As Dictionary(Of String, Object) = Nothing) As frmVision
-        globals = {Sam.ButtonSize, Sam.MenuFontSize, Sam.DataFolder, Sam.TraceCenter, Sam.TraceSpan}
+        kept = New Ui.Kept("ButtonSize", "MenuFontSize", "DataFolder", "TraceCenter", "TraceSpan")
         Using key As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\Vision\Hunter")
-            saved = key.GetValueNames().ToDictionary(Function(n) n, Function(n) key.GetValue(n))
             For Each setting In If(settings, New Dictionary(Of String, Object))
                 key.SetValue(setting.Key, setting.Value)
             Next
@@ -195,35 +194,7 @@ Public MustInherit Class MainWindowTest
     Public Overridable Sub Dispose() Implements IDisposable.Dispose
         If main Is Nothing Then Return
         Ui.CloseMainWindow(main)
-        Using key As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\Vision\Hunter")
-            For Each name In key.GetValueNames().Except(saved.Keys)
-                key.DeleteValue(name)
-            Next
-            For Each value In saved
-                key.SetValue(value.Key, value.Value)
-            Next
-        End Using
-        Sam.ButtonSize = globals(0) : Sam.MenuFontSize = globals(1)
-        Sam.DataFolder = globals(2) : Sam.TraceCenter = globals(3) : Sam.TraceSpan = globals(4)
-        folders.ForEach(Sub(folder) Directory.Delete(folder, True))
-    End Sub
-
-    ' A new empty folder, deleted when the test ends.
-    Protected Function TempFolder() As String
-        folders.Add(Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "VisionHunter.Tests." & Guid.NewGuid().ToString("N"))).FullName)
-        Return folders.Last()
-    End Function
-
-    ' Calls a control's protected On... method, as the window system would.
-    Protected Shared Sub Raise(target As Control, method As String, Optional args As EventArgs = Nothing)
-        args = If(args, EventArgs.Empty)
-        Dim m As MethodInfo = Nothing, t As Type = target.GetType()
-        Do While m Is Nothing
-            m = t.GetMethods(BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.DeclaredOnly).FirstOrDefault(
-                Function(c) c.Name = method AndAlso c.GetParameters().Length = 1 AndAlso c.GetParameters()(0).ParameterType.IsInstanceOfType(args))
-            t = t.BaseType
-        Loop
-        m.Invoke(target, {args})
+        kept.Dispose()
     End Sub
 
     ' Answers an input box with the text.

@@ -1,5 +1,6 @@
 Imports System.Reflection
 Imports System.Threading
+Imports Microsoft.Win32
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
@@ -16,6 +17,8 @@ Friend Module Ui
     ''' Waits until the X display takes connections: WinForms tries only once per process.
     ''' </summary>
     Sub New()
+        AddHandler AppDomain.CurrentDomain.DomainUnload, AddressOf DeleteTempFolders
+        AddHandler AppDomain.CurrentDomain.ProcessExit, AddressOf DeleteTempFolders
         For attempt As Integer = 1 To 100
             Dim display As IntPtr = XOpenDisplay(IntPtr.Zero)
             If display <> IntPtr.Zero Then XCloseDisplay(display) : Return
@@ -37,6 +40,65 @@ Friend Module Ui
     Function CloseMainWindow(main As Form, Optional button As String = "Yes") As List(Of String)
         Return WithDialogs(Sub() main.Close(), Sub(f) Click(f, button))
     End Function
+
+    Private ReadOnly TempFolders As New List(Of String)
+
+    ''' <summary>A new empty folder in the temp folder, deleted when the test run ends.</summary>
+    Function TempFolder() As String
+        Dim folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "VisionHunter.Tests." & Guid.NewGuid().ToString("N"))).FullName
+        SyncLock TempFolders
+            TempFolders.Add(folder)
+        End SyncLock
+        Return folder
+    End Function
+
+    Private Sub DeleteTempFolders(sender As Object, e As EventArgs)
+        SyncLock TempFolders
+            For Each folder As String In TempFolders.Where(AddressOf Directory.Exists)
+                Directory.Delete(folder, True)
+            Next
+            TempFolders.Clear()
+        End SyncLock
+    End Sub
+
+    ''' <summary>
+    ''' Keeps the program's registry settings (with its recent-settings list) and the named fields of
+    ''' Sam, and puts them back when disposed, after the main window has saved its own.
+    ''' </summary>
+    Friend Class Kept
+        Implements IDisposable
+
+        Private Shared ReadOnly Keys As String() = {"Software\Vision\Hunter", "Software\VB and VBA Program Settings\" & Sam.AppName & "\MRUList"}
+        Private ReadOnly Values As New List(Of Dictionary(Of String, Object))
+        Private ReadOnly SamFields As String(), SamValues As Object()
+
+        Sub New(ParamArray samFields As String())
+            For Each k As String In Keys
+                Using key = Registry.CurrentUser.OpenSubKey(k)
+                    Values.Add(If(key Is Nothing, Nothing, key.GetValueNames().ToDictionary(Function(n) n, Function(n) key.GetValue(n))))
+                End Using
+            Next
+            Me.SamFields = samFields
+            SamValues = samFields.Select(Function(f) Field(GetType(Sam), f)).ToArray()
+        End Sub
+
+        Sub Dispose() Implements IDisposable.Dispose
+            For i As Integer = 0 To SamFields.Length - 1
+                SetField(GetType(Sam), SamFields(i), SamValues(i))
+            Next
+            For i As Integer = 0 To Keys.Length - 1
+                If Values(i) Is Nothing Then Registry.CurrentUser.DeleteSubKeyTree(Keys(i), False) : Continue For
+                Using key = Registry.CurrentUser.CreateSubKey(Keys(i))
+                    For Each name As String In key.GetValueNames().Except(Values(i).Keys)
+                        key.DeleteValue(name)
+                    Next
+                    For Each value In Values(i)
+                        key.SetValue(value.Key, value.Value)
+                    Next
+                End Using
+            Next
+        End Sub
+    End Class
 
     ''' <summary>Processes pending window messages for the given time.</summary>
     Sub Pump(Optional milliseconds As Integer = 200)
@@ -91,6 +153,18 @@ Friend Module Ui
         Dim b As Button = Controls(parent).OfType(Of Button)().First(
             Function(c) c.Visible AndAlso (String.Equals(c.Text.Replace("&", ""), button, StringComparison.OrdinalIgnoreCase) OrElse c.Name = button))
         b.PerformClick()
+    End Sub
+
+    ''' <summary>Calls a control's protected On... method, as the window system would.</summary>
+    Sub Raise(target As Control, method As String, Optional args As EventArgs = Nothing)
+        args = If(args, EventArgs.Empty)
+        Dim m As MethodInfo = Nothing, t As Type = target.GetType()
+        Do While m Is Nothing
+            m = t.GetMethods(BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.DeclaredOnly).FirstOrDefault(
+                Function(c) c.Name = method AndAlso c.GetParameters().Length = 1 AndAlso c.GetParameters()(0).ParameterType.IsInstanceOfType(args))
+            t = t.BaseType
+        Loop
+        m.Invoke(target, {args})
     End Sub
 
     Function Controls(parent As Control) As IEnumerable(Of Control)

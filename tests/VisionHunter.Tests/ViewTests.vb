@@ -42,21 +42,21 @@ Public Class ViewTests
         Assert.True(main.pnlVolume.Visible)
         ' The slider's 0..10 is the channel volume in steps of 6553.
         main.tbVolume.Value = 3
-        Raise(main.tbVolume, "OnScroll")
+        Ui.Raise(main.tbVolume, "OnScroll")
         Dim l, r As UShort
         Sam.GetVolume(l, r)
         Assert.Equal({19659US, 19659US}, {l, r})
         main.tbVolume.Value = 0
         main.SpeakerToolStripLabel.PerformClick()
         Assert.Equal(3, main.tbVolume.Value)
-        Raise(main.tbVolume, "OnMouseLeave")
+        Ui.Raise(main.tbVolume, "OnMouseLeave")
         Assert.False(main.pnlVolume.Visible)
         Sam.SetVolume(left, right)
     End Sub
 
     <Fact>
     Public Sub ViewOptionsRedrawTheMap()
-        Dim folder As String = TempFolder(), map As String = Path.Combine(folder, "map.png"), log As String = Path.Combine(folder, "drive.log")
+        Dim folder As String = Ui.TempFolder(), map As String = Path.Combine(folder, "map.png"), log As String = Path.Combine(folder, "drive.log")
         ' A blank image 0.1 degrees square (world file beside it) and a drive looping round an emitter.
         Using image As New Bitmap(800, 800)
             image.Save(map, Imaging.ImageFormat.Png)
@@ -185,13 +185,13 @@ Public Class ViewTests
             box.TrackBar.Minimum = -1200 : box.TrackBar.Maximum = -200
             For Each key As Char In "-8a-5.2.x" & ChrW(Keys.Enter)
                 Dim press As New KeyPressEventArgs(key)
-                Raise(box.txtSquelch, "OnKeyPress", press)
+                Ui.Raise(box.txtSquelch, "OnKeyPress", press)
                 If Not press.Handled Then box.txtSquelch.AppendText(key)
                 box.txtSquelch.SelectionStart = box.txtSquelch.TextLength
             Next
             Assert.Equal({"-85.2", "Yes"}, {box.txtSquelch.Text, box.DialogResult.ToString()})
             box.TrackBar.Value = -905
-            Raise(box.TrackBar, "OnScroll")
+            Ui.Raise(box.TrackBar, "OnScroll")
             Assert.Equal((-90.5).ToString("F1"), box.txtSquelch.Text)
         End Using
     End Sub
@@ -199,7 +199,7 @@ Public Class ViewTests
     <Fact>
     Public Sub SensitivityAndPeakThresholdDecideWhatIsAPeak()
         ' 30 points at -90 dBm with an 8 dB bump in the middle.
-        Dim log As String = Path.Combine(TempFolder(), "bump.log")
+        Dim log As String = Path.Combine(Ui.TempFolder(), "bump.log")
         File.WriteAllLines(log, Enumerable.Range(0, 30).Select(
             Function(i) String.Format("40.{0:000000}; -105.0{1}40.{0:000000}; -105.0{1}{2}", 100 * i, vbTab, If(i = 15, -82, -90))))
         Dim main As frmVision = Start()
