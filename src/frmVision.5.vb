@@ -475,8 +475,7 @@ Partial Public Class frmVision
     End Sub
 
     ''' <summary>
-    ''' Returns -1 unless both strings split on ";" into exactly two fields. Here the first field is
-    ''' taken as longitude.
+    ''' Returns -1 unless both strings split on ";" into exactly two fields, latitude first.
     ''' </summary>
     Friend Function CalcDistance(ByVal Location1 As String, ByVal Location2 As String) As Single
         Dim DecVal() As String
