@@ -74,6 +74,7 @@ Public Class CollectionTests
 
     ''' <summary>Answers the threshold dialog (frmSquelch) that the menu item opens; "save image" is ticked.</summary>
     Private Sub Threshold(item As ToolStripMenuItem, value As Double, button As String)
+        main.TimerGetData.Stop()  ' restarted by each tick: no point is stored while the dialog is open
         Ui.WithDialogs(AddressOf item.PerformClick, Sub(f)
                                                       DirectCast(f, frmSquelch).txtSquelch.Text = value.ToString("F1")
                                                       DirectCast(f, frmSquelch).chkSavePNG.Checked = True

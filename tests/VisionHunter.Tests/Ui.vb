@@ -38,7 +38,12 @@ Friend Module Ui
 
     ''' <summary>Closes the main window, answering its prompts with the given button.</summary>
     Function CloseMainWindow(main As Form, Optional button As String = "Yes") As List(Of String)
-        Return WithDialogs(Sub() main.Close(), Sub(f) Click(f, button))
+        Dim seen As List(Of String) = WithDialogs(Sub() main.Close(), Sub(f) Click(f, button))
+        ' The window's undisposed fonts and images are finalized now, while no window draws:
+        ' libgdiplus can free a font twice when the finalizer thread races a drawing one.
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
+        Return seen
     End Function
 
     Private ReadOnly TempFolders As New List(Of String)
