@@ -137,6 +137,10 @@ Partial Public Class frmSetupWizard
     Private Sub bttnCancel_Click(sender As System.Object, e As System.EventArgs) Handles bttnCancel.Click
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
     End Sub
+    Private Sub frmSetupWizard_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        ' The box's address is the connection address only while the dialog is open; only OK keeps it.
+        If Me.DialogResult <> Windows.Forms.DialogResult.OK Then Sam.ConnectionIP = OpenedWithIP
+    End Sub
 
     Private Sub chkSquelch_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles chkSquelch.CheckedChanged
         updnSquelchThreshold.Enabled = chkSquelch.Checked
@@ -682,7 +686,8 @@ Partial Public Class frmSetupWizard
         End If
     End Sub
     Private Sub txtIPAddress_LostFocus(sender As Object, e As System.EventArgs) Handles txtIPAddress.LostFocus
-        ' A full dotted address becomes the connection address. Anything else is refused: the box
+        ' A full dotted address becomes the connection address while the dialog is open (Test
+        ' Connection and the LAN buttons talk to it). Anything else is refused: the box
         ' shows the connection address again and the status line says why.
         Dim addr As Net.IPAddress = Nothing
         If Net.IPAddress.TryParse(txtIPAddress.Text, addr) AndAlso txtIPAddress.Text.Split(".").Length = 4 Then

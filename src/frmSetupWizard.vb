@@ -127,6 +127,8 @@ Partial Public Class frmSetupWizard
     Dim strVoice As String
     Dim boolLoading As Boolean
     Dim boolUpdatingBW As Boolean
+    ' The connection address when the dialog was made, put back unless it closes with OK.
+    Dim OpenedWithIP As String = Sam.ConnectionIP
 
 
 #Region "Wizard Panel Text"

@@ -557,6 +557,7 @@ Partial Public Class frmVision
                     ElseIf File.Exists(MapFiles) AndAlso (MapFiles.EndsWith("png") OrElse MapFiles.EndsWith("jpg") OrElse MapFiles.EndsWith("jpeg")) Then
                         'Map Source is an image file
                         MapSource = MapSources.ImageFile
+                        ImageMapFile = MapFiles
                         wbMap.Visible = False
                         easyGISMap.Visible = False
                         MapFileViewer.Filename = MapFiles

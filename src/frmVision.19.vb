@@ -655,9 +655,9 @@ Partial Public Class frmVision
             If Math.Abs(MeasPoints(Count).LatDeg) <= 90 AndAlso Math.Abs(MeasPoints(Count).LngDeg) <= 180 Then
                 KML = " <Placemark>" & vbCrLf
                 ' Linear map of power onto 0..8, rounded by CInt. For example, MinPower -100,
-                ' MaxPower -20 and RawPwr -60 give 8*40/80 = 4, which is LightOrangeColor. RawPwr
-                ' must not exceed MaxPower, or the index passes 8.
-                ColorIndex = CInt(8 * (MeasPoints(Count).RawPwr - MinPower) / (MaxPower - MinPower))
+                ' MaxPower -20 and RawPwr -60 give 8*40/80 = 4, which is LightOrangeColor. A RawPwr
+                ' above MaxPower takes the highest colour, one below MinPower the lowest.
+                ColorIndex = Max(0, Min(8, CInt(8 * (MeasPoints(Count).RawPwr - MinPower) / (MaxPower - MinPower))))
                 KML &= "    <styleUrl>" & KMLDot(ColorIndex) & "</styleUrl>" & vbCrLf
                 KML &= "	<description>" & vbCrLf
                 KML &= "    <![CDATA[" & vbCrLf

@@ -113,7 +113,7 @@ Partial Public Class frmVision
                 ' back afterwards, so the value in use before the switch is kept.
                 Dim IntegrationBandwidth As String = SAM.SendSCPI(":SENSe:CHPower:BANDwidth:INTegration?", False, 1000, False)
                 SAM.SendSCPI(":MEASure:CHPower?", False, 1000, False)
-                If SAM.PowerDetectionMode <> SAM.PowerModes.dBm Then
+                If SAM.PowerDetectionMode <> SAM.PowerModes.ChannelPower Then
                     SAM.SendSCPI(":SENSe:FSTRength:STATe 1", False, 1000, False)
                     SAM.SendSCPI(":UNIT:CHPower:PSDensity MHZ", False, 1000, False)
                     ' Clamped to 0..2 so any mode value indexes the three-entry unit list.

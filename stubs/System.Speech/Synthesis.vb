@@ -1,7 +1,8 @@
 ' Stand-in for System.Speech.Synthesis (Windows only; Mono has no System.Speech).
 ' Speech is handed to Debian's espeak-ng: GetInstalledVoices lists the voices `espeak-ng --voices` prints
 ' (none when espeak-ng is absent), SelectVoice picks one of them by name, and SpeakSsmlAsync passes the
-' SSML to espeak-ng (-m, markup) in the background, one prompt after another. These machines have no sound
+' SSML to espeak-ng (-m, markup) in the background, one prompt after another; with a voice selected, the
+' SSML's xml:lang is left out, as espeak-ng would follow it over the voice. These machines have no sound
 ' device, so the speech is written to <temp folder>/System.Speech.<process id>.wav (espeak-ng -w).
 ' SpeakAsyncCancelAll drops the queued prompts and kills the running espeak-ng.
 
@@ -9,6 +10,7 @@ Imports System.Collections.ObjectModel
 Imports System.Diagnostics
 Imports System.IO
 Imports System.Text
+Imports System.Text.RegularExpressions
 Imports System.Threading.Tasks
 
 Namespace System.Speech.Synthesis
@@ -121,7 +123,8 @@ Namespace System.Speech.Synthesis
                         .UseShellExecute = False, .RedirectStandardInput = True, .CreateNoWindow = True})
                     _running = proc
                 End SyncLock
-                Dim bytes = New UTF8Encoding(False).GetBytes(p.Ssml)
+                Dim ssml = If(voice Is Nothing, p.Ssml, Regex.Replace(p.Ssml, "\sxml:lang\s*=\s*(""[^""]*""|'[^']*')", ""))
+                Dim bytes = New UTF8Encoding(False).GetBytes(ssml)
                 proc.StandardInput.BaseStream.Write(bytes, 0, bytes.Length)
                 proc.StandardInput.Close()
                 proc.WaitForExit()

@@ -48,12 +48,21 @@ Public Class CollectionTests
     Private Sub Connect()
         Sam.GetPlatform("")
         main.TurnOnGPS()
-        For Each name In {"GetRefLevel", "SetTraceMode"}
-            GetType(frmVision).GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(main, Nothing)
-        Next
+        For Each name In {"GetRefLevel", "SetTraceMode"} : Run(name) : Next
         Ui.SetField(main, "SpectrumClearingSubfolder", Now.ToString("M-d-yyyy h.mm.ss tt"))
         main.Connected = True
     End Sub
+
+    Private Sub Run(method As String)
+        GetType(frmVision).GetMethod(method, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(main, Nothing)
+    End Sub
+
+    ''' <summary>StartDataCollection once connected (past its licence check): the field strength state it leaves.</summary>
+    Private Function FieldStrengthAfterStart() As String
+        sim.Execute(":SENSe:FSTRength:STATe 0")
+        Run("StartDataCollection")
+        Return sim.GetSetting(":SENSe:FSTRength:STATe") & " " & sim.GetSetting(":UNIT:POWer")
+    End Function
 
     ''' <summary>Data timer ticks until that many points are stored (or the ticks run out).</summary>
     Private Sub Collect(points As Integer, Optional ticks As Integer = 400)
@@ -275,10 +284,12 @@ Public Class CollectionTests
         Assert.Equal("Antenna: " & sim.GetSetting(":FSTRength:ANTenna"), main.lblAntennaName.Text)
         Assert.True(main.pnlFluxDensity.Visible)
         Connect()
+        Assert.Equal("1 DBM/M2", FieldStrengthAfterStart())
         Collect(1)
         Assert.EndsWith("dBm/m²/MHz", main.lblPower.Text)
         main.ChannelPowerdBmToolStripMenuItem.PerformClick()
         Assert.False(main.pnlFluxDensity.Visible)
+        Assert.StartsWith("0 ", FieldStrengthAfterStart())
         Collect(2)
         Assert.EndsWith(" dBm", main.lblPower.Text)
     End Sub

@@ -25,6 +25,7 @@ Public Class LogTests
         Sam.TraceCenter = -1 : Sam.TraceSpan = 0
         Ui.SetField(main, "MapSource", frmVision.MapSources.OpenSource)
         Ui.SetField(main, "MapFiles", "")
+        Ui.SetField(main, "ImageMapFile", "")
         LogHelp.Run(main.OpenLogFileToolStripMenuItem, log)
 
         Assert.Equal({frmVision.Modes.SurveyDriving, 433.92!, 2.0!, frmVision.MapSources.ImageFile, map},
@@ -34,6 +35,8 @@ Public Class LogTests
             Assert.NotNull(main.MeasPoints(i).Image)
             Assert.Equal(traces(i), main.MeasPoints(i).TraceData)
         Next
+        LogHelp.Run(main.SaveLogFileToolStripMenuItem, log & "2")  ' saved again, it names the same map
+        Assert.Contains("Map Source: " & map & vbCrLf, File.ReadAllText(log & "2"))
         LogHelp.Done(main)
     End Sub
 
@@ -126,16 +129,17 @@ Public Class LogTests
     Public Sub KmlHoldsOnePlacemarkPerPointWithItsCoordinatesAndPower()
         Dim kml As String = Path.Combine(Ui.TempFolder(), "a.kml")
         Dim main As frmVision = LogHelp.Start()
-        LogHelp.Fill(main, {{51.5, -0.12, -60.25}, {51.501, -0.121, -55}, {51.502, -0.122, -100}}, False)
+        LogHelp.Fill(main, {{51.5, -0.12, -60.25}, {51.501, -0.121, -55}, {51.502, -0.122, -100}, {51.503, -0.123, 10}}, False)
         main.MeasPoints(1).LatDeg = 95  ' out of range: left out
         LogHelp.Run(main.ExportDriveLogToKMLToolStripMenuItem, kml)
         Call New Xml.XmlDocument().Load(kml)
         Dim text As String = File.ReadAllText(kml), c = Regex.Matches(text, "<coordinates >(.*?),(.*?)<")
-        Assert.Equal(2, Regex.Matches(text, "<Placemark>").Count)
-        Assert.Equal({-0.12, 51.5, -0.122, 51.502}, c.Cast(Of Match).SelectMany(Function(m) {Val(m.Groups(1).Value), Val(m.Groups(2).Value)}).Select(Function(v) Math.Round(v, 4)))
+        Assert.Equal(3, Regex.Matches(text, "<Placemark>").Count)
+        Assert.Equal({-0.12, 51.5, -0.122, 51.502, -0.123, 51.503}, c.Cast(Of Match).SelectMany(Function(m) {Val(m.Groups(1).Value), Val(m.Groups(2).Value)}).Select(Function(v) Math.Round(v, 4)))
         Assert.Contains("Channel Power: -60.25dBm", text)
-        ' The weakest point gets the first (gray) style.
-        Assert.Equal("#GrayColor", Regex.Matches(text, "<styleUrl>([^<]*)<")(1).Groups(1).Value)
+        ' The weakest point gets the first (gray) style, one above the colour scale the last (green).
+        Dim styles = Regex.Matches(text, "<styleUrl>([^<]*)<")
+        Assert.Equal({"#GrayColor", "#GreenColor"}, {styles(1).Groups(1).Value, styles(2).Groups(1).Value})
         LogHelp.Done(main)
     End Sub
 

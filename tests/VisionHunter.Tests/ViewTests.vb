@@ -20,9 +20,14 @@ Public Class ViewTests
 
         main.SingleEmitterToolStripMenuItem.PerformClick()
         If F(main, "boolSpeak") Then main.AudioPromptsToolStripMenuItem.PerformClick()
-        Assert.True(Spoken(Sub() main.AudioPromptsToolStripMenuItem.PerformClick()))
+        Assert.NotNull(Spoken(Sub() main.AudioPromptsToolStripMenuItem.PerformClick()))
         Assert.True(main.SpeakerToolStripLabel.Enabled)
-        Assert.True(Spoken(Sub() main.VoiceSelectionToolStripMenuItem.DropDownItems(0).PerformClick()))
+        ' Each prompt is spoken with the voice picked last.
+        Dim voiced = Function(voice As String)
+                         Spoken(Sub() main.VoiceSelectionToolStripMenuItem.DropDownItems.Cast(Of ToolStripItem).First(Function(i) i.Text = voice).PerformClick())
+                         Return Spoken(Sub() main.SpeakIt("Ahead right."))
+                     End Function
+        Assert.NotEqual(voiced("German"), voiced("English_(Great_Britain)"))
         ' Elsewhere than single-emitter mode the prompts menu and the speaker label are off.
         main.ScanDrivingToolStripMenuItem.PerformClick()
         Assert.False(main.AudioPromptsToolStripMenuItem.Enabled OrElse main.SpeakerToolStripLabel.Enabled)
@@ -235,15 +240,18 @@ Public Class ViewTests
         Next
     End Sub
 
-    ' True when the action made the synthesizer write speech.
-    Private Shared Function Spoken(action As Action) As Boolean
+    ' The speech the action made the synthesizer write, once espeak-ng has finished the file (its
+    ' RIFF header then holds the file's length); Nothing when none was written.
+    Private Shared Function Spoken(action As Action) As Byte()
         If File.Exists(WavePath) Then File.Delete(WavePath)
         action()
-        Dim until As Date = Now.AddSeconds(10)
-        Do Until (File.Exists(WavePath) AndAlso New FileInfo(WavePath).Length > 1000) OrElse Now > until
+        Dim until As Date = Now.AddSeconds(30)
+        Do Until Now > until
+            Dim wave As Byte() = If(File.Exists(WavePath), File.ReadAllBytes(WavePath), {})
+            If wave.Length > 1000 AndAlso BitConverter.ToInt32(wave, 4) = wave.Length - 8 Then Return wave
             Ui.Pump(100)
         Loop
-        Return File.Exists(WavePath)
+        Return Nothing
     End Function
 
     ' Opens the frmSquelch of the menu item, types the text and presses the button; returns the

@@ -55,6 +55,14 @@ Public Class WizardTests
             Try
                 Sam.ConnectionIP = "10.9.8.7"
                 Dim refused, result As String
+                ' An address typed and left, then Cancel: the connection keeps the one it had.
+                Ui.WithDialogs(Sub() main.ConnectionModeToolStripMenuItem.PerformClick(),
+                               Sub(f)
+                                   DirectCast(f, frmConnectionSetup).txtIPAddress.Text = "10.1.1.1"
+                                   Ui.Raise(DirectCast(f, frmConnectionSetup).txtIPAddress, "OnLostFocus")
+                                   Ui.Click(f, "Cancel")
+                               End Sub)
+                Assert.Equal("10.9.8.7", Sam.ConnectionIP)
                 Ui.WithDialogs(Sub() main.ConnectionModeToolStripMenuItem.PerformClick(),
                                Sub(f)
                                    Dim c As frmConnectionSetup = DirectCast(f, frmConnectionSetup)
