@@ -8,28 +8,20 @@ Imports VisionHunter
 ''' licence check refuses here; the loop runs behind it, from the state StartDataCollection sets after it.
 ''' </summary>
 Public Class CollectionTests
-    Implements IDisposable
+    Inherits MainWindowTest
 
-    Private Const Address As String = "127.0.0.2", Hunter As String = "Software\Vision\Hunter", M As Double = 111320
-    Private ReadOnly registryBefore As New Dictionary(Of String, Object)
+    Private Const Address As String = "127.0.0.2", M As Double = 111320
     Private ReadOnly samBefore As Object() = {Sam.ConnectionIP, Sam.ConnectionMode, Sam.CurrentPlatform, Sam.PowerDetectionMode, Sam.PwrUnits, Sam.boolRestoreTraceMode, Sam.ScreenFolder}
     Private sim As Simulator
     Private main As frmVision
 
-    Public Sub New()
-        Dim key = Registry.CurrentUser.CreateSubKey(Hunter)
-        For Each name In key.GetValueNames() : registryBefore(name) = key.GetValue(name) : Next
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose()
         If main IsNot Nothing Then main.Connected = False : Ui.CloseMainWindow(main, "No")
         Sam.CloseEthernetConnection()
         If sim IsNot Nothing Then sim.Dispose()
         Sam.ConnectionIP = samBefore(0) : Sam.ConnectionMode = samBefore(1) : Sam.CurrentPlatform = samBefore(2)
         Sam.PowerDetectionMode = samBefore(3) : Sam.PwrUnits = samBefore(4) : Sam.boolRestoreTraceMode = samBefore(5) : Sam.ScreenFolder = samBefore(6)
-        Dim key = Registry.CurrentUser.CreateSubKey(Hunter)
-        For Each name In key.GetValueNames().Where(Function(n) Not registryBefore.ContainsKey(n)) : key.DeleteValue(name) : Next
-        For Each kv In registryBefore : key.SetValue(kv.Key, kv.Value) : Next
+        MyBase.Dispose()
     End Sub
 
     ''' <summary>Starts the stand-in and the main window, pointed at it by its ConnectionIP.</summary>
@@ -200,8 +192,8 @@ Public Class CollectionTests
                                                  Ok(f)
                                              End Sub)
         Assert.StartsWith("No response from the Spectrum Analyzer!", message)
-        Ui.Pump(300)  ' the tick that paused restarts the timer once
-        Assert.False(main.Connected OrElse main.TimerGetData.Enabled)
+        ' The tick that paused restarts the timer once.
+        Assert.True(Ui.WaitFor(Function() Not (main.Connected OrElse main.TimerGetData.Enabled)))
     End Sub
 
     <Theory>
@@ -267,6 +259,7 @@ Public Class CollectionTests
         main.WaterfallChartToolStripMenuItem.PerformClick()
         Dim shown As FrmSpectrogram = VisionHunter.My.MyProject.Forms.FrmSpectrogram
         Assert.True(shown.Visible)
+        Ui.WaitFor(Function() shown.lblCenterFreq.Text <> "[Center Frequency]")  ' set when the window has drawn
         Assert.Equal("Center Freq: 450.000000 MHz", shown.lblCenterFreq.Text)
         Assert.Equal("Span: 1.000 MHz", shown.lblSpan.Text)
         Assert.Equal(7, shown.pctrSpectrogram.Height)  ' one row for each point's trace

@@ -3,6 +3,7 @@ Imports VisionHunter
 
 ''' <summary>The power graph, its keys and buttons, and the trace panel (issue 7).</summary>
 Public Class GraphTests
+    Inherits MainWindowTest
     ''' <summary>Points some metres apart going north, with the given powers.</summary>
     Private Shared Function Track(powers As Double()) As Double(,)
         Dim pts(powers.Length - 1, 2) As Double

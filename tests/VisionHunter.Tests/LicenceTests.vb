@@ -5,6 +5,7 @@ Imports VisionHunter
 ''' licence file. Every key here is one DecodeKey rejects: no valid key is ever made.
 ''' </summary>
 Public Class LicenceTests
+    Inherits MainWindowTest
 
     Private Const Machine As String = "MS2090A" & vbTab & "2049001" & vbTab & "AB12-CD34"
     Private Const Other As String = "MS2038C" & vbTab & "1111" & vbTab & "JK90-LM12"

@@ -4,6 +4,7 @@ Imports VisionHunter
 
 ''' <summary>Log files, replay, KML export, location estimates and screen capture (issue 7).</summary>
 Public Class LogTests
+    Inherits MainWindowTest
     <Fact>
     Public Sub SaveWritesALogThatOpenReadsBackWithItsHeaderPointsAndTraces()
         Dim d As String = Ui.TempFolder(), log As String = Path.Combine(d, "a.log"), map As String = Path.Combine(d, "map.png")

@@ -8,6 +8,7 @@ Imports VisionHunter
 
 ''' <summary>The Settings > Map Source jobs and the TDOA window, on map files each test writes.</summary>
 Public Class MapTests
+    Inherits MainWindowTest
 
     ' The test's map folder (Sam.MapFolder), with a map of 10-10.2 E, 50-50.1 N in Town.
     Private ReadOnly folder As String = Ui.TempFolder()
@@ -140,8 +141,7 @@ Public Class MapTests
 
             main.InstalledMapImageFilesToolStripMenuItem.DropDownItems.Cast(Of ToolStripItem)().Single().PerformClick()
             main.MapSourceToolStripMenuItem.HideDropDown()
-            Ui.Pump()
-            Assert.True(viewer.Visible AndAlso Not main.easyGISMap.Visible)
+            Assert.True(Ui.WaitFor(Function() viewer.Visible AndAlso Not main.easyGISMap.Visible))
             ' The overlay takes the viewer's bounds; the image's centre is drawn in the middle.
             Dim bounds As VisionAPI.RectangleD = viewer.MapBounds
             Assert.Equal({bounds.Left, bounds.Top, bounds.Right, bounds.Bottom}, {Sam.MapUX, Sam.MapUY, Sam.MapLX, Sam.MapLY})
@@ -158,7 +158,7 @@ Public Class MapTests
 
             ' The same image opened again: the overlay goes back to its bounds.
             Ui.WithDialogs(Sub() main.OpenMapImageFileToolStripMenuItem.PerformClick(), Ui.ChooseFile(image))
-            Ui.Pump()
+            Ui.WaitFor(Function() Sam.MapUX = bounds.Left)
             Assert.Equal(bounds.Left, Sam.MapUX)
         End Sub)
     End Sub

@@ -6,6 +6,7 @@ Imports VisionHunter
 ''' Settings > GPS Configuration.
 ''' </summary>
 Public Class SettingsTests
+    Inherits MainWindowTest
 
     <Fact>
     Public Sub SettingsAndAnalyzerParametersAreSavedAndRecalledThroughTheFileMenu()
@@ -87,8 +88,8 @@ Public Class SettingsTests
         Using kept As New Ui.Kept(KeptFields)
             Dim main As frmVision = Ui.StartMainWindow()
             Try
-                For Each f In files
-                    Ui.WithDialogs(Sub() main.RecallSavedSettingsToolStripMenuItem.PerformClick(), Ui.ChooseFile(f))
+                For Each saved In files
+                    Ui.WithDialogs(Sub() main.RecallSavedSettingsToolStripMenuItem.PerformClick(), Ui.ChooseFile(saved))
                 Next
             Finally
                 Ui.CloseMainWindow(main)
@@ -123,8 +124,9 @@ Public Class SettingsTests
                         gps.radioExternalGPS.Checked = True
                         ' No USB-to-serial adapter: the empty port name is refused, so no reader starts.
                         gps.bttnTest.PerformClick()
-                        Ui.Pump(1500)
-                        shown = gps.lblDeviceName.Text & "|" & gps.bttnTest.Text & "|" & gps.lblGPSFix.Text & "|" & Sam.Comport.IsOpen
+                        Dim state = Function() gps.lblDeviceName.Text & "|" & gps.bttnTest.Text & "|" & gps.lblGPSFix.Text & "|" & Sam.Comport.IsOpen
+                        Ui.WaitFor(Function() state() = "Supported device not found|Start|GPS is not active|False")
+                        shown = state()
                         Ui.Click(f, "Ok")
                     End Sub)
                 Assert.Equal("Supported device not found|Start|GPS is not active|False", shown)

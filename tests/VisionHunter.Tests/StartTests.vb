@@ -2,6 +2,7 @@ Imports Microsoft.Win32
 Imports VisionHunter
 
 Public Class StartTests
+    Inherits MainWindowTest
 
     <Fact>
     Public Sub MainWindowLoadsToTheEndAndClosingSavesTheSettings()

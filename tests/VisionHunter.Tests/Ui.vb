@@ -28,11 +28,15 @@ Friend Module Ui
 
     ''' <summary>
     ''' The main window as My.Application starts it (its default instance), shown so Form1_Load runs.
+    ''' Each starts at the same place on the screen (the position it loads from the registry).
     ''' </summary>
     Function StartMainWindow() As VisionHunter.frmVision
+        Using key = Registry.CurrentUser.CreateSubKey("Software\Vision\Hunter")
+            key.SetValue("Left", 0) : key.SetValue("Top", 0)
+        End Using
         Dim main As VisionHunter.frmVision = VisionHunter.My.MyProject.Forms.frmVision
         main.Show()
-        Pump()
+        WaitFor(Function() main.Visible AndAlso main.IsHandleCreated)
         Return main
     End Function
 
@@ -105,14 +109,18 @@ Friend Module Ui
         End Sub
     End Class
 
-    ''' <summary>Processes pending window messages for the given time.</summary>
-    Sub Pump(Optional milliseconds As Integer = 200)
-        Dim until As Date = Now.AddMilliseconds(milliseconds)
-        Do
+    ''' <summary>
+    ''' Processes window messages until the condition holds, or a generous bound has passed (then
+    ''' the test's own assertion fails); returns the condition.
+    ''' </summary>
+    Function WaitFor(condition As Func(Of Boolean), Optional seconds As Integer = 60) As Boolean
+        Dim until As Date = Now.AddSeconds(seconds)
+        Do Until condition() OrElse Now > until
             Application.DoEvents()
             Thread.Sleep(10)
-        Loop While Now < until
-    End Sub
+        Loop
+        Return condition()
+    End Function
 
     ''' <summary>
     ''' Runs the action while each modal dialog that opens is handed to answer, which closes it.
@@ -197,3 +205,41 @@ Friend Module Ui
     End Function
 
 End Module
+
+''' <summary>
+''' The base of every test class: the registry (which closing the main window writes) and the Sam
+''' fields the View menu and an opened log set are put back after each test. Start starts the main
+''' window (with the given registry settings), which is closed after the test.
+''' </summary>
+Public MustInherit Class MainWindowTest
+    Implements IDisposable
+
+    Private main As VisionHunter.frmVision
+    Private ReadOnly kept As New Ui.Kept("ButtonSize", "MenuFontSize", "DataFolder", "TraceCenter", "TraceSpan")
+
+    Protected Function Start(Optional settings As Dictionary(Of String, Object) = Nothing) As VisionHunter.frmVision
+        Using key As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\Vision\Hunter")
+            For Each setting In If(settings, New Dictionary(Of String, Object))
+                key.SetValue(setting.Key, setting.Value)
+            Next
+        End Using
+        main = Ui.StartMainWindow()
+        Return main
+    End Function
+
+    Public Overridable Sub Dispose() Implements IDisposable.Dispose
+        If main IsNot Nothing Then Ui.CloseMainWindow(main)
+        kept.Dispose()
+    End Sub
+
+    ' Answers an input box with the text.
+    Protected Shared Sub Answer(f As Form, text As String)
+        Ui.Controls(f).OfType(Of TextBox)().First().Text = text
+        Ui.Click(f, "OK")
+    End Sub
+
+    Protected Shared Function F(main As VisionHunter.frmVision, name As String) As Object
+        Return Ui.Field(main, name)
+    End Function
+
+End Class

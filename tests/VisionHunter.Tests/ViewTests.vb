@@ -78,8 +78,7 @@ Public Class ViewTests
         main.HighToolStripMenuItem.PerformClick()
         main.KilometersToolStripMenuItem4.PerformClick()
         Ui.WithDialogs(Sub() main.OpenLogFileToolStripMenuItem.PerformClick(), Ui.ChooseFile(log))
-        Ui.Pump(1000)
-        Assert.True(F(main, "GoodEstimate"))
+        Assert.True(Ui.WaitFor(Function() F(main, "GoodEstimate")))
 
         main.EstimationCircleToolStripMenuItem.PerformClick()
         Dim circle As Byte() = Overlay(main)
@@ -245,13 +244,11 @@ Public Class ViewTests
     Private Shared Function Spoken(action As Action) As Byte()
         If File.Exists(WavePath) Then File.Delete(WavePath)
         action()
-        Dim until As Date = Now.AddSeconds(30)
-        Do Until Now > until
-            Dim wave As Byte() = If(File.Exists(WavePath), File.ReadAllBytes(WavePath), {})
-            If wave.Length > 1000 AndAlso BitConverter.ToInt32(wave, 4) = wave.Length - 8 Then Return wave
-            Ui.Pump(100)
-        Loop
-        Return Nothing
+        Dim wave As Byte() = Nothing
+        Return If(Ui.WaitFor(Function()
+                                 wave = If(File.Exists(WavePath), File.ReadAllBytes(WavePath), {})
+                                 Return wave.Length > 1000 AndAlso BitConverter.ToInt32(wave, 4) = wave.Length - 8
+                             End Function), wave, Nothing)
     End Function
 
     ' Opens the frmSquelch of the menu item, types the text and presses the button; returns the
@@ -271,17 +268,22 @@ Public Class ViewTests
             Function(c) If(c.GetSaturation() = 0, "grey", If(c.GetHue() < 20, "red", If(c.GetHue() > 90 AndAlso c.GetHue() < 150, "green", c.ToString())))).ToArray()
     End Function
 
-    ' The map overlay's pixels as shown on the screen.
+    ' The map overlay's pixels as shown on the screen, once two captures in a row agree.
     Private Shared Function Overlay(main As frmVision) As Byte()
-        Ui.Pump(300)
         Dim overlayForm As Form = Ui.Field(main, "newform")
-        Using shot As New Bitmap(overlayForm.Width, overlayForm.Height), bmp As New MemoryStream()
-            Using g As Graphics = Graphics.FromImage(shot)
-                g.CopyFromScreen(overlayForm.PointToScreen(Point.Empty), Point.Empty, shot.Size)
-            End Using
-            shot.Save(bmp, Imaging.ImageFormat.Bmp)
-            Return bmp.ToArray()
-        End Using
+        Dim last, shown As Byte()
+        Ui.WaitFor(Function()
+                       last = shown
+                       Using shot As New Bitmap(overlayForm.Width, overlayForm.Height), bmp As New MemoryStream()
+                           Using g As Graphics = Graphics.FromImage(shot)
+                               g.CopyFromScreen(overlayForm.PointToScreen(Point.Empty), Point.Empty, shot.Size)
+                           End Using
+                           shot.Save(bmp, Imaging.ImageFormat.Bmp)
+                           shown = bmp.ToArray()
+                       End Using
+                       Return last IsNot Nothing AndAlso last.SequenceEqual(shown)
+                   End Function)
+        Return shown
     End Function
 
 End Class

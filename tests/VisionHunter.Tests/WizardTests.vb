@@ -1,6 +1,7 @@
 Imports VisionHunter
 
 Public Class WizardTests
+    Inherits MainWindowTest
 
     ''' <summary>Help > Setup Wizard, answered by the given action on the open wizard.</summary>
     Private Shared Sub RunWizard(main As frmVision, answer As Action(Of frmSetupWizard))
@@ -100,10 +101,7 @@ Public Class WizardTests
                                     frequency = w.txtFrequency.Text & " " & w.lblFreqUnits.Text
                                     refLevel = w.txtRefLevel.Text
                                     w.radioSPARun.Checked = True
-                                    Dim until As Date = Now.AddSeconds(10)
-                                    Do While w.PictureBox4.BackgroundImage Is Nothing AndAlso Now < until
-                                        Ui.Pump(100)
-                                    Loop
+                                    Ui.WaitFor(Function() w.PictureBox4.BackgroundImage IsNot Nothing)
                                     screen = w.PictureBox4.BackgroundImage
                                     w.bttnCancel.PerformClick()
                                 End Sub)
