@@ -115,11 +115,12 @@ Friend Module Ui
     ''' </summary>
     Function WaitFor(condition As Func(Of Boolean), Optional seconds As Integer = 60) As Boolean
         Dim until As Date = Now.AddSeconds(seconds)
-        Do Until condition() OrElse Now > until
+        Do
+            If condition() Then Return True
             Application.DoEvents()
             Thread.Sleep(10)
-        Loop
-        Return condition()
+        Loop While Now <= until
+        Return False
     End Function
 
     ''' <summary>
@@ -157,7 +158,22 @@ Friend Module Ui
                    If fileName Is Nothing Then Click(f, otherwise) : Return
                    If filter >= 0 Then boxes.First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDownList).SelectedIndex = filter
                    fileName.Text = path
-                   Controls(f).OfType(Of Button)().First(Function(b) b.Visible AndAlso (b.Text = "Save" OrElse b.Text = "Open")).PerformClick()
+                   ' Mono's dialog makes the folder's image thumbnails on a thread that holds a lock while
+                   ' it waits for the window, and its Open button waits for that lock. Once the folder is
+                   ' listed, the answer takes the lock itself (letting the window serve the thread
+                   ' meanwhile) and holds it while it presses the button.
+                   Dim view As Control = Controls(f).First(Function(c) c.GetType().Name = "MWFFileView")
+                   Dim lister = Function() DirectCast(Field(Field(view, "vfs"), "worker"), Thread)
+                   WaitFor(Function() lister() Is Nothing OrElse Not lister().IsAlive)
+                   Application.DoEvents()
+                   Dim thumbnails As Object = Field(view, "thumbCreator")
+                   Dim gate As Object = If(thumbnails Is Nothing, New Object, Field(thumbnails, "lockobject"))
+                   WaitFor(Function() Monitor.TryEnter(gate))
+                   Try
+                       Controls(f).OfType(Of Button)().First(Function(b) b.Visible AndAlso (b.Text = "Save" OrElse b.Text = "Open")).PerformClick()
+                   Finally
+                       Monitor.Exit(gate)
+                   End Try
                End Sub
     End Function
 
