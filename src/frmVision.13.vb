@@ -445,7 +445,10 @@ Partial Public Class frmVision
         Dim MapFolder As String
         Dim files As String()
 
-        ShaperExe = Application.StartupPath & "\OsmShaper\osmshaper.exe"
+        ' In the program's folder (Application.StartupPath for the program itself, and still the
+        ' folder of its files when a test host runs it), with the system's separators, so that the
+        ' converter finds its libraries beside it.
+        ShaperExe = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "OsmShaper", "osmshaper.exe")
         If File.Exists(ShaperExe) Then
             Dim zipperForm As New frmOSMZipper
             zipperForm.lblOSMFile.Text = Filename

@@ -104,23 +104,37 @@ Public Class MapTests
     End Sub
 
     <Fact>
-    Public Sub OpenSourceMapExtractsAZipIntoTheMapFolderAndRefusesAnOsmWithoutItsHelper()
+    Public Sub OpenSourceMapExtractsAZipIntoTheMapFolderAndTurnsAnOsmIntoShapefilesInCityCountry()
         Dim archive As String = Path.Combine(folder, "City.zip")
         Using zip As New Ionic.Zip.ZipFile()
             zip.AddDirectory(town)
             zip.Save(archive)
         End Using
-        File.WriteAllText(Path.Combine(folder, "city.osm"), "<osm/>")
+        ' Two named roads and a closed area, which is left out.
+        Dim osm As String = Path.Combine(folder, "city.osm")
+        File.WriteAllText(osm, "<osm version=""0.6""><node id=""1"" lat=""50.0"" lon=""10.0""/><node id=""2"" lat=""50.1"" lon=""10.1""/>" &
+            "<node id=""3"" lat=""50.05"" lon=""10.2""/><way id=""4""><nd ref=""1""/><nd ref=""2""/><tag k=""name"" v=""High Street""/>" &
+            "<tag k=""highway"" v=""primary""/></way><way id=""5""><nd ref=""2""/><nd ref=""3""/><tag k=""name"" v=""Mill Lane""/></way>" &
+            "<way id=""6""><nd ref=""1""/><nd ref=""2""/><nd ref=""3""/><nd ref=""1""/><tag k=""landuse"" v=""forest""/></way></osm>")
         WithMainWindow(Sub(main)
             OpenMap(main, archive)
             Assert.Equal(1, main.easyGISMap.ShapeFileCount)
             Assert.Equal(Path.Combine(folder, "City"), Path.GetDirectoryName(CStr(Ui.Field(main, "MapFiles")).Replace("\", "/")))
 
-            ' No osmshaper.exe here: an .osm gives the program's message and leaves no map.
-            Dim seen As List(Of String) = OpenMap(main, Path.Combine(folder, "city.osm"))
-            Assert.Equal(2, seen.Count)
-            Assert.Contains("A required component Is missing.", seen(1))
-            Assert.Equal(0, main.easyGISMap.ShapeFileCount)
+            ' The .osm is converted into the folder named after the city and country asked for.
+            Ui.WithDialogs(Sub() main.OpenSourceMapsUserProvidedToolStripMenuItem.PerformClick(),
+                Sub(f)
+                    Dim zipper As frmOSMZipper = TryCast(f, frmOSMZipper)
+                    If zipper Is Nothing Then Ui.ChooseFile(osm)(f) : Return
+                    zipper.txtCity.Text = "New Town"
+                    zipper.txtCountry.Text = "DE"
+                    zipper.bttnOk.PerformClick()
+                End Sub)
+            Assert.Equal(Path.Combine(folder, "New_Town(DE)"), Path.GetDirectoryName(CStr(Ui.Field(main, "MapFiles")).Replace("\", "/")))
+            Dim dbf As EGIS.ShapeFileLib.DbfReader = DirectCast(Ui.Field(main.easyGISMap, "layers"), List(Of EGIS.ShapeFileLib.ShapeFile)).Single().RenderSettings.DbfReader
+            Dim names = Enumerable.Range(0, dbf.DbfRecordHeader.RecordCount).Select(Function(i) dbf.GetField(i, dbf.IndexOfFieldName("Name")))
+            Assert.Equal({"High Street", "Mill Lane"}, names)
+            Assert.Equal({10.0, 50.0, 0.2, 0.1}, Rounded(main.easyGISMap.Extent.X, main.easyGISMap.Extent.Y, main.easyGISMap.Extent.Width, main.easyGISMap.Extent.Height))
         End Sub)
     End Sub
 
