@@ -445,9 +445,8 @@ Partial Public Class frmVision
         Dim MapFolder As String
         Dim files As String()
 
-        ' In the program's folder (Application.StartupPath for the program itself, and still the
-        ' folder of its files when a test host runs it), with the system's separators, so that the
-        ' converter finds its libraries beside it.
+        ' Beside the program's files, joined with the system's separators: started by a "\" path,
+        ' the converter could not find its own libraries under Mono.
         ShaperExe = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "OsmShaper", "osmshaper.exe")
         If File.Exists(ShaperExe) Then
             Dim zipperForm As New frmOSMZipper
