@@ -1,5 +1,4 @@
 Imports System.Reflection
-Imports Microsoft.Win32
 Imports Analyzer
 Imports VisionHunter
 
@@ -11,16 +10,17 @@ Public Class CollectionTests
     Inherits MainWindowTest
 
     Private Const Address As String = "127.0.0.2", M As Double = 111320
-    Private ReadOnly samBefore As Object() = {Sam.ConnectionIP, Sam.ConnectionMode, Sam.CurrentPlatform, Sam.PowerDetectionMode, Sam.PwrUnits, Sam.boolRestoreTraceMode, Sam.ScreenFolder}
     Private sim As Simulator
     Private main As frmVision
+
+    Public Sub New()
+        MyBase.New("ConnectionIP", "ConnectionMode", "CurrentPlatform", "PowerDetectionMode", "PwrUnits", "boolRestoreTraceMode", "ScreenFolder")
+    End Sub
 
     Public Overrides Sub Dispose()
         If main IsNot Nothing Then main.Connected = False : Ui.CloseMainWindow(main, "No")
         Sam.CloseEthernetConnection()
         If sim IsNot Nothing Then sim.Dispose()
-        Sam.ConnectionIP = samBefore(0) : Sam.ConnectionMode = samBefore(1) : Sam.CurrentPlatform = samBefore(2)
-        Sam.PowerDetectionMode = samBefore(3) : Sam.PwrUnits = samBefore(4) : Sam.boolRestoreTraceMode = samBefore(5) : Sam.ScreenFolder = samBefore(6)
         MyBase.Dispose()
     End Sub
 

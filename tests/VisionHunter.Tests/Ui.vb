@@ -223,15 +223,19 @@ Friend Module Ui
 End Module
 
 ''' <summary>
-''' The base of every test class: the registry (which closing the main window writes) and the Sam
-''' fields the View menu and an opened log set are put back after each test. Start starts the main
-''' window (with the given registry settings), which is closed after the test.
+''' The base of every test class: the registry (which closing the main window writes), the Sam
+''' fields the View menu and an opened log set, and those a test class names are put back after each
+''' test. Start starts the main window (with the given registry settings), which is closed after the test.
 ''' </summary>
 Public MustInherit Class MainWindowTest
     Implements IDisposable
 
     Private main As VisionHunter.frmVision
-    Private ReadOnly kept As New Ui.Kept("ButtonSize", "MenuFontSize", "DataFolder", "TraceCenter", "TraceSpan")
+    Private ReadOnly kept As Ui.Kept
+
+    Protected Sub New(ParamArray samFields As String())
+        kept = New Ui.Kept({"ButtonSize", "MenuFontSize", "DataFolder", "TraceCenter", "TraceSpan"}.Concat(samFields).ToArray())
+    End Sub
 
     Protected Function Start(Optional settings As Dictionary(Of String, Object) = Nothing) As VisionHunter.frmVision
         Using key As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\Vision\Hunter")
