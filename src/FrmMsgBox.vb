@@ -49,10 +49,10 @@ Public Class FrmMsgBox
 
             ' Buttons are packed right to left from the label's right edge; Position moves only
             ' past visible ones, so hidden buttons share a slot. This reads Buttons, so Style must
-            ' be set before Message.
+            ' be set before Message. Load lays the message out again once its font is set.
             Position = lblMessage.Left + lblMessage.Width - bttnCancel.Width
             bttnCancel.Left = Position
-            If Buttons = MsgBoxStyle.OkCancel Or Buttons = MsgBoxStyle.YesNoCancel Then
+            If Buttons = MsgBoxStyle.OkCancel Or Buttons = MsgBoxStyle.YesNoCancel Or Buttons = MsgBoxStyle.RetryCancel Then
                 Position -= bttnCancel.Width + 4
             End If
 
@@ -182,6 +182,7 @@ Public Class FrmMsgBox
         pctrLogo.Size = New Size(64, 64)
         ' 64 + 2 * 5 = 74 px, keeping the same margin on both sides of the logo.
         lblMessage.Left = pctrLogo.Width + 2 * pctrLogo.Left
+        Message = lblMessage.Text
 
         ' StartPosition is Manual, so this position is what centres the dialog over frmVision.
         Me.Left = (frmVision.Left + (frmVision.Width - Me.Width) \ 2)

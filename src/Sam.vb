@@ -478,7 +478,8 @@ Module Sam
         Try
             If Not Cmd.EndsWith(vbCr) Then Cmd &= vbCr
 
-            mbsession = CType(ResourceManager.GetLocalManager().Open(sUSBDevice), MessageBasedSession)
+            ' The session SendSCPIByUSB opened is reused; opening another presets the analyzer.
+            If mbsession Is Nothing Then mbsession = CType(ResourceManager.GetLocalManager().Open(sUSBDevice), MessageBasedSession)
             bmpReadComplete = False
             mbsession.DefaultBufferSize = 500000
             mbsession.Timeout = 5000
@@ -1499,10 +1500,12 @@ Module Sam
     Public Function ExtractMapArchive(ByVal MapArchive As String) As String
 
         Dim dest As String = MapFolder & "\" & Path.GetFileNameWithoutExtension(MapArchive)
+        ' Entries whose path leads out of the map's folder (through "..") are not extracted.
+        Dim Root As String = Path.GetFullPath(dest.Replace("\", "/")).TrimEnd("/"c, "\"c) & Path.DirectorySeparatorChar
         Using zip As ZipFile = Ionic.Zip.ZipFile.Read(MapArchive)
             For Each e As ZipEntry In zip
                 frmVision.ToolStripStatusLabel1.Text = e.ToString
-                e.Extract(dest, ExtractExistingFileAction.OverwriteSilently)
+                If Path.GetFullPath((dest & "/" & e.FileName).Replace("\", "/")).StartsWith(Root) Then e.Extract(dest, ExtractExistingFileAction.OverwriteSilently)
             Next
         End Using
 

@@ -34,7 +34,7 @@ Public Class frmRouting
         Dim ss As String = "https://www.google.com/maps/dir/"
         If chkAddCenter.Checked Then
             ' F6 keeps six decimals, so 12.5 becomes "12.500000", joined as "lat,lng".
-            Dim lll As String = Sam.MapLatitiude.ToString("F6") & "," & Sam.MapLongitude.ToString("F6")
+            Dim lll As String = Sam.MapLatitiude.ToString("F6", Globalization.CultureInfo.InvariantCulture) & "," & Sam.MapLongitude.ToString("F6", Globalization.CultureInfo.InvariantCulture)
             ' Only the origin is passed; the user adds destinations in the browser.
             ss += "?api=1&origin=" & lll & "&travelmode=driving"
         End If

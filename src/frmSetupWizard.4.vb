@@ -107,6 +107,7 @@ Partial Public Class frmSetupWizard
                 ElseIf Sam.CurrentPlatform = Sam.SupportedPlatforms.SleepyHollow Then
                     lblNotSupported.Text = "This analyzer provides a rich user interface accessed through your web browser."
                     LinkLabel1.Text = "Launch your browser and load the Spectrum Analyzer interface."
+                    LinkLabel1.Visible = True
                 Else
                     lblNotSupported.Text = "Could not determine instrument type.  Instrument setup cannot be done here."
                     LinkLabel1.Visible = False
@@ -269,10 +270,10 @@ Partial Public Class frmSetupWizard
 
         ' Keeps x 109 to 665 and y 66 to 531 of the screen, an image of 557 x 466 pixels.
         Dim rectCrop As New Rectangle(0 + 109, 0 + 66, 800 - 243, 600 - 134)
-        ' The picture box is replaced only when the last decoded pixel lies on row 600 or later,
-        ' which means pixel index 480000 or more. A shorter stream leaves the previous image in
-        ' place, including one of exactly 480000 pixels that ends on row 599.
-        If intY >= 600 Then
+        ' The picture box is replaced only when the last decoded pixel lies on the last row (599)
+        ' or later, as a full 800 x 600 frame does. A shorter stream leaves the previous image in
+        ' place.
+        If intY >= 599 Then
             Dim ImageCrop As New Bitmap(rectCrop.Width, rectCrop.Height)
 
             Using g As Graphics = Graphics.FromImage(ImageCrop)
@@ -280,6 +281,8 @@ Partial Public Class frmSetupWizard
                 ScreenImage.Dispose()
                 pctBox.BackgroundImage = ImageCrop
             End Using
+        Else
+            ScreenImage.Dispose()
         End If
 
         Return True

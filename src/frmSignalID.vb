@@ -47,6 +47,7 @@ Public Class frmSignalID
                             End If
                         End If
                     Next
+                    bmp.Dispose()
 
                     ' With no description, the title is the bare file name, e.g.
                     ' ".\SignalID\Foo.jpg" gives "Foo".
@@ -57,11 +58,11 @@ Public Class frmSignalID
                 If ListView1.Items.Count > 0 Then ListView1.Items(0).Selected = True
             End If
         Else
-            ' The index file is Base64 of ASCII text holding one "title<TAB>path" record per CR.
+            ' The index file is Base64 of UTF-8 text holding one "title<TAB>path" record per CR.
             ' LF is stripped so CRLF also parses. The trailing CR leaves an empty last element,
             ' which fails the two-field test and is skipped. Records whose image no longer exists
             ' are dropped.
-            Dim lines As String() = System.Text.Encoding.ASCII.GetString(Convert.FromBase64String(File.ReadAllText(".\SignalID\Index"))).Replace(vbLf, "").Split(vbCr)
+            Dim lines As String() = System.Text.Encoding.UTF8.GetString(Convert.FromBase64String(File.ReadAllText(".\SignalID\Index"))).Replace(vbLf, "").Split(vbCr)
             If lines.Length > 0 Then
                 For Each line As String In lines
                     Dim fields As String() = line.Split(vbTab)
@@ -182,6 +183,7 @@ Public Class frmSignalID
                         Dim PropItems As PropertyItem() = bmp.PropertyItems
                         Dim SlideTitle As String = ""
                         If PropItems.Length > 0 Then SlideTitle = ASCII.GetString(PropItems(0).Value).Replace(vbNullChar, " ").Trim()
+                        bmp1.Dispose() : bmp.Dispose()
 
                         ' A cancelled or empty title skips that file.
                         SlideTitle = InputBox("Enter a title for this slide.", "Add a Slide", SlideTitle)
@@ -209,7 +211,7 @@ Public Class frmSignalID
             lines &= item.Text & vbTab & item.Tag & vbCr
         Next
 
-        File.WriteAllText(".\SignalID\Index", Convert.ToBase64String(System.Text.Encoding.ASCII.GetBytes(lines)))
+        File.WriteAllText(".\SignalID\Index", Convert.ToBase64String(System.Text.Encoding.UTF8.GetBytes(lines)))
     End Sub
 
     Private Sub MoveSlideUpToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MoveSlideUpToolStripMenuItem.Click

@@ -68,7 +68,12 @@ Public Class frmUpgrade
 
         Timer1.Stop()
 
-        lblStatus.Text = "Download complete. Click Install to continue."
+        If File.Exists(InstallFilename) Then
+            lblStatus.Text = "Download complete. Click Install to continue."
+        Else
+            lblStatus.ForeColor = Color.Red
+            lblStatus.Text = "Server Error. Download new MX280007A software from www.vendor.example."
+        End If
 
     End Sub
 
@@ -93,8 +98,12 @@ Public Class frmUpgrade
     Private Sub DownloadAFile()
         ' Retrieve the web clientwebReq.
         Dim client As New System.Net.WebClient
-        ' Download the Web resource.
-        client.DownloadFile(DownloadFile, InstallFilename)
+        ' Download the Web resource. A failure leaves no file, which the caller reports.
+        Try
+            client.DownloadFile(DownloadFile, InstallFilename)
+        Catch ex As Exception
+            Console.WriteLine("22. " & ex.Message)
+        End Try
     End Sub
 
     Friend Function CheckTime() As Boolean

@@ -220,10 +220,11 @@ Partial Public Class frmVision
                                 For Count2 = 0 To 50
                                     ' This rescales each cell sum to 0..155 with a fourth root, so
                                     ' the strongest cell gets 0 and a cell at SigMax/16 gets 155 *
-                                    ' (1 - 0.5) = 77.5. Sigs keeps these scaled values after this
-                                    ' loop, and the temperature grid branch reads them as
-                                    ' GridColors indexes on later redraws.
-                                    Sigs(Count1, Count2) = CSng(155 * (1 - (Sigs(Count1, Count2) / SigMax) ^ 0.25))
+                                    ' (1 - 0.5) = 77.5. A cell with no positive sum, or every cell
+                                    ' when none has one, gets 155. Sigs keeps these scaled values
+                                    ' after this loop, and the temperature grid branch reads them
+                                    ' as GridColors indexes on later redraws.
+                                    Sigs(Count1, Count2) = CSng(155 * (1 - If(SigMax > 0, Math.Max(Sigs(Count1, Count2) / SigMax, 0), 0) ^ 0.25))
                                     PointY = CInt((ScreenMultiplier * (MapRectB - Panel1Offset.Y - _
                                               (Count2 + 0.5) * ygrid)))
                                     PixelHeight = CInt((PixelHeight - PointY))

@@ -540,9 +540,9 @@ Partial Public Class frmVision
                     End If
                 End If
 
-                If Directory.Exists(Path.GetDirectoryName(test)) Then
+                If Directory.Exists(Path.GetDirectoryName(test)) OrElse test = "Google" OrElse test = "Baidu" Then
                     ' MapFiles takes the whole tab-separated list, not only the first file tested
-                    ' above.
+                    ' above. The web maps are names, not files.
                     MapFiles = sline.Substring(index).Trim
 
                     If MapFiles = "Google" Then
@@ -680,7 +680,8 @@ Partial Public Class frmVision
                         ' or fewer are kept whole.
                         If TraceImageChunk.Length > 3 Then TraceImageChunk = TraceImageChunk.Substring(0, TraceImageChunk.Length - 2).Trim
                         Dim buf As New MemoryStream(ConvertFromBase64(TraceImageChunk))
-                        MeasPoints(PointCounter).Image = Image.FromStream(buf)
+                        ' A copy, as the image read from a stream needs the stream open.
+                        MeasPoints(PointCounter).Image = New Bitmap(Image.FromStream(buf))
                         TraceImageChunk = ""
                         buf.Close()
                         buf.Dispose()
@@ -778,6 +779,8 @@ Partial Public Class frmVision
 
         SR.Close()
 
+        ' A last point dropped for missing GPS still holds the array's top slot.
+        ReDim Preserve MeasPoints(PointCounter)
         'Compute GPS points from Lat/lngs
         PointCounter = MeasPoints.Count
         If PointCounter > 1 Then

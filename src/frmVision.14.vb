@@ -100,7 +100,7 @@ Partial Public Class frmVision
                         ' prefix.
                         If ImageString.Length > 3 Then ImageString = ImageString.Substring(0, ImageString.Length - 2).Trim
                         Dim ImageStream = New MemoryStream(ConvertFromBase64(ImageString))
-                        MeasPoints(PointCounter).Image = Image.FromStream(ImageStream)
+                        MeasPoints(PointCounter).Image = New Bitmap(Image.FromStream(ImageStream))
                         If PowerMode = 1 Then
                             pnlTrace.BackgroundImage = MeasPoints(PointCounter).Image
                         End If

@@ -573,11 +573,11 @@ Partial Public Class frmVision
         ' and add the returned base stations to the list box
         lstBaseStations.Items.Clear()
         Dim document(3) As Object
-        Dim lines() As String = BaseStationString.Split(vbCrLf)
+        Dim lines() As String = BaseStationString.Split({vbCrLf}, StringSplitOptions.None)
         Dim temp() As String
         Dim ProbeInfoBS As ProbeInfo = Nothing
         ' Existing markers are cleared before the list is rebuilt.
-        wbMap.Document.InvokeScript("deleteProbes", document)
+        If Not IsNothing(wbMap.Document) Then wbMap.Document.InvokeScript("deleteProbes", document)
         ' The piece after the final line break is not processed.
         For row As Integer = 0 To lines.Length - 2
             temp = lines(row).Split(",")
@@ -600,7 +600,7 @@ Partial Public Class frmVision
                     document(3) = "4"
                 End If
                 ' put basestation on map
-                wbMap.Document.InvokeScript("addProbe", document)
+                If Not IsNothing(wbMap.Document) Then wbMap.Document.InvokeScript("addProbe", document)
             End If
         Next
 

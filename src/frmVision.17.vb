@@ -364,8 +364,11 @@ Partial Public Class frmVision
         Dim text As String = Sam.GetInput("Enter the Vision database host port number.", "Vision Host Port Number:", TracesPort.ToString)
 
         If text.Length > 0 Then
-            If Integer.TryParse(text, TracesPort) = False Then
+            Dim Port As Integer
+            If Integer.TryParse(text, Port) = False Then
                 Sam.ShowMessage("Invalid enter.  Port number has not changed.", MsgBoxStyle.Information, AppName)
+            Else
+                TracesPort = Port
             End If
         End If
     End Sub
@@ -447,8 +450,9 @@ Partial Public Class frmVision
             ' Or, not OrElse, so all three probes are polled on every pass even when an earlier
             ' one returned True.
             If GetTraceDataFromFixedProbe(0) Or GetTraceDataFromFixedProbe(1) Or GetTraceDataFromFixedProbe(2) Then
-                ' False skips the position recalculation on every live update.
-                RedrawPanels(False)
+                ' False skips the position recalculation on every live update. The panels are
+                ' drawn on the window's thread.
+                Invoke(Sub() RedrawPanels(False))
             End If
         Loop Until StopLiveThread
         Console.WriteLine("Closing live trace thread.")
@@ -465,9 +469,9 @@ Partial Public Class frmVision
             Long.TryParse(SendSCPIByIP("sens:freq:star?" + vbCrLf, FixedProbe(ProbeNumber).URL, False, 3000), F1)
             Long.TryParse(SendSCPIByIP("sens:freq:stop?" + vbCrLf, FixedProbe(ProbeNumber).URL, False, 3000), F2)
             ' Start and stop arrive in Hz. For example, 100 MHz to 200 MHz gives TraceCenter 150
-            ' and TraceSpan 50.
+            ' and TraceSpan 100.
             TraceCenter = (F1 + F2) / 2000000.0
-            TraceSpan = (F2 - F1) / 2000000.0!
+            TraceSpan = (F2 - F1) / 1000000.0!
 
             Single.TryParse(SendSCPIByIP("trace:y:rlevel?" + vbCrLf, FixedProbe(ProbeNumber).URL, False, 3000), TraceRefLevel)
             FixedProbe(ProbeNumber).Trace = SendSCPIByIP("TRACe:DATA?" + vbCrLf, FixedProbe(ProbeNumber).URL, False, 3000)
@@ -593,6 +597,8 @@ Partial Public Class frmVision
         CopyImageToClipboard(pnlTrace.BackgroundImage)
     End Sub
     Private Sub CopyFullTraceImageToClipboardToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopyFullTraceImageToClipboardToolStripMenuItem.Click
+        ' A negative selector means no measurement point is selected.
+        If PointSelector < 0 Then Exit Sub
         Dim bmp As Bitmap = Sam.DrawTrace(MeasPoints(PointSelector).TraceData, 800, 600, True, False)
         CopyImageToClipboard(bmp)
     End Sub

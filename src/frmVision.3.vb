@@ -103,7 +103,7 @@ Partial Public Class frmVision
                 End If
             End If
         Catch ex As Exception
-
+            Sam.ShowMessage(ex.Message, MsgBoxStyle.Critical, Sam.AppName)
         End Try
     End Sub
 

@@ -218,14 +218,6 @@ Partial Public Class frmVision
     End Sub
 
     Friend Sub frmVision_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        CloseEthernetConnection()
-        ' Setting the stop flag and pumping messages gives the GPS loop a chance to see it before
-        ' the serial port is closed.
-        If StopExternalGPS = False Then
-            StopExternalGPS = True
-            Application.DoEvents()
-        End If
-        If Comport.IsOpen Then Comport.Close()
         ' The user is prompted only when the menu option is checked, a connection is active, or
         ' data is unsaved.
         If ShowButtonCaptionsToolStripMenuItem.Checked = True OrElse Connected OrElse UnSavedData Then
@@ -255,6 +247,16 @@ Partial Public Class frmVision
                 End If
             End If
         End If
+        ' The analyzer link, the GPS loop and the serial port are closed only once the close is
+        ' not cancelled.
+        CloseEthernetConnection()
+        ' Setting the stop flag and pumping messages gives the GPS loop a chance to see it before
+        ' the serial port is closed.
+        If StopExternalGPS = False Then
+            StopExternalGPS = True
+            Application.DoEvents()
+        End If
+        If Comport.IsOpen Then Comport.Close()
         ' Data collection is stopped before the speech and audio objects are disposed. Settings
         ' are saved only when the close was not cancelled.
         StopLiveThread = True
@@ -598,7 +600,7 @@ Partial Public Class frmVision
                 Dim LatitudeX As Single = 0.0!
                 Dim LongitudeY As Single = 0.0!
                 Dim LatLongArray As String() = RetVal.Replace("(", "").Replace(")", "").Split(","c)
-                If LatLongArray.Length = 2 AndAlso Single.TryParse(LatLongArray(0), LatitudeX) AndAlso Single.TryParse(LatLongArray(1), LongitudeY) Then
+                If LatLongArray.Length = 2 AndAlso Single.TryParse(LatLongArray(0).Replace(".", SystemDot), LatitudeX) AndAlso Single.TryParse(LatLongArray(1).Replace(".", SystemDot), LongitudeY) Then
                     Dim FP = FindFixedProbe(LatitudeX, LongitudeY)
                     If FP > -1 Then
                         lstBaseStations.Items(FP).Selected = True

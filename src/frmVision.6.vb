@@ -334,6 +334,8 @@ Partial Public Class frmVision
             MinPower = Math.Min(MinPower, Me.MinPower)
         End If
 
+        ' With no valid reading the scale stays as it is.
+        If MinPower > MaxPower Then MinPower = Me.MinPower : MaxPower = Me.MaxPower
         Dim PowerChange As Boolean = False
 
         ' The scale moves only when the data leave it or fall more than 10 inside it. Example:
@@ -459,6 +461,7 @@ Partial Public Class frmVision
                     ' DataWidth 4 and X 15 give (15 - 2 - 2) / 4 = 2.75, so bar 3.
                     SelectionLeft = Max(CInt(((e.X - 2 - (DataWidth / 2)) / DataWidth)), 0)
                     SelectionRight = SelectionLeft
+                    SelectionAnchor = SelectionLeft
                 End If
             End If
         End If
@@ -480,6 +483,7 @@ Partial Public Class frmVision
             If DataWidth > 10 Then DataWidth = 10
             If PowerBarMouseMode = MouseModes.Selection Then
                 SelectionRight = Max(CInt(((e.X - 2 - (DataWidth / 2)) / DataWidth)), 0)
+                SelectionLeft = SelectionAnchor
                 ' The swap keeps SelectionLeft <= SelectionRight when dragging left of the press
                 ' point.
                 If SelectionLeft > SelectionRight Then

@@ -875,9 +875,9 @@ Partial Public Class frmVision
             If My.Forms.frmRouting.ShowDialog = DialogResult.OK Then
 
                 ' Calculate a driving route based off the output of the command map path in google maps
-                Call System.Diagnostics.Process.Start("https://www.google.com/maps/dir/?api=1&origin=" & Sam.MapLatitiude.ToString("F6") &
-                    "," & Sam.MapLongitude.ToString("F6") & "&destination=" & (Sam.MapLatitiude + 0.0005).ToString("F6") & "," &
-                    (Sam.MapLongitude + 0.0005).ToString("F6") & "&travelmode=driving&dir_action=navigate")
+                Call System.Diagnostics.Process.Start("https://www.google.com/maps/dir/?api=1&origin=" & Sam.MapLatitiude.ToString("F6", Globalization.CultureInfo.InvariantCulture) &
+                    "," & Sam.MapLongitude.ToString("F6", Globalization.CultureInfo.InvariantCulture) & "&destination=" & (Sam.MapLatitiude + 0.0005).ToString("F6", Globalization.CultureInfo.InvariantCulture) & "," &
+                    (Sam.MapLongitude + 0.0005).ToString("F6", Globalization.CultureInfo.InvariantCulture) & "&travelmode=driving&dir_action=navigate")
 
                 Exit Sub
 

@@ -151,8 +151,8 @@ Partial Public Class frmVision
             If gpsData.StartsWith("GOOD FIX") Then
                 Dim StringParts As String() = gpsData.Split(CType(",", Char))
                 If StringParts.Length > 3 Then
-                    Me.MobileLatitude = Double.Parse(StringParts(2))
-                    Me.MobileLongitude = Double.Parse(StringParts(3))
+                    Me.MobileLatitude = Double.Parse(StringParts(2).Replace(".", SAM.SystemDot))
+                    Me.MobileLongitude = Double.Parse(StringParts(3).Replace(".", SAM.SystemDot))
                     ' MobileLatitude/MobileLongitude are kept in radians. Readings are taken as
                     ' degrees and converted, except on Pepsi. For example, 45 degrees becomes
                     ' 0.7854.

@@ -143,6 +143,7 @@ Partial Public Class frmVision
                 ' and destination.
                 Array.Copy(MeasPoints, MeasPoints.Count - 600, MeasPoints, 0, 600)
                 ReDim Preserve MeasPoints(599)
+                PointCounter = 600
                 BoolArchiving = False
                 pnlPower.Invalidate()
             End If

@@ -312,6 +312,8 @@ Partial Public Class frmVision
 
     Dim SelectionLeft As Integer
     Dim SelectionRight As Integer
+    ' The bar where a selection drag was pressed.
+    Dim SelectionAnchor As Integer
     ''' <summary>
     ''' Enum fields here start at whichever member has the value 0 until they are assigned.
     ''' </summary>

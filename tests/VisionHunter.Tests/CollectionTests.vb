@@ -120,6 +120,45 @@ Public Class CollectionTests
         Next
         Assert.True(toEmitter(11) > toEmitter(8) AndAlso p(11).RawPwr < p(8).RawPwr - 3)
         Assert.EndsWith(p(11).RawPwr.ToString("F2") & " dBm", main.lblPower.Text)
+
+        ' Closing during the hunt, answered No, leaves the analyzer's link open.
+        Dim link = DirectCast(Ui.Field(GetType(Sam), "tcpClient"), Net.Sockets.TcpClient)
+        Assert.Contains(Ui.CloseMainWindow(main, "No"), Function(s) s.Contains("Active interference hunt in progress"))
+        Assert.True(main.Visible AndAlso link.Connected)
+    End Sub
+
+    <Fact>
+    Public Sub StartWithOfflineMapsReadsTheGpsFixUnderACommaCulture()
+        Begin()
+        Connect()
+        Ui.SetField(main, "MapSource", frmVision.MapSources.OpenSource)
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture, dot = Sam.SystemDot
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE") : Sam.SystemDot = ","
+        Try
+            Run("StartDataCollection")
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture : Sam.SystemDot = dot
+        End Try
+        Assert.InRange(main.MobileLatitude * 180 / Math.PI, sim.Latitude - 0.001, sim.Latitude + 0.001)
+    End Sub
+
+    <Fact>
+    Public Sub AboveFiveThousandPointsTheLogIsArchivedAndTheNewest600AreKept()
+        Begin()
+        TracePowerMode()
+        Connect()
+        Sam.DataFolder = Ui.TempFolder()
+        Collect(1)
+        ReDim Preserve main.MeasPoints(5000)
+        For i = 1 To 5000
+            main.MeasPoints(i) = main.MeasPoints(0) : main.MeasPoints(i).Image = Nothing
+        Next
+        main.PointCounter = 5001
+        main.TimerGetData_Tick(main.TimerGetData, EventArgs.Empty)
+        Assert.Single(Directory.GetFiles(Sam.DataFolder, "*.log"))
+        Assert.Equal({600, 600}, {main.PointCounter, main.MeasPoints.Length})
+        Collect(601)
+        Assert.Equal({601, 601}, {main.PointCounter, main.MeasPoints.Length})
     End Sub
 
     <Fact>

@@ -22,7 +22,7 @@ Public Class GraphTests
         Dim w As Single = Math.Min(10.0!, (main.pnlPower.Width - 8) / main.PointCounter)
         Dim x = Function(i As Integer) CInt(w * i + w / 2 + 2)
         Ui.Raise(main.pnlPower, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, x(a), 20, 0))
-        For Each xi In {x(a) + 1, x(b)}
+        For Each xi In {x(a) + 1, x((a + b) \ 2), x(b)}
             Ui.Raise(main.pnlPower, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, xi, 21, 0))
         Next
         Ui.Raise(main.pnlPower, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, x(b), 21, 0))
@@ -41,7 +41,7 @@ Public Class GraphTests
         Dim main As frmVision = LogHelp.Start()
         LogHelp.Fill(main, Track(Enumerable.Range(0, 10).Select(Function(i) -60.0 + i).ToArray()), False)
         Ui.SetField(main, "PointSelector", -1)
-        DragSelect(main, 2, 5)
+        DragSelect(main, 5, 2)  ' to the left of the press point
         Assert.Equal(2, Ui.Field(main, "SelectionLeft")) : Assert.Equal(5, Ui.Field(main, "SelectionRight"))
         Menu(main, main.DeleteSelectionToolStripMenuItem)
         Assert.Equal({-60.0!, -59, -54, -53, -52, -51}, Powers(main))
@@ -79,6 +79,13 @@ Public Class GraphTests
         Assert.Equal(10, main.PointCounter)
         Menu(main, main.DeleteAllToolStripMenuItem)
         Assert.Equal(0, main.PointCounter)
+        ' With no valid reading the automatic scale stays where it was.
+        Ui.SetField(main, "ColorScale", frmVision.ColorScaling.AutoScaling)
+        Dim scale = Function() Ui.Field(main, "MinPower") & " " & Ui.Field(main, "MaxPower")
+        Dim was As String = scale()
+        LogHelp.Fill(main, Track({-185, -185, -185}), False)
+        main.UpdatePowerBars()
+        Assert.Equal(was, scale())
         Ui.WithDialogs(Sub() main.bttnClear.PerformClick(), Sub(f) Ui.Click(f, "Yes"))
         Assert.Empty(main.MeasPoints)
         LogHelp.Done(main)
@@ -100,6 +107,12 @@ Public Class GraphTests
             copy.PerformClick()
             Assert.True(Clipboard.ContainsImage())
         Next
+        ' With no point selected the full trace is not copied.
+        Ui.SetField(main, "PointSelector", -1)
+        Clipboard.Clear()
+        main.CopyFullTraceImageToClipboardToolStripMenuItem.PerformClick()
+        Assert.False(Clipboard.ContainsImage())
+        LogHelp.Press(main, Keys.Home)
         For Each item In {(main.SaveImagetoFileToolStripMenuItem, New Size(20, 10)), (main.SaveFullTraceImageToFileToolStripMenuItem, New Size(800, 600))}
             Dim png As String = Path.Combine(d, item.Item1.Name & ".png")
             LogHelp.Run(item.Item1, png)

@@ -84,7 +84,7 @@ Public Class LogTests
                           "Map Source: ", "not a point", "51,5; -0,12" & vbTab & "x" & vbTab & "-60", "51.501, -0.121" & vbTab & "x" & vbTab & "-55,5",
                           "0; 0" & vbTab & "x" & vbTab & "-40", "<TraceData -1.5,-2.5 />", "51.6; -0.13" & vbTab & "x" & vbTab & "-200",
                           "51.7; -0.14" & vbTab & "x" & vbTab & "strong", "51° 30' 10.80"" S; 0° 7' 22.80"" E" & vbTab & "x" & vbTab & "-45",
-                          "<TraceData -80.5,-81.5 />"})
+                          "<TraceData -80.5,-81.5 />", "0; 0" & vbTab & "x" & vbTab & "-40"})
         Dim main As frmVision = LogHelp.Start()
         Ui.Raise(main, "OnDragDrop", New DragEventArgs(New DataObject(DataFormats.FileDrop, {log}), 0, 10, 10, DragDropEffects.Copy, DragDropEffects.Copy))
         Assert.Equal({frmVision.Modes.SpectrumClearing, -55.5!, 433.5!}, {Ui.Field(main, "OperationMode"), Ui.Field(main, "SpectrumClearingThreshold"), Sam.TraceCenter})
@@ -99,6 +99,15 @@ Public Class LogTests
         ' Open - Append
         LogHelp.Run(main.OpenLogFileToolStripMenuItem, log, 1)
         LogHelp.AssertPoints(main, pts)
+
+        ' A log drawn on the web map brings that map back; a file that cannot be read is reported.
+        Dim web As String = Path.Combine(Ui.TempFolder(), "web.log"), broken As String = Path.Combine(Path.GetDirectoryName(web), "broken.zip")
+        File.WriteAllLines(web, {"Map Source: Google", "51.5; -0.12" & vbTab & "x" & vbTab & "-60"})
+        File.WriteAllText(broken, "not an archive")
+        Dim drop = Function(file As String) Ui.WithDialogs(Sub() Ui.Raise(main, "OnDragDrop", New DragEventArgs(New DataObject(DataFormats.FileDrop, {file}), 0, 10, 10, DragDropEffects.Copy, DragDropEffects.Copy)), Sub(f) Ui.Click(f, "OK"))
+        Assert.Empty(drop(web))
+        Assert.Equal(frmVision.MapSources.Google, Ui.Field(main, "MapSource"))
+        Assert.Single(drop(broken))
         LogHelp.Done(main)
     End Sub
 

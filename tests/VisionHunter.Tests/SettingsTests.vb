@@ -111,6 +111,15 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub DataServerPortKeepsItsValueWhenTheEntryIsNotANumber()
+        Dim main As frmVision = Start()
+        Dim port As Integer = F(main, "TracesPort")
+        Dim seen = Ui.WithDialogs(Sub() main.HostPortNumberToolStripMenuItem.PerformClick(), Sub(f) If TypeOf f Is FrmInput Then Answer(f, "port") Else Ui.Click(f, "OK"))
+        Assert.Contains(seen, Function(s) s.Contains("Port number has not changed"))
+        Assert.Equal(port, F(main, "TracesPort"))
+    End Sub
+
+    <Fact>
     Public Sub GpsConfigurationFindsNoAdapterAndKeepsTheChosenReceiver()
         Using kept As New Ui.Kept(KeptFields)
             Dim main As frmVision = Ui.StartMainWindow()

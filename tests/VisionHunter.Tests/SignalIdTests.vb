@@ -18,7 +18,7 @@ Public Class SignalIdTests
         Dim a As String = Picture(folder, "a.jpg"), b As String = Picture(folder, "b.jpg"), c As String = Picture(folder, "c.jpg")
         ShowSlides(main,
             Sub(slides)
-                Drop(slides, {a, b, c}, {"Alpha", "Beta", "Gamma"})
+                Drop(slides, {a, b, c}, {"Alpha", "Bêta", "Gamma"})
                 slides.ListView1.Items(2).Selected = True
                 slides.MoveSlideUpToolStripMenuItem.PerformClick()
                 Assert.Equal(1, slides.ListView1.SelectedIndices(0))
@@ -28,7 +28,7 @@ Public Class SignalIdTests
                 Assert.NotNull(slides.pbSlide.BackgroundImage)
             End Sub)
         ' The index saved in the program's own form is read back when the viewer opens again.
-        ShowSlides(main, Sub(slides) Assert.Equal({"Gamma 2=" & c, "Beta=" & b}, Titles(slides)))
+        ShowSlides(main, Sub(slides) Assert.Equal({"Gamma 2=" & c, "Bêta=" & b}, Titles(slides)))
     End Sub
 
     <Fact>

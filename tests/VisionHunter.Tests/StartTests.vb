@@ -22,6 +22,18 @@ Public Class StartTests
 
         main = Ui.StartMainWindow()
         Assert.Equal(-77.5!, main.SquelchLimit)
+        ' With the button captions shown, closing asks first; No keeps the window. The question
+        ' and its buttons fit the message box.
+        If Not main.ShowButtonCaptionsToolStripMenuItem.Checked Then main.ShowButtonCaptionsToolStripMenuItem.PerformClick()
+        Dim fits As Boolean
+        Ui.WithDialogs(Sub() main.Close(),
+                       Sub(f)
+                           Dim label As Label = Ui.Field(f, "lblMessage"), no As Button = Ui.Field(f, "bttnNo"), yes As Button = Ui.Field(f, "bttnYes")
+                           fits = label.Right <= f.ClientSize.Width AndAlso label.Bottom <= no.Top AndAlso yes.Right < no.Left AndAlso no.Right <= f.ClientSize.Width
+                           Ui.Click(f, "No")
+                       End Sub)
+        Assert.True(fits AndAlso main.Visible)
+        main.ShowButtonCaptionsToolStripMenuItem.PerformClick()
         Ui.CloseMainWindow(main)
     End Sub
 

@@ -91,6 +91,13 @@ Public Class ViewTests
             toggle.PerformClick()
             Assert.True(heat.SequenceEqual(Overlay(main)), toggle.Text)
         Next
+
+        ' Survey: with every reading alike no cell stands out, and each cell still gets a colour.
+        For i As Integer = 0 To main.PointCounter - 1 : main.MeasPoints(i).RawPwr = -60 : main.MeasPoints(i).Power = -60 : Next
+        main.SetOperationMode(frmVision.Modes.SurveyDriving)
+        main.GetLines2Use()
+        Overlay(main)
+        Assert.DoesNotContain(main.Sigs.Cast(Of Double), Function(v) Double.IsNaN(v))
     End Sub
 
     <Fact>
