@@ -562,6 +562,13 @@ Module Sam
                     Answer = ansi.GetString(bmpBytes, 2, nLen)
                     If IsNumeric(Answer) Then
                         Dim nTotalBytes As Integer = CInt(Val(Answer))
+                        ' A long block may arrive in several segments, so reading goes on until
+                        ' all of it is in.
+                        Dim n As Integer = -1
+                        Do While BytesRead < Math.Min(2 + nLen + nTotalBytes, bmpBytes.Length) AndAlso n <> 0
+                            n = stream.Read(bmpBytes, BytesRead, bmpBytes.Length - BytesRead)
+                            BytesRead += n
+                        Loop
                         ReDim Reply(nTotalBytes - 1)
                         Array.Copy(bmpBytes, 2 + nLen, Reply, 0, nTotalBytes)
                     End If
@@ -580,7 +587,7 @@ Module Sam
                 End If
             End If
 
-            ReDim Preserve Reply(BytesRead - 1)
+            ReDim Preserve Reply(Math.Min(BytesRead, Reply.Length) - 1)
 
         Catch ex As Exception
             tcpClient.Close()
@@ -1983,7 +1990,7 @@ Module Sam
         Dim TraceElements() As String = TraceData.Split(",")
 
         For n = 0 To Math.Min(TraceElements.Length - 1, Width - 1)
-            dst = bmpData.Stride * 1 + n * 3
+            dst = n * 3
             If dst < rgbValues.Length - 2 Then
                 Single.TryParse(TraceElements(n), v)
                 clr = ColorMap(v)

@@ -174,27 +174,31 @@ Public Class frmSignalID
             If e.Data.GetDataPresent(DataFormats.FileDrop, False) Then
                 Dim FileList As String() = e.Data.GetData(DataFormats.FileDrop)
                 For Each fileName As String In FileList
-                    If fileName.EndsWith(".jpg", StringComparison.CurrentCultureIgnoreCase) Then
-                        Dim bmp1 As New Bitmap(fileName)
+                    ' An unreadable image skips only that file; the rest are still added and saved.
+                    Try
+                        If fileName.EndsWith(".jpg", StringComparison.CurrentCultureIgnoreCase) Then
+                            Dim bmp1 As New Bitmap(fileName)
 
-                        Dim bmp As Bitmap = New Bitmap(fileName)
-                        Dim ASCII As New System.Text.ASCIIEncoding()
-                        Dim PropItems As PropertyItem() = bmp.PropertyItems
-                        Dim SlideTitle As String = ""
-                        If PropItems.Length > 0 Then SlideTitle = ASCII.GetString(PropItems(0).Value).Replace(vbNullChar, " ").Trim()
+                            Dim bmp As Bitmap = New Bitmap(fileName)
+                            Dim ASCII As New System.Text.ASCIIEncoding()
+                            Dim PropItems As PropertyItem() = bmp.PropertyItems
+                            Dim SlideTitle As String = ""
+                            If PropItems.Length > 0 Then SlideTitle = ASCII.GetString(PropItems(0).Value).Replace(vbNullChar, " ").Trim()
 
-                        ' A cancelled or empty title skips that file.
-                        SlideTitle = InputBox("Enter a title for this slide.", "Add a Slide", SlideTitle)
-                        If SlideTitle.Length > 0 Then
-                            ' Slides are appended by default. Dropping onto an item inserts before
-                            ' it. The Tag keeps the dropped path, and the file is not copied into
-                            ' the folder.
-                            Dim Index As Integer = ListView1.Items.Count
-                            Dim hti As ListViewHitTestInfo = ListView1.HitTest(ListView1.PointToClient(New Point(e.X, e.Y)))
-                            If Not IsNothing(hti) AndAlso Not IsNothing(hti.Item) Then Index = hti.Item.Index
-                            ListView1.Items.Insert(Index, SlideTitle).Tag = fileName
+                            ' A cancelled or empty title skips that file.
+                            SlideTitle = InputBox("Enter a title for this slide.", "Add a Slide", SlideTitle)
+                            If SlideTitle.Length > 0 Then
+                                ' Slides are appended by default. Dropping onto an item inserts
+                                ' before it. The Tag keeps the dropped path, and the file is not
+                                ' copied into the folder.
+                                Dim Index As Integer = ListView1.Items.Count
+                                Dim hti As ListViewHitTestInfo = ListView1.HitTest(ListView1.PointToClient(New Point(e.X, e.Y)))
+                                If Not IsNothing(hti) AndAlso Not IsNothing(hti.Item) Then Index = hti.Item.Index
+                                ListView1.Items.Insert(Index, SlideTitle).Tag = fileName
+                            End If
                         End If
-                    End If
+                    Catch ex As Exception
+                    End Try
                 Next
                 Call SaveSlideList()
             End If

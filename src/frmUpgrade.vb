@@ -102,7 +102,7 @@ Public Class frmUpgrade
         Dim DoCheck As Boolean = False
 
         Try
-            Registry.CurrentUser.CreateSubKey("Software\Vision\Hunter")
+            Registry.CurrentUser.CreateSubKey("Software\Vision\Hunter").Close()
             Dim TimeCheck As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Vision\Hunter", False) ' read registry based on key path.
             ' retrieve the value, ("item name", if not exist create value)
             LastCheck = TimeCheck.GetValue("LastUpdateCheck", DateSerial(Now.Year, Now.Month, Now.Day - 14))
@@ -120,7 +120,7 @@ Public Class frmUpgrade
     Friend Function SetTime() As Boolean
         Dim OK As Boolean = True
         Try
-            Registry.CurrentUser.CreateSubKey("Software\Vision\Hunter")
+            Registry.CurrentUser.CreateSubKey("Software\Vision\Hunter").Close()
             Dim TimeCheck As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Vision\Hunter", True) ' read write registry based on key path.
             ' set the value, "item name", value to save
             TimeCheck.SetValue("LastUpdateCheck", Now)

@@ -246,6 +246,7 @@ Partial Public Class frmVision
 
                             PrintSurface1.DrawImage(drawRaster1, Panel1Offset.X, Panel1Offset.Y, _
                                                      PrintArea.Width, PrintArea.Height)
+                            PrintSurface2.Dispose()
                             drawRaster1.Dispose() 'Remove Bitmap from memory
                         End If
 

@@ -319,6 +319,7 @@ Partial Public Class frmVision
             wbMap.Navigate("About:Blank")
             Dim toBeWritten As String = GetGoogleMap()
             wbMap.ObjectForScripting = Me
+            RemoveHandler wbMap.DocumentCompleted, AddressOf Me.browser_DocumentCompleted
             AddHandler wbMap.DocumentCompleted, AddressOf Me.browser_DocumentCompleted
             Me.wbMap.DocumentText = toBeWritten
             ' Navigation stays allowed for one pause so the generated page can load, then is
@@ -355,6 +356,7 @@ Partial Public Class frmVision
             wbMap.Navigate("About:Blank")
             Dim toBeWritten As String = GetBaiduMap()
             wbMap.ObjectForScripting = Me
+            RemoveHandler Me.wbMap.DocumentCompleted, AddressOf Me.browser_DocumentCompleted
             AddHandler Me.wbMap.DocumentCompleted, AddressOf Me.browser_DocumentCompleted
             Me.wbMap.DocumentText = toBeWritten
             Pause(1)
@@ -658,6 +660,7 @@ Partial Public Class frmVision
         ' Logs with no Mode line load as single emitter.
         OperationMode = Modes.SingleEmitter
 
+        Try
         Do While SR.Peek() <> -1
             strLine = SR.ReadLine()
 
@@ -775,8 +778,9 @@ Partial Public Class frmVision
                 End If
             End If
         Loop
-
-        SR.Close()
+        Finally
+            SR.Close()
+        End Try
 
         'Compute GPS points from Lat/lngs
         PointCounter = MeasPoints.Count

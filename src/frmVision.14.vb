@@ -273,7 +273,9 @@ Partial Public Class frmVision
     End Sub
 
     Private Sub easyGISMap_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles easyGISMap.MouseDown
-        newform.CreateGraphics.Clear(Color.White)
+        Using FormGraphics As Graphics = newform.CreateGraphics
+            FormGraphics.Clear(Color.White)
+        End Using
     End Sub
 
     Private Sub easyGISMap_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles easyGISMap.MouseMove
@@ -464,7 +466,9 @@ Partial Public Class frmVision
     Private Sub CaptureScreen(Optional ByVal Subfolder As String = "")
         ' Screen copying works in the scaled coordinates. With SystemDPI 144 and DpiX 96 the
         ' factor is 1.5, so a 800x600 area is captured as 1200x900.
-        Dim ScaleFactor As Single = SystemDPI / Me.CreateGraphics.DpiX
+        Dim DpiGraphics As Graphics = Me.CreateGraphics
+        Dim ScaleFactor As Single = SystemDPI / DpiGraphics.DpiX
+        DpiGraphics.Dispose()
         Dim CaptureSize As Size = New Size(CInt(newform.Width * ScaleFactor), CInt((newform.Height + pnlSetup.Height) * ScaleFactor))
         Dim capture As New Bitmap(CaptureSize.Width, CaptureSize.Height)
         Dim UL As Point = Me.PointToScreen(New Point(pnlSetup.Left, pnlSetup.Top))
@@ -545,7 +549,7 @@ Partial Public Class frmVision
         Else
             lblDriveSlow.ForeColor = Color.Black
         End If
-        lblDriveSlow.Visible = MinMaxHoldTime > 5
+        lblDriveSlow.Visible = MinMaxHoldTime > 4
     End Sub
 
     Private Sub FoldersToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FoldersToolStripMenuItem.Click

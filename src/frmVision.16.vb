@@ -244,6 +244,7 @@ Partial Public Class frmVision
             Dim srkRegKey As Microsoft.Win32.RegistryKey
 
             srkRegKey = Registry.CurrentUser.CreateSubKey("Software\Vision\Hunter")
+            srkRegKey.Close()
             ' CreateSubKey makes sure the key exists, so OpenSubKey cannot return Nothing here on
             ' a first run. The key is then reopened read-only for loading.
             srkRegKey = Registry.CurrentUser.OpenSubKey("Software\Vision\Hunter", False)

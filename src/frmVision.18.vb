@@ -72,6 +72,7 @@ Partial Public Class frmVision
         Else
             Sam.ShowMessage("No setup files were found on the connected instrument.", MsgBoxStyle.Information, Sam.AppName)
         End If
+        Dialog.Dispose()
     End Sub
 
     Private Sub SetupWizardToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SetupWizardToolStripMenuItem1.Click
@@ -215,6 +216,7 @@ Partial Public Class frmVision
             ' Location is recalculated once all settings above have been applied.
             Call CalcLocation(True)
         End If
+        frmWizard.Dispose()
     End Sub
 
 #End Region
@@ -441,6 +443,7 @@ Partial Public Class frmVision
         End If
         ' The map page's script can call this form's public members through ObjectForScripting.
         wbMap.ObjectForScripting = Me
+        RemoveHandler wbMap.DocumentCompleted, AddressOf Me.browser_DocumentCompleted
         AddHandler wbMap.DocumentCompleted, AddressOf Me.browser_DocumentCompleted
         wbMap.DocumentText = s
 
@@ -459,6 +462,7 @@ Partial Public Class frmVision
             s = GetBaiduMap()
         End If
         wbMap.ObjectForScripting = Me
+        RemoveHandler wbMap.DocumentCompleted, AddressOf Me.browser_DocumentCompleted
         AddHandler wbMap.DocumentCompleted, AddressOf Me.browser_DocumentCompleted
         wbMap.DocumentText = s
 

@@ -570,7 +570,7 @@ Partial Public Class frmVision
                     Dim LatitudeX As Double = 0.0
                     Dim LongitudeY As Double = 0.0
                     Dim LatLongArray As String() = RetVal.Replace("(", "").Replace(")", "").Split(","c)
-                    If LatLongArray.Length = 2 AndAlso Double.TryParse(LatLongArray(0), LatitudeX) AndAlso Double.TryParse(LatLongArray(1), LongitudeY) Then
+                    If LatLongArray.Length = 2 AndAlso Double.TryParse(LatLongArray(0).Replace(".", SystemDot), LatitudeX) AndAlso Double.TryParse(LatLongArray(1).Replace(".", SystemDot), LongitudeY) Then
                         Dim FP = FindFixedProbe(LatitudeX, LongitudeY)
                         If FP > -1 Then
                             lblGPSLocation.Text = lstBaseStations.Items(FP).Text
@@ -598,7 +598,7 @@ Partial Public Class frmVision
                 Dim LatitudeX As Single = 0.0!
                 Dim LongitudeY As Single = 0.0!
                 Dim LatLongArray As String() = RetVal.Replace("(", "").Replace(")", "").Split(","c)
-                If LatLongArray.Length = 2 AndAlso Single.TryParse(LatLongArray(0), LatitudeX) AndAlso Single.TryParse(LatLongArray(1), LongitudeY) Then
+                If LatLongArray.Length = 2 AndAlso Single.TryParse(LatLongArray(0).Replace(".", SystemDot), LatitudeX) AndAlso Single.TryParse(LatLongArray(1).Replace(".", SystemDot), LongitudeY) Then
                     Dim FP = FindFixedProbe(LatitudeX, LongitudeY)
                     If FP > -1 Then
                         lstBaseStations.Items(FP).Selected = True
@@ -640,7 +640,9 @@ Partial Public Class frmVision
             Case "DragStart"
                 ' White is the overlay's TransparencyKey, so clearing to white makes the whole
                 ' overlay see-through while the map is dragged.
-                newform.CreateGraphics.Clear(Color.White)
+                Using FormGraphics As Graphics = newform.CreateGraphics
+                    FormGraphics.Clear(Color.White)
+                End Using
             Case "DragEnd"
                 If bSkipRedraw = False Then
                     SetDrawWindow()

@@ -458,13 +458,17 @@ Partial Public Class frmVision
             ' The spectrogram form may already be closed, so it is cleared only while it still
             ' exists.
             If Not .IsDisposed Then
-                .pctrSpectrogram.CreateGraphics.Clear(Color.Black)
+                Using SpectrogramGraphics As Graphics = .pctrSpectrogram.CreateGraphics
+                    SpectrogramGraphics.Clear(Color.Black)
+                End Using
                 .pctrSpectrogram.Height = 1
             End If
         End With
         LogFileLoaded = False
         UnSavedData = False
-        newform.CreateGraphics.Clear(Color.White)
+        Using FormGraphics As Graphics = newform.CreateGraphics
+            FormGraphics.Clear(Color.White)
+        End Using
         MinPower = -100 'dBm
         MaxPower = 0 'dBm
         UnSavedData = False

@@ -112,20 +112,20 @@ Partial Public Class frmVision
                         ' Bar centre plus 2. pnlPower_MouseDown hit-tests the pointer with the
                         ' same formula, so both must change together.
                         Xpos = PointSelector * DataWidth + DataWidth / 2 + 2
-                        TargetGraphics.DrawLine(New Pen(Color.Yellow, 1),
+                        TargetGraphics.DrawLine(Pens.Yellow,
                                                 Xpos, 0, Xpos, pnlPower.Height)
                     End If
 
                     If MaxY < 1000 Then
-                        TargetGraphics.DrawLine(New Pen(Color.LightYellow, 1), 4, MaxY, pnlPower.Width - 8, MaxY)
+                        TargetGraphics.DrawLine(Pens.LightYellow, 4, MaxY, pnlPower.Width - 8, MaxY)
                         If ShowLevelAdjustment Then
                             ' pnlPower_MouseDown also reads MaxPowerLine to decide whether a press
                             ' grabs the level line.
                             MaxPowerLine = pnlPower.Height * (1 - ((MaxPowerActual - MaxPowerOffset4Calc - MinPower) / (MaxPower - MinPower)))
                             If PowerBarMouseMode = MouseModes.Power Then
-                                TargetGraphics.DrawLine(New Pen(Color.LightBlue, 1), 4, MaxPowerLine, pnlPower.Width - 8, MaxPowerLine)
+                                TargetGraphics.DrawLine(Pens.LightBlue, 4, MaxPowerLine, pnlPower.Width - 8, MaxPowerLine)
                             Else
-                                TargetGraphics.DrawLine(New Pen(Color.Blue, 1), 4, MaxPowerLine, pnlPower.Width - 8, MaxPowerLine)
+                                TargetGraphics.DrawLine(Pens.Blue, 4, MaxPowerLine, pnlPower.Width - 8, MaxPowerLine)
                             End If
                         End If
                     End If
@@ -137,7 +137,7 @@ Partial Public Class frmVision
                                 ' Short ticks at the bottom mark the indices held in Lines, drawn
                                 ' only when there are at least two.
                                 Xpos = Lines(i) * DataWidth + DataWidth / 2
-                                TargetGraphics.DrawLine(New Pen(Color.Blue, 1), Xpos, pnlPower.Height, Xpos, pnlPower.Height - 12)
+                                TargetGraphics.DrawLine(Pens.Blue, Xpos, pnlPower.Height, Xpos, pnlPower.Height - 12)
                             Next i
                         End If
                     End If
@@ -203,7 +203,7 @@ Partial Public Class frmVision
 
                     If PointSelector > -1 Then
                         Xpos = PointSelector * DataWidth + DataWidth / 2 + 2
-                        TargetGraphics.DrawLine(New Pen(Color.Yellow, 1),
+                        TargetGraphics.DrawLine(Pens.Yellow,
                                                 Xpos, 0, Xpos, pnlPower.Height)
                     End If
 
@@ -250,12 +250,12 @@ Partial Public Class frmVision
                         End If
                         'Draw threshold
                         Ypos = pnlPower.Height * (1 - ((SpectrumClearingThreshold - MinPower) / (MaxPower - MinPower)))
-                        TargetGraphics.DrawLine(New Pen(Color.LightYellow, 1), 4, Ypos, pnlPower.Width - 8, Ypos)
+                        TargetGraphics.DrawLine(Pens.LightYellow, 4, Ypos, pnlPower.Width - 8, Ypos)
                     Next i
 
                     If PointSelector > -1 Then
                         Xpos = PointSelector * DataWidth + DataWidth / 2 + 2
-                        TargetGraphics.DrawLine(New Pen(Color.Yellow, 1),
+                        TargetGraphics.DrawLine(Pens.Yellow,
                                                 Xpos, 0, Xpos, pnlPower.Height)
                     End If
 
@@ -277,7 +277,11 @@ Partial Public Class frmVision
             BackBrush.Dispose()
         End If
         ' Everything is drawn into the bitmap first and copied to the panel in one step.
-        If Not pnlPower.IsDisposed Then pnlPower.CreateGraphics.DrawImage(bmpTarget, 0, 0)
+        If Not pnlPower.IsDisposed Then
+            Using PanelGraphics As Graphics = pnlPower.CreateGraphics
+                PanelGraphics.DrawImage(bmpTarget, 0, 0)
+            End Using
+        End If
         If SelectionRight > SelectionLeft AndAlso SelectionLeft > -1 Then
             ' With a drag selection this shows the span Right - Left; otherwise it shows all
             ' readings.
@@ -378,11 +382,14 @@ Partial Public Class frmVision
         If Not pnlColorScale.IsDisposed Then
             If OperationMode = Modes.SpectrumClearing Then
                 pnlColorScale.Width = 0
+                ScaleFont.Dispose()
                 Exit Sub
             End If
 
             Dim ColorScaleWidth As Integer
-            ColorScaleWidth = pnlColorScale.CreateGraphics.MeasureString(" -100 ", ScaleFont).Width + 8
+            Using ScaleGraphics As Graphics = pnlColorScale.CreateGraphics
+                ColorScaleWidth = ScaleGraphics.MeasureString(" -100 ", ScaleFont).Width + 8
+            End Using
             pnlColorScale.Width = ColorScaleWidth
 
             Dim bmpTarget As Bitmap = New Bitmap(pnlColorScale.ClientSize.Width, pnlColorScale.ClientSize.Height)

@@ -339,9 +339,13 @@ Partial Public Class frmVision
             Panel1.Visible = False
             LoadBaseStationsFromServer()
             StopLiveThread = False
-            ' The thread is not kept; StopLiveThread is the only handle for ending it.
-            Dim LiveThread As New Threading.Thread(AddressOf CollectLiveTraces)
-            LiveThread.Start()
+            ' The thread is kept only so a second call does not start another while it still
+            ' runs; StopLiveThread is the only handle for ending it.
+            Static LiveThread As Threading.Thread
+            If IsNothing(LiveThread) OrElse Not LiveThread.IsAlive Then
+                LiveThread = New Threading.Thread(AddressOf CollectLiveTraces)
+                LiveThread.Start()
+            End If
         Else
             StopLiveThread = True
             pnlBaseStations.Visible = False
