@@ -77,8 +77,8 @@ Public Class frmGPSConfig
             End If
 
             ' PortName is empty when no adapter was found, and SerialPort rejects an empty name.
-            ' The Catch then leaves the button on "Start" and returns False, so no thread is
-            ' started.
+            ' The Catch then sets the stop flag back, leaves the button on "Start" and returns
+            ' False, so no thread is started.
             Sam.Comport.PortName = PortName
             Sam.Comport.BaudRate = BaudRate
             Sam.Comport.DataBits = DataBits
@@ -88,6 +88,7 @@ Public Class frmGPSConfig
             PortConfigOK = True
 
         Catch ex As Exception
+            Sam.StopExternalGPS = True
             bttnTest.Text = "Start"
         End Try
         Return PortConfigOK

@@ -161,7 +161,7 @@ Public Class frmImportBS
                 Next
                 .Vertices.AddVertice(cLon, cLat)
 
-                For Each angle As Single In {210, 240, 250, 250, 270}  'left arc
+                For Each angle As Single In {210, 230, 240, 250, 270}  'left arc
                     Dim ang As Double = angle + cDirection
                     .Vertices.AddVertice(cLon + BSMarkerRadius * Math.Sin(ang * Math.PI / 180), cLat + BSMarkerRadius * Math.Cos(ang * Math.PI / 180))
                 Next

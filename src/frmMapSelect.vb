@@ -83,6 +83,8 @@ Public Class frmMapSelect
                 Catch ex As Exception
                 End Try
             Next
+            MyMap.ClearShapeFiles()
+            MyMap.Dispose()
         End If
 
         GetMapList = vMapNames

@@ -19,6 +19,7 @@ Partial Public Class frmSetupWizard
                 Dim info As VoiceInfo = voice.VoiceInfo
                 dropdownVoices.Items.Add(info.Name)
             Next
+            synthesizer.Dispose()
             ' Setting SelectedIndex to 0 on an empty list throws, so only select when at least one
             ' voice was found.
             If dropdownVoices.Items.Count > 0 Then

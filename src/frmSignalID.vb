@@ -181,7 +181,9 @@ Public Class frmSignalID
                         Dim ASCII As New System.Text.ASCIIEncoding()
                         Dim PropItems As PropertyItem() = bmp.PropertyItems
                         Dim SlideTitle As String = ""
-                        If PropItems.Length > 0 Then SlideTitle = ASCII.GetString(PropItems(0).Value).Replace(vbNullChar, " ").Trim()
+                        ' The suggested title is the EXIF image description, tag 0x010E.
+                        Dim Description As PropertyItem = Array.Find(PropItems, Function(p) p.Id = &H10E)
+                        If Description IsNot Nothing Then SlideTitle = ASCII.GetString(Description.Value).Replace(vbNullChar, " ").Trim()
 
                         ' A cancelled or empty title skips that file.
                         SlideTitle = InputBox("Enter a title for this slide.", "Add a Slide", SlideTitle)

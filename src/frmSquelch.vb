@@ -55,6 +55,8 @@ Public Class frmSquelch
                 txtSquelch.Text = (TrackBar.Maximum / 10.0).ToString("F2")
                 TrackBar.Value = TrackBar.Maximum
                 msg = String.Format("Value set above maximum allowed. ({0:F2} {1})", (TrackBar.Maximum / 10.0), Label1.Text)
+            Else
+                TrackBar.Value = CInt(SquelchInput * 10)
             End If
 
         Else

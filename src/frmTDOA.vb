@@ -27,6 +27,7 @@ Public Class frmTDOA
     Private Sub frmTDOA_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Save default settings
         Dim Parent As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\Vision\Hunter\TDOA")
+        Parent.Close()
 
         'Retrieve saved settings
         Parent = Registry.CurrentUser.OpenSubKey("Software\Vision\Hunter\TDOA", False)

@@ -40,8 +40,12 @@ Public Class frmUpgrade
         Dim client As New WebClient()
         DownloadFile = Path.GetTempPath() & "MX280007A_V2024.10.1_Release_Notes.pdf"
 
-        client.DownloadFile("http://softwareupdates.example/en-us/MX280007A_V2024.10.1_Release_Notes.pdf", DownloadFile)
-        System.Diagnostics.Process.Start(DownloadFile)
+        Try
+            client.DownloadFile("http://softwareupdates.example/en-us/MX280007A_V2024.10.1_Release_Notes.pdf", DownloadFile)
+            System.Diagnostics.Process.Start(DownloadFile)
+        Catch ex As Exception
+            MsgBox("Could not get the release notes." & vbCrLf & vbCrLf & ex.Message, vbCritical, Sam.AppName)
+        End Try
 
     End Sub
 
@@ -68,7 +72,7 @@ Public Class frmUpgrade
 
         Timer1.Stop()
 
-        lblStatus.Text = "Download complete. Click Install to continue."
+        lblStatus.Text = If(File.Exists(InstallFilename), "Download complete. Click Install to continue.", "Download failed. Download new MX280007A software from www.vendor.example.")
 
     End Sub
 
@@ -93,8 +97,12 @@ Public Class frmUpgrade
     Private Sub DownloadAFile()
         ' Retrieve the web clientwebReq.
         Dim client As New System.Net.WebClient
-        ' Download the Web resource.
-        client.DownloadFile(DownloadFile, InstallFilename)
+        ' Download the Web resource. WebClient deletes the file when the download fails, and the
+        ' caller reports the missing file.
+        Try
+            client.DownloadFile(DownloadFile, InstallFilename)
+        Catch ex As Exception
+        End Try
     End Sub
 
     Friend Function CheckTime() As Boolean

@@ -708,7 +708,7 @@ Partial Public Class frmVision
                             Else
                                 Y = X(jndx).Split(","c)
                             End If
-                            AllData &= Y(0).Substring(0, Y(0).IndexOf(".") + 2)
+                            AllData &= If(Y(0).IndexOf(".") < 0, Y(0), Y(0).Substring(0, Math.Min(Y(0).IndexOf(".") + 2, Y(0).Length)))
                             For indx2 As Integer = 1 To Y.Length - 1
                                 ' Values with no "." after the first character are dropped. A
                                 ' value that fails to cut ends the rest of that segment.

@@ -153,7 +153,9 @@ Partial Public Class frmVision
                             Dim ScreenUpperLeftCorner As Point = newform.PointToScreen(Panel1Offset)
                             ScreenUpperLeftCorner.X = CInt(ScreenMultiplier * ScreenUpperLeftCorner.X)
                             ScreenUpperLeftCorner.Y = CInt(ScreenMultiplier * ScreenUpperLeftCorner.Y)
-                            newform.CreateGraphics().FillRectangle(New SolidBrush(Color.White), Panel1Offset.X - 1, Panel1Offset.Y - 1, PrintArea.Width, PrintArea.Height)
+                            Using FormSurface As Graphics = newform.CreateGraphics()
+                                FormSurface.FillRectangle(Brushes.White, Panel1Offset.X - 1, Panel1Offset.Y - 1, PrintArea.Width, PrintArea.Height)
+                            End Using
                             PrintSurface2.CopyFromScreen(ScreenUpperLeftCorner.X, ScreenUpperLeftCorner.Y, 0, 0, drawRaster1.Size)
 
                             '3. Compute Average Power
@@ -246,6 +248,7 @@ Partial Public Class frmVision
 
                             PrintSurface1.DrawImage(drawRaster1, Panel1Offset.X, Panel1Offset.Y, _
                                                      PrintArea.Width, PrintArea.Height)
+                            PrintSurface2.Dispose()
                             drawRaster1.Dispose() 'Remove Bitmap from memory
                         End If
 
@@ -316,7 +319,9 @@ Partial Public Class frmVision
                                         Dim ScreenUpperLeftCorner As Point = newform.PointToScreen(Panel1Offset)
                                         ScreenUpperLeftCorner.X = CInt(ScreenMultiplier * ScreenUpperLeftCorner.X)
                                         ScreenUpperLeftCorner.Y = CInt(ScreenMultiplier * ScreenUpperLeftCorner.Y)
-                                        newform.CreateGraphics().FillRectangle(New SolidBrush(Color.White), Panel1Offset.X - 1, Panel1Offset.Y - 1, PrintArea.Width, PrintArea.Height)
+                                        Using FormSurface As Graphics = newform.CreateGraphics()
+                                            FormSurface.FillRectangle(Brushes.White, Panel1Offset.X - 1, Panel1Offset.Y - 1, PrintArea.Width, PrintArea.Height)
+                                        End Using
                                         PrintSurface2.CopyFromScreen(ScreenUpperLeftCorner.X, ScreenUpperLeftCorner.Y, 0, 0, drawRaster1.Size)
 
                                         '3. Compute grid cell size
@@ -386,7 +391,9 @@ Partial Public Class frmVision
                                     Dim ScreenUpperLeftCorner As Point = newform.PointToScreen(Panel1Offset)
                                     ScreenUpperLeftCorner.X = CInt(ScreenMultiplier * ScreenUpperLeftCorner.X)
                                     ScreenUpperLeftCorner.Y = CInt(ScreenMultiplier * ScreenUpperLeftCorner.Y)
-                                    newform.CreateGraphics().FillRectangle(New SolidBrush(Color.White), Panel1Offset.X - 1, Panel1Offset.Y - 1, Size1.Width, Size1.Height)
+                                    Using FormSurface As Graphics = newform.CreateGraphics()
+                                        FormSurface.FillRectangle(Brushes.White, Panel1Offset.X - 1, Panel1Offset.Y - 1, Size1.Width, Size1.Height)
+                                    End Using
                                     Dim PrintArea As New Size(CInt(ScreenMultiplier * Size1.Width), CInt(ScreenMultiplier * Size1.Height))
                                     If (PrintArea.Height < 4000) AndAlso (PrintArea.Width < 4000) Then
                                         PrintSurface2.CopyFromScreen(ScreenUpperLeftCorner.X, ScreenUpperLeftCorner.Y, 0, 0, PrintArea)
@@ -440,6 +447,7 @@ Partial Public Class frmVision
                                                 PrintSurface2.FillPie(MyBrush2, 0, 0, ScreenMultiplier * 2 * Displayed_Radius, ScreenMultiplier * 2 * Displayed_Radius, 5 * Count2 - 90, 5.0!)
                                             End If
                                         Next
+                                        MyBrush2.Dispose()
                                         PrintSurface1.DrawImage(drawRaster1, Panel1Offset.X, Panel1Offset.Y, Size1.Width, Size1.Height)
                                     End If
                                     PrintSurface2.Dispose()
@@ -819,7 +827,9 @@ Partial Public Class frmVision
             Else
                 ' The finished overlay is copied to newform in one DrawImage, and any failure is
                 ' only written to the console.
-                newform.CreateGraphics().DrawImage(DrawImage1, 0, 0)
+                Using FormSurface As Graphics = newform.CreateGraphics()
+                    FormSurface.DrawImage(DrawImage1, 0, 0)
+                End Using
             End If
         Catch ex As Exception
             Console.WriteLine("3. " & ex.Message)

@@ -93,7 +93,7 @@ Partial Public Class frmVision
                     If PlayAudioTones Then osc.Frequency = GetNote(MaxPwr)
                     ' A "<TraceImage" line directly after a reading holds that reading's trace as
                     ' Base64.
-                    If ReplayIndex + 1 < TheLines.Length - 1 AndAlso TheLines(ReplayIndex + 1).StartsWith("<TraceImage") Then
+                    If ReplayIndex + 1 < TheLines.Length AndAlso TheLines(ReplayIndex + 1).StartsWith("<TraceImage") Then
                         Dim ImageString = TheLines(ReplayIndex + 1).Substring("<TraceImage".Length())
                         ' Removes the last two characters and surrounding spaces from the payload.
                         ' This only happens when more than three characters remain after the

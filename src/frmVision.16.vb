@@ -185,6 +185,8 @@ Partial Public Class frmVision
                                           & "and verify that the data server is up and running.", MsgBoxStyle.Critical, AppName)
             Console.WriteLine("7. " & ex.Message)
             Return ""
+        Finally
+            client.Close()
         End Try
     End Function
 
@@ -232,6 +234,7 @@ Partial Public Class frmVision
                                           & "and verify that the data server is up and running.", MsgBoxStyle.Critical, AppName)
             Console.WriteLine("8. " & ex.Message)
         End Try
+        client.Close()
 
         Return bytesToRead
 

@@ -191,7 +191,7 @@ Partial Public Class frmVision
                         ' One array slot for each whole pair. A pair that fails to parse leaves
                         ' its slot at the default PointF.
                         ReDim Points(((LatLngList.Length \ 2) - 1))
-                        For Index As Integer = 0 To LatLngList.Length - 1 Step 2
+                        For Index As Integer = 0 To LatLngList.Length - 2 Step 2
                             If Single.TryParse(LatLngList(Index), Lng) AndAlso Single.TryParse(LatLngList(Index + 1), Lat) Then
                                 Points(Index \ 2) = New PointF(Lng, Lat)
                                 ' The centre accumulates every parsed arc point across all three
@@ -207,7 +207,7 @@ Partial Public Class frmVision
                         Estimate.TDOA_Point(2) = New PointF(Lng, Lat)
                         LatLngList = GetXMLValue(XML, "Path_2").Split(CChar(","))
                         ReDim Points(((LatLngList.Length \ 2) - 1))
-                        For Index As Integer = 0 To LatLngList.Length - 1 Step 2
+                        For Index As Integer = 0 To LatLngList.Length - 2 Step 2
                             If Single.TryParse(LatLngList(Index), Lng) AndAlso Single.TryParse(LatLngList(Index + 1), Lat) Then
                                 Points(Index \ 2) = New PointF(Lng, Lat)
                                 Center.X += Lng
@@ -221,7 +221,7 @@ Partial Public Class frmVision
                         Estimate.TDOA_Point(3) = New PointF(Lng, Lat)
                         LatLngList = GetXMLValue(XML, "Path_3").Split(CChar(","))
                         ReDim Points(((LatLngList.Length \ 2) - 1))
-                        For Index As Integer = 0 To LatLngList.Length - 1 Step 2
+                        For Index As Integer = 0 To LatLngList.Length - 2 Step 2
                             If Single.TryParse(LatLngList(Index), Lng) AndAlso Single.TryParse(LatLngList(Index + 1), Lat) Then
                                 Points(Index \ 2) = New PointF(Lng, Lat)
                                 Center.X += Lng

@@ -428,7 +428,8 @@ Partial Public Class frmVision
             Panel1.SendToBack()
             MenuStrip1.SendToBack()
             StatusStrip1.SendToBack()
-            CreateGraphics.Clear(Me.BackColor)
+            Dim FormSurface As Graphics = CreateGraphics()
+            FormSurface.Clear(Me.BackColor)
             SetButtonSize(Sam.ButtonSize)
             pctrFullScreenTrace.Left = Me.Panel1.Width + 2
             ' CInt(True) is -1 in VB, so subtracting CInt(Visible) times the height moves the
@@ -440,7 +441,8 @@ Partial Public Class frmVision
 
             ' When the status text plus 30 px no longer fits, all six status labels are hidden
             ' together.
-            Dim CritWidth As Integer = CInt(Me.CreateGraphics.MeasureString(ToolStripStatusLabel1.Text, ToolStripStatusLabel1.Font).Width) + 30
+            Dim CritWidth As Integer = CInt(FormSurface.MeasureString(ToolStripStatusLabel1.Text, ToolStripStatusLabel1.Font).Width) + 30
+            FormSurface.Dispose()
             lblTestTime.Visible = True
             lblDriveTime.Visible = True
             lblSelectionIndex.Visible = True

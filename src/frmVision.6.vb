@@ -507,7 +507,7 @@ Partial Public Class frmVision
                 ' height 200 and Y 50 give -40. With MaxPowerActual -30 the offset is 10.
                 MaxPowerOffset4Calc = MaxPowerActual - (MaxPower + CSng(e.Y / pnlPower.Height) * (MinPower - MaxPower))
                 MaxPowerOffset4Calc = Min(MaxPowerActual - MinPowerActual, MaxPowerOffset4Calc)
-                If MaxPowerOffset4Calc > MaxPowerActual - MinPower Then MaxPowerOffset4Calc = MinPower - MaxPowerActual
+                If MaxPowerOffset4Calc > MaxPowerActual - MinPower Then MaxPowerOffset4Calc = MaxPowerActual - MinPower
                 ' The line never sits above the strongest reading.
                 If MaxPowerOffset4Calc < 0 Then MaxPowerOffset4Calc = 0
                 tmrUpdateBars.Interval = 200

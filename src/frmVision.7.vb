@@ -183,7 +183,7 @@ Partial Public Class frmVision
             ' go first. The last live entry is moved into the hole, so order is not kept.
             ' Gives up after 2 * TempLines picks in a row that drop nothing.
             Do While TempLines > MaxCount
-                RNDNum = CInt(Rnd() * TempLines)
+                RNDNum = Int(Rnd() * TempLines)
                 If RNDNum < LinePower.Length AndAlso LinePower(RNDNum) < Rnd() Then
                     ' Reduce our count until we meet our budget
                     LinePower(RNDNum) = LinePower(TempLines - 1)

@@ -262,7 +262,7 @@ Partial Public Class frmVision
                 If MapIsGood() Then
                     ' Web maps are always reset to zoom 12 here.
                     Me.MapZoomLevel = 12
-                    If Coords.Y <> 0 And Coords.Y <> 0 Then
+                    If Coords.Y <> 0 And Coords.X <> 0 Then
                         wbMap.Document.InvokeScript("PanMap", New Object() {Coords.Y, Coords.X, MapZoomLevel})
                         Success = True
                     Else
@@ -270,7 +270,7 @@ Partial Public Class frmVision
                     End If
                 End If
             Case MapSources.OpenSource
-                If Coords.Y <> 0 And Coords.Y <> 0 Then
+                If Coords.Y <> 0 And Coords.X <> 0 Then
                     Dim newCenterPoint As New PointD(Coords.X, Coords.Y)
                     For i = 0 To 0
                         Dim existingcenterpt As PointD = Me.easyGISMap.CentrePoint2D
