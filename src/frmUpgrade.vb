@@ -40,8 +40,12 @@ Public Class frmUpgrade
         Dim client As New WebClient()
         DownloadFile = Path.GetTempPath() & "MX280007A_V2024.10.1_Release_Notes.pdf"
 
-        client.DownloadFile("http://softwareupdates.example/en-us/MX280007A_V2024.10.1_Release_Notes.pdf", DownloadFile)
-        System.Diagnostics.Process.Start(DownloadFile)
+        Try
+            client.DownloadFile("http://softwareupdates.example/en-us/MX280007A_V2024.10.1_Release_Notes.pdf", DownloadFile)
+            System.Diagnostics.Process.Start(DownloadFile)
+        Catch ex As Exception
+            MsgBox("Could not get the release notes." & vbCrLf & vbCrLf & ex.Message, vbCritical, Sam.AppName)
+        End Try
 
     End Sub
 
