@@ -86,7 +86,8 @@ Public Class LogTests
                           "51.7; -0.14" & vbTab & "x" & vbTab & "strong", "51° 30' 10.80"" S; 0° 7' 22.80"" E" & vbTab & "x" & vbTab & "-45",
                           "<TraceData -80.5,-81.5 />", "0; 0" & vbTab & "x" & vbTab & "-40"})
         Dim main As frmVision = LogHelp.Start()
-        Ui.Raise(main, "OnDragDrop", New DragEventArgs(New DataObject(DataFormats.FileDrop, {log}), 0, 10, 10, DragDropEffects.Copy, DragDropEffects.Copy))
+        Dim drop = Function(file As String) Ui.WithDialogs(Sub() Ui.Raise(main, "OnDragDrop", New DragEventArgs(New DataObject(DataFormats.FileDrop, {file}), 0, 10, 10, DragDropEffects.Copy, DragDropEffects.Copy)), Sub(f) Ui.Click(f, "OK"))
+        drop(log)
         Assert.Equal({frmVision.Modes.SpectrumClearing, -55.5!, 433.5!}, {Ui.Field(main, "OperationMode"), Ui.Field(main, "SpectrumClearingThreshold"), Sam.TraceCenter})
         ' Decimal commas, ", " between latitude and longitude, DMS text with S/E; the point with no
         ' position, the one at -200 dBm and the one with no number are left out, and so is the
@@ -104,7 +105,6 @@ Public Class LogTests
         Dim web As String = Path.Combine(Ui.TempFolder(), "web.log"), broken As String = Path.Combine(Path.GetDirectoryName(web), "broken.zip")
         File.WriteAllLines(web, {"Map Source: Google", "51.5; -0.12" & vbTab & "x" & vbTab & "-60"})
         File.WriteAllText(broken, "not an archive")
-        Dim drop = Function(file As String) Ui.WithDialogs(Sub() Ui.Raise(main, "OnDragDrop", New DragEventArgs(New DataObject(DataFormats.FileDrop, {file}), 0, 10, 10, DragDropEffects.Copy, DragDropEffects.Copy)), Sub(f) Ui.Click(f, "OK"))
         Assert.Empty(drop(web))
         Assert.Equal(frmVision.MapSources.Google, Ui.Field(main, "MapSource"))
         Assert.Single(drop(broken))
