@@ -175,7 +175,7 @@ Public Class frmSignalID
             If e.Data.GetDataPresent(DataFormats.FileDrop, False) Then
                 Dim FileList As String() = e.Data.GetData(DataFormats.FileDrop)
                 For Each fileName As String In FileList
-                    ' An unreadable image skips only that file; the rest are still added and saved.
+                    ' An unreadable image is reported and skipped; the rest are still added and saved.
                     Try
                         If fileName.EndsWith(".jpg", StringComparison.CurrentCultureIgnoreCase) Then
                             Dim bmp1 As New Bitmap(fileName)
@@ -202,6 +202,7 @@ Public Class frmSignalID
                             End If
                         End If
                     Catch ex As Exception
+                        Sam.ShowMessage(fileName & vbCrLf & ex.Message, MsgBoxStyle.Critical, Sam.AppName)
                     End Try
                 Next
                 Call SaveSlideList()

@@ -243,8 +243,8 @@ Partial Public Class frmVision
 
 #Region "Load and Save Settings"
     Private Sub LoadSettings()
+        Dim srkRegKey As Microsoft.Win32.RegistryKey = Nothing
         Try
-            Dim srkRegKey As Microsoft.Win32.RegistryKey
 
             srkRegKey = Registry.CurrentUser.CreateSubKey("Software\Vision\Hunter")
             srkRegKey.Close()
@@ -367,12 +367,12 @@ Partial Public Class frmVision
 
             Option0017 = srkRegKey.GetValue("SecureConnection", Option0017)
 
-            srkRegKey.Close()
-
         Catch ex As Exception
             ' Any exception stops loading. Values already read stay applied, and the rest keep
             ' their current values.
             Console.WriteLine("9. " & ex.Message)
+        Finally
+            If Not IsNothing(srkRegKey) Then srkRegKey.Close()
         End Try
     End Sub
 
