@@ -1,7 +1,7 @@
 Imports System.Globalization
 Imports VisionHunter
 
-''' <summary>The power graph, its keys and buttons, and the trace panel (issue 7).</summary>
+''' <summary>The power graph, its keys and buttons, and the trace panel.</summary>
 Public Class GraphTests
     Inherits MainWindowTest
     ''' <summary>Points some metres apart going north, with the given powers.</summary>

@@ -2,7 +2,7 @@ Imports System.Globalization
 Imports System.Text.RegularExpressions
 Imports VisionHunter
 
-''' <summary>Log files, replay, KML export, location estimates and screen capture (issue 7).</summary>
+''' <summary>Log files, replay, KML export, location estimates and screen capture.</summary>
 Public Class LogTests
     Inherits MainWindowTest
     <Fact>
