@@ -103,15 +103,15 @@ Public Class FrmMsgBox
 
             ' Assign an icon.
             Select Case Icon
-                Case &H40 ' Information
+                Case MsgBoxStyle.Information
                     ' Indexes follow the ImageList key order: 0 Critical, 1 Exclamation, 2 Info, 3
                     ' Question.
                     pctrLogo.BackgroundImage = ImageList.Images(2)
-                Case &H30 ' Exclamation
+                Case MsgBoxStyle.Exclamation
                     pctrLogo.BackgroundImage = ImageList.Images(1)
-                Case &H20 ' Question
+                Case MsgBoxStyle.Question
                     pctrLogo.BackgroundImage = ImageList.Images(3)
-                Case &H10 ' Critical
+                Case MsgBoxStyle.Critical
                     pctrLogo.BackgroundImage = ImageList.Images(0)
                 Case Else ' No icon
                     ' A style without an icon still shows the Info image.

@@ -118,7 +118,7 @@ Public Class frmUpgrade
             Registry.CurrentUser.CreateSubKey("Software\Vision\Hunter").Close()
             Dim TimeCheck As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Vision\Hunter", False) ' read registry based on key path.
             ' retrieve the value, ("item name", if not exist create value)
-            LastCheck = TimeCheck.GetValue("LastUpdateCheck", DateSerial(Now.Year, Now.Month, Now.Day - 14))
+            LastCheck = TimeCheck.GetValue("LastUpdateCheck", DateSerial(Now.Year, Now.Month, Now.Day - WaitTime))
             TimeCheck.Close()
 
             DoCheck = DateDiff(DateInterval.Day, LastCheck, Now) >= WaitTime

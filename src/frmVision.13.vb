@@ -341,7 +341,7 @@ Partial Public Class frmVision
             If MobileLatitude <> -1 AndAlso MobileLongitude <> -1 AndAlso Not IsNothing(wbMap.Document) Then
                 ' PanMap takes degrees plus the zoom level, while the mobile position is stored in
                 ' radians.
-                Dim values() As Object = {180.0 * MobileLatitude / 3.141592653589793, 180.0 * MobileLongitude / 3.141592653589793, MapZoomLevel}
+                Dim values() As Object = {180.0 * MobileLatitude / Math.PI, 180.0 * MobileLongitude / Math.PI, MapZoomLevel}
                 wbMap.Document.InvokeScript("PanMap", values)
             End If
         Else
@@ -368,7 +368,7 @@ Partial Public Class frmVision
             MapFileViewer.Visible = False
             CalcLocation(True)
             If MobileLatitude <> -1 AndAlso MobileLongitude <> -1 AndAlso Not IsNothing(wbMap.Document) Then
-                Dim values() As Object = {180.0 * MobileLatitude / 3.141592653589793, 180.0 * MobileLongitude / 3.141592653589793, MapZoomLevel}
+                Dim values() As Object = {180.0 * MobileLatitude / Math.PI, 180.0 * MobileLongitude / Math.PI, MapZoomLevel}
                 wbMap.Document.InvokeScript("PanMap", values)
             End If
         Else

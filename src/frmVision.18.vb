@@ -133,7 +133,7 @@ Partial Public Class frmVision
 
         frmWizard.txtIPAddress.Text = ConnectionIP
 
-        If ConnectionMode = 0 Then
+        If ConnectionMode = ConnectionTypes.USB Then
             frmWizard.radioEthernet.Enabled = False
         Else
             frmWizard.radioUSB.Enabled = False

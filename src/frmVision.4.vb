@@ -229,11 +229,9 @@ Partial Public Class frmVision
                     Return
                 End If
             ElseIf UnSavedData Then
-                ' The style flags add up: vbOKCancel (1) plus vbAbortRetryIgnore (2) gives 3,
-                ' which is vbYesNoCancel. Yes saves, Cancel keeps the form open, and No closes
-                ' without saving.
+                ' Yes saves, Cancel keeps the form open, and No closes without saving.
                 Dim SaveResponse As MsgBoxResult = ShowMessage("You have unsaved data." & vbCrLf &
-                                                               "Do you want to save the data before exiting?", vbOKCancel + vbAbortRetryIgnore + vbInformation, AppName)
+                                                               "Do you want to save the data before exiting?", vbYesNoCancel + vbInformation, AppName)
                 If SaveResponse = MsgBoxResult.Yes Then
                     SaveLogFileToolStripMenuItem_Click(sender, e)
                 ElseIf SaveResponse = MsgBoxResult.Cancel Then
@@ -526,9 +524,7 @@ Partial Public Class frmVision
         ' The pause is done first so collection stops while the dialog is open.
         boolRestoreTraceMode = False
         bttnPause_Click(New Object, New System.EventArgs)
-        ' The style flags add up: vbOKCancel (1) plus vbYesNo (4) gives 5, which is vbRetryCancel,
-        ' so the only answers are Retry and Cancel. That is why the reply is compared with
-        ' vbRetry.
+        ' The only answers are Retry and Cancel.
         Dim Response = ShowMessage("The Rendalor Spectrum Analyzer is no longer connected or accessible." & vbCrLf &
                                    "Please check the USB connection and make sure the instrument is still operating." & vbCrLf & vbCrLf &
                                    ErrorMessage & vbCrLf & vbCrLf &
@@ -536,7 +532,7 @@ Partial Public Class frmVision
                                    "Please note: When plugging in the USB cable, it will take several seconds" & vbCrLf &
                                    "before Windows recognizes the instrument and initializes the driver." & vbCrLf &
                                    "Pressing 'Retry' before Windows has initialized the driver will result" & vbCrLf &
-                                   "in seeing similar warning messages because of miscommunication.", vbOKCancel + vbYesNo + vbCritical, "Spectrum Analyzer Not Responding!")
+                                   "in seeing similar warning messages because of miscommunication.", vbRetryCancel + vbCritical, "Spectrum Analyzer Not Responding!")
         If Response = vbRetry Then
             Dim lblLookingForInstrument As New Label
             lblLookingForInstrument.Font = New Font("Arial", 14, FontStyle.Bold)
@@ -661,8 +657,8 @@ Partial Public Class frmVision
         ' Small sine and cosine terms plus fixed offsets shift a point into Baidu's coordinate
         ' system. BD2GoogleCoordinates applies the same terms in reverse, which only approximately
         ' undoes this. X is longitude and Y is latitude.
-        Dim X As Double = Math.Sqrt(Longitude * Longitude + Latitude * Latitude) + 0.00002 * Math.Sin(Latitude * (PI * 3000.0 / 180.0))
-        Dim theta As Double = Math.Atan2(Latitude, Longitude) + 0.000003 * Math.Cos(Longitude * (PI * 3000.0 / 180.0))
+        Dim X As Double = Math.Sqrt(Longitude * Longitude + Latitude * Latitude) + 0.00002 * Math.Sin(Latitude * x_pi)
+        Dim theta As Double = Math.Atan2(Latitude, Longitude) + 0.000003 * Math.Cos(Longitude * x_pi)
         Dim BDPoint As PointD
         BDPoint.X = X * Math.Cos(theta) + 0.0065
         BDPoint.Y = X * Math.Sin(theta) + 0.006
@@ -674,8 +670,8 @@ Partial Public Class frmVision
     Private Function BD2GoogleCoordinates(BDCoords As PointD) As PointD
         Dim tmpLongitude As Double = BDCoords.X - 0.0065
         Dim tmpLatitude As Double = BDCoords.Y - 0.006
-        Dim Z As Double = Math.Sqrt(tmpLongitude * tmpLongitude + tmpLatitude * tmpLatitude) - 0.00002 * Math.Sin(tmpLatitude * (PI * 3000.0 / 180.0))
-        Dim theta As Double = Math.Atan2(tmpLatitude, tmpLongitude) - 0.000003 * Math.Cos(tmpLongitude * (PI * 3000.0 / 180.0))
+        Dim Z As Double = Math.Sqrt(tmpLongitude * tmpLongitude + tmpLatitude * tmpLatitude) - 0.00002 * Math.Sin(tmpLatitude * x_pi)
+        Dim theta As Double = Math.Atan2(tmpLatitude, tmpLongitude) - 0.000003 * Math.Cos(tmpLongitude * x_pi)
         BD2GoogleCoordinates.X = Z * Math.Cos(theta)
         BD2GoogleCoordinates.Y = Z * Math.Sin(theta)
     End Function

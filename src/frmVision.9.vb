@@ -356,7 +356,7 @@ Partial Public Class frmVision
             Panel1.Visible = True
             SmoothData()
             UpdatePowerBars()
-            CalcLocation(1)
+            CalcLocation(True)
         End If
         If OperationMode = Modes.TDOA Then
             ' The TDOA window is reused unless it has been disposed.
