@@ -83,7 +83,7 @@ Public Class frmImportBS
             'Cycle through the rest of the records, make sure they contain the correct number of fields
             'and lon/lat values are numbers, and import all those records to the ListView control
             For i As Integer = 1 To Lines.Length - 1
-                fields = Lines(i).Split(CChar(sep))
+                fields = Lines(i).Split(sep)
                 ' Lines with fewer than three fields are skipped without notice. Fields beyond the
                 ' fourth are ignored.
                 If fields.Length >= 3 Then
@@ -138,7 +138,7 @@ Public Class frmImportBS
                 cDirection = rVal(BS.SubItems(3).Text)
                 ' The ring starts at the station and passes back through it between arcs, so each
                 ' station becomes one polygon with three lobes.
-                Dim CrLoc As ArcViewShapeFileDLL.Vertice = .Vertices.AddVertice(cLon, cLat)
+                .Vertices.AddVertice(cLon, cLat)
 
                 ' Sin drives longitude and cos drives latitude, so angles run clockwise from
                 ' north. For example, with direction 90 and angle 0, the point lands at cLon +

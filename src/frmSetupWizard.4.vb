@@ -488,8 +488,7 @@ Partial Public Class frmSetupWizard
             If sLine.Length > 2 Then
                 ' Only the first three characters are matched, so "MAXH" selects an item starting
                 ' "MAX". Replies of two characters or fewer leave the selection as it is.
-                Dim index As Integer = cmboTraceMode.FindString(sLine.Substring(0, 3))
-                cmboTraceMode.SelectedIndex = index
+                cmboTraceMode.SelectedIndex = cmboTraceMode.FindString(sLine.Substring(0, 3))
             End If
         Else
             Select Case cmboTraceMode.SelectedIndex
@@ -500,8 +499,7 @@ Partial Public Class frmSetupWizard
             End Select
             Dim sLine As String = Sam.SendSCPI("TRACe1:type?", True, 2000, False)
             If sLine.Length > 2 Then
-                Dim index As Integer = cmboTraceMode.FindString(sLine.Substring(0, 3))
-                cmboTraceMode.SelectedIndex = index
+                cmboTraceMode.SelectedIndex = cmboTraceMode.FindString(sLine.Substring(0, 3))
             End If
         End If
     End Sub
@@ -603,11 +601,9 @@ Partial Public Class frmSetupWizard
             End If
             Sam.Pause(3)
             Dim sLine As String = Sam.SendSCPI(SCPI & "?", True, 5000, False)
-            FormatBandwidth(sLine)
-            Dim index As Integer = cmbo.FindString(FormatBandwidth(sLine))
             ' A reply matching no item gives -1 and clears the selection. When CanTalk2Unit fails,
             ' nothing is sent and the combo keeps the user's pick.
-            cmbo.SelectedIndex = index
+            cmbo.SelectedIndex = cmbo.FindString(FormatBandwidth(sLine))
             boolUpdatingBW = False
         End If
         Sam.sUSBDevice = sTempUSBdeviceID

@@ -178,8 +178,6 @@ Public Class frmSignalID
                     ' An unreadable image is reported and skipped; the rest are still added and saved.
                     Try
                         If fileName.EndsWith(".jpg", StringComparison.CurrentCultureIgnoreCase) Then
-                            Dim bmp1 As New Bitmap(fileName)
-
                             Dim bmp As Bitmap = New Bitmap(fileName)
                             Dim ASCII As New System.Text.ASCIIEncoding()
                             Dim PropItems As PropertyItem() = bmp.PropertyItems
@@ -187,7 +185,7 @@ Public Class frmSignalID
                             ' The suggested title is the EXIF image description, tag 0x010E.
                             Dim Description As PropertyItem = Array.Find(PropItems, Function(p) p.Id = &H10E)
                             If Description IsNot Nothing Then SlideTitle = ASCII.GetString(Description.Value).Replace(vbNullChar, " ").Trim()
-                            bmp1.Dispose() : bmp.Dispose()
+                            bmp.Dispose()
 
                             ' A cancelled or empty title skips that file.
                             SlideTitle = InputBox("Enter a title for this slide.", "Add a Slide", SlideTitle)

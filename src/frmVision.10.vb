@@ -70,8 +70,7 @@ Partial Public Class frmVision
         ' MapFiles holds tab-separated paths and only the first is used. The caption gets that
         ' file's parent folder name, so "C:\Maps\Oslo\roads.shp" adds "(Oslo)".
         If easyGISMap.ShapeFileCount > 0 AndAlso MapFiles.Length > 0 Then
-            Dim tmpStr() As String = MapFiles.Split(vbTab)
-            Dim osmFile As String = tmpStr(0)
+            Dim osmFile As String = MapFiles.Split(vbTab)(0)
             If osmFile.Length > 0 AndAlso IO.Directory.Exists(IO.Path.GetDirectoryName(osmFile)) Then
                 Dim ary() As String = osmFile.Split("\"c)
                 If ary.Length > 1 Then
@@ -357,8 +356,7 @@ Partial Public Class frmVision
     Friend Function NotInSPA() As Boolean
         Dim retValue As Boolean = False
         If Sam.CurrentPlatform = Sam.SupportedPlatforms.Pepsi Then
-            Dim tmpStr As String = Sam.SendSCPI("INSTrument:NSELect?", True, 1000, False)
-            retValue = Not tmpStr.Trim = "1"
+            retValue = Not Sam.SendSCPI("INSTrument:NSELect?", True, 1000, False).Trim = "1"
         End If
         Return retValue
     End Function
@@ -396,9 +394,8 @@ Partial Public Class frmVision
     Friend Function NotInChannelPower() As Boolean
         Dim retValue As Boolean = False
         If Sam.CurrentPlatform = Sam.SupportedPlatforms.Pepsi Then
-            Dim tmpStr As String = Sam.SendSCPI("CONFigure?", True, 1000, False)
             ' The reply must equal "CHP" exactly. It is not trimmed.
-            retValue = Not tmpStr = "CHP"
+            retValue = Not Sam.SendSCPI("CONFigure?", True, 1000, False) = "CHP"
         End If
 
         Return retValue

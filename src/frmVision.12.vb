@@ -121,7 +121,7 @@ Partial Public Class frmVision
                         Dim PointX As Single
                         Dim PointY As Single
                         Dim ScreenMultiplier As Single = CSng(SystemDPI / PrintSurface1.DpiX)
-                        Size1 = CType(New Size(CInt(MapRectR - MapRectL), CInt(MapRectB - MapRectT)), Size)
+                        Size1 = New Size(CInt(MapRectR - MapRectL), CInt(MapRectB - MapRectT))
                         If (Size1.Height > 0) AndAlso (Size1.Width > 0) Then
                             Dim PrintArea As Size
                             Dim drawRaster1 As Bitmap
@@ -290,7 +290,7 @@ Partial Public Class frmVision
                             If ShowTemperatureGrid Then
                                 Dim ScreenMultiplier As Single
                                 ScreenMultiplier = CSng(SystemDPI / PrintSurface1.DpiX)
-                                Size1 = CType(New Size(CInt(MapRectR - MapRectL), CInt(MapRectB - MapRectT)), Size)
+                                Size1 = New Size(CInt(MapRectR - MapRectL), CInt(MapRectB - MapRectT))
                                 If (Size1.Height > 0) AndAlso (Size1.Width > 0) Then
                                     Dim PrintArea As Size
                                     Dim drawRaster1 As Bitmap
@@ -340,7 +340,7 @@ Partial Public Class frmVision
                                             For Count2 = 0 To 50
                                                 LatPixels = CInt((ScreenMultiplier * (MapRectB - Panel1Offset.Y - _
                                                                   (Count2 + 0.5) * ygrid)))
-                                                PixelHeight = CInt((PixelHeight - LatPixels))
+                                                PixelHeight = PixelHeight - LatPixels
 
                                                 Try
                                                     ' Sigs holds the 0..155 values left by the survey
@@ -385,7 +385,7 @@ Partial Public Class frmVision
                                     MyBrush.Color = CircleColor1
                                     MyPen.Color = Color.Black
                                     Dim ScreenMultiplier As Single = CSng(SystemDPI / PrintSurface1.DpiX)
-                                    Size1 = New Size(CInt(2 * Displayed_Radius + 1), CInt(2 * Displayed_Radius + 1))
+                                    Size1 = New Size(2 * Displayed_Radius + 1, 2 * Displayed_Radius + 1)
                                     Dim drawRaster1 As New Bitmap(CInt(ScreenMultiplier * Size1.Width), CInt(ScreenMultiplier * Size1.Height))
                                     Dim PrintSurface2 As Graphics = Graphics.FromImage(drawRaster1)
                                     Panel1Offset = New Point(LngPixels, LatPixels)

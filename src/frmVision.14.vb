@@ -19,8 +19,6 @@ Partial Public Class frmVision
         Application.DoEvents()
         ReplayingData = ReplayModes.Running
         LogFileLoaded = True
-        Dim GreminPreviousLength As Long
-        GreminPreviousLength = 76000000
         Dim LogFileSize = New FileInfo(FileName)
         Dim NumBytes = LogFileSize.Length
         ' ReplayIndex is changed inside the body (-1 on pause, +1 for an image line). VB's For
@@ -253,11 +251,10 @@ Partial Public Class frmVision
             customcategories.Add("taxiway", Color.Gray)
             customcategories.Add("runway", Color.Black)
             customcategories.Add("park", Color.Honeydew)
-            customcategories.Add("forest", Color.FromArgb(CInt(230), CInt(255), CInt(230)))
+            customcategories.Add("forest", Color.FromArgb(230, 255, 230))
             ' Features are coloured by their "type" field value; types not in the dictionary keep
             ' the default settings.
-            Dim RoadTypecmrs = New RoadTypeCustomRenderSettings(newshp.RenderSettings, "type", customcategories)
-            newshp.RenderSettings.CustomRenderSettings = RoadTypecmrs
+            newshp.RenderSettings.CustomRenderSettings = New RoadTypeCustomRenderSettings(newshp.RenderSettings, "type", customcategories)
             Index += 1
         End If
     End Sub
@@ -301,8 +298,7 @@ Partial Public Class frmVision
         Dim UpperLeftCorner As LatLongCoordinate
         UpperLeftCorner.Longitude = TL.X
         UpperLeftCorner.Latitude = TL.Y
-        Dim MyPoint As New Point(easyGISMap.Width, easyGISMap.Height)
-        Dim BR As PointD = easyGISMap.PixelCoordToGisPoint(MyPoint)
+        Dim BR As PointD = easyGISMap.PixelCoordToGisPoint(New Point(easyGISMap.Width, easyGISMap.Height))
         MapLX = BR.X
         MapLY = BR.Y
         Dim LowerRightCorner As LatLongCoordinate

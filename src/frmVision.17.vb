@@ -599,8 +599,7 @@ Partial Public Class frmVision
     Private Sub CopyFullTraceImageToClipboardToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopyFullTraceImageToClipboardToolStripMenuItem.Click
         ' A negative selector means no measurement point is selected.
         If PointSelector < 0 Then Exit Sub
-        Dim bmp As Bitmap = Sam.DrawTrace(MeasPoints(PointSelector).TraceData, 800, 600, True, False)
-        CopyImageToClipboard(bmp)
+        CopyImageToClipboard(Sam.DrawTrace(MeasPoints(PointSelector).TraceData, 800, 600, True, False))
     End Sub
     Private Sub CopyImageToClipboard(ByVal TheImage As Image)
         If IsNothing(TheImage) Then Exit Sub
@@ -621,8 +620,7 @@ Partial Public Class frmVision
     Private Sub SaveFullTraceImageToFileToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveFullTraceImageToFileToolStripMenuItem.Click
         ' A negative selector means no measurement point is selected.
         If PointSelector < 0 Then Exit Sub
-        Dim TheImage As Image = Sam.DrawTrace(MeasPoints(PointSelector).TraceData, 800, 600, True, False)
-        SaveImageToFile(TheImage)
+        SaveImageToFile(Sam.DrawTrace(MeasPoints(PointSelector).TraceData, 800, 600, True, False))
     End Sub
     Private Sub SaveImageToFile(ByVal TheImage As Image)
         If IsNothing(TheImage) Then Exit Sub

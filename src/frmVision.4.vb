@@ -133,8 +133,7 @@ Partial Public Class frmVision
 
         Try
             For Each SpeechVoice As InstalledVoice In synth.GetInstalledVoices
-                Dim VoiceInfo As VoiceInfo = SpeechVoice.VoiceInfo
-                VoiceSelectionToolStripMenuItem.DropDownItems.Add(VoiceInfo.Name, Nothing, AddressOf SelectVoice)
+                VoiceSelectionToolStripMenuItem.DropDownItems.Add(SpeechVoice.VoiceInfo.Name, Nothing, AddressOf SelectVoice)
             Next
         Catch ex As Exception
             ' The error is shown on a separate thread so form load carries on without waiting for
@@ -405,8 +404,7 @@ Partial Public Class frmVision
         ' when PointCounter > 0.
         Dim MaxPointPixels As Single = (pnlPower.Width - 8) / PointCounter
         If MaxPointPixels > 10 Then MaxPointPixels = 10.0!
-        Dim tmpLeft As Integer = MaxPointPixels * PointSelector + MaxPointPixels / 2 + 2
-        Return tmpLeft
+        Return MaxPointPixels * PointSelector + MaxPointPixels / 2 + 2
     End Function
 
     Private Sub frmVision_MouseDown(sender As Object, e As MouseEventArgs) Handles pctrFullScreenTrace.MouseDown, Me.MouseDown

@@ -38,7 +38,6 @@ Partial Public Class frmVision
         Dim bmpTarget As Bitmap = New Bitmap(pnlPower.ClientSize.Width - 2, pnlPower.ClientSize.Height - 2)
         Dim TargetGraphics As Graphics = Graphics.FromImage(bmpTarget)
         Dim PowerBrushNormal As SolidBrush = New SolidBrush(Color.FromArgb(255, 255, 255, 192))
-        Dim PowerBrushLine As SolidBrush = New SolidBrush(Color.Goldenrod)
 
         TargetGraphics.Clear(Color.Black)
 
@@ -60,13 +59,11 @@ Partial Public Class frmVision
                     Dim powerAmount As Single
                     Xpos = 2
                     Dim nextX As Integer
-                    Dim nextY As Integer
                     ' Pixels per reading, capped at 10. Example: width 408 with 100 readings gives
                     ' 4; with 20 readings it would be 20, capped to 10.
                     Dim DataWidth As Single = (pnlPower.Width - 8) / PointCounter
                     Dim MaxY As Integer = 1000
                     If DataWidth > 10 Then DataWidth = 10
-                    Dim DataW As Integer
                     If SelectionRight <= SelectionLeft Then
                         ' Without a drag selection, only the last MaxPointCount readings are
                         ' highlighted.
@@ -77,9 +74,8 @@ Partial Public Class frmVision
                         ' Power maps linearly to height, with MaxPower at the top. Example:
                         ' MinPower -100, MaxPower -20, height 200 and power -60 give 200 * (1 -
                         ' 40/80) = 100.
-                        nextY = pnlPower.Height * (1 - ((powerAmount - MinPower) / (MaxPower - MinPower)))
+                        Ypos = pnlPower.Height * (1 - ((powerAmount - MinPower) / (MaxPower - MinPower)))
                         Xpos = i * DataWidth + 1
-                        Ypos = nextY
                         ' Bar width is the distance to the next bar's left edge less one pixel,
                         ' and at least 1. Example: DataWidth 4 and i = 3 give Xpos 13 and width 17
                         ' - 13 - 1 = 3.
@@ -104,7 +100,6 @@ Partial Public Class frmVision
                                 If MeasPoints(i).PerpLine Then PowerBrushNormal.Color = Color.SlateGray
                             End If
                         End If
-                        DataW = Min(pnlPower.Height - 2, Ypos + pnlPower.Height - 2)
                         TargetGraphics.FillRectangle(PowerBrushNormal, Xpos, Ypos, nextX, pnlPower.Height - 2 - Ypos)
                     Next i
 
@@ -147,7 +142,6 @@ Partial Public Class frmVision
                     Dim Power As Single
                     Xpos = 2
                     Dim nextX As Integer
-                    Dim nextY As Integer
                     Dim DataWidth As Single = (pnlPower.Width - 8) / PointCounter
                     If DataWidth > 10 Then DataWidth = 10
 
@@ -193,9 +187,8 @@ Partial Public Class frmVision
                                 MeasPoints(i).Marker = False
                             End If
                         End If
-                        nextY = pnlPower.Height * (1 - ((Power - MinPower) / (MaxPower - MinPower)))
+                        Ypos = pnlPower.Height * (1 - ((Power - MinPower) / (MaxPower - MinPower)))
                         Xpos = i * DataWidth + 1
-                        Ypos = nextY
                         nextX = (i + 1) * DataWidth + 1 - Xpos - 1
                         If nextX < 1 Then nextX = 1
                         TargetGraphics.FillRectangle(PowerBrushNormal, Xpos, Ypos, nextX, pnlPower.Height - 2 - Ypos)
@@ -212,7 +205,6 @@ Partial Public Class frmVision
                     Dim Power As Single
                     Xpos = 2
                     Dim nextX As Integer
-                    Dim nextY As Integer
                     Dim DataWidth As Single = (pnlPower.Width - 8) / PointCounter
                     If DataWidth > 10 Then DataWidth = 10
 
@@ -221,9 +213,8 @@ Partial Public Class frmVision
                         ' Bars are skipped when the scale has zero span, which would divide by
                         ' zero.
                         If MaxPower <> MinPower Then
-                            nextY = pnlPower.Height * (1 - ((Power - MinPower) / (MaxPower - MinPower)))
+                            Ypos = pnlPower.Height * (1 - ((Power - MinPower) / (MaxPower - MinPower)))
                             Xpos = i * DataWidth + 1
-                            Ypos = nextY
                             nextX = (i + 1) * DataWidth + 1 - Xpos - 1
                             If nextX < 1 Then nextX = 1
                             ' The marker test compares RawPwr with the threshold, while bar height
@@ -296,7 +287,6 @@ Partial Public Class frmVision
         End If
         TargetGraphics.Dispose()
         bmpTarget.Dispose()
-        PowerBrushLine.Dispose()
         PowerBrushNormal.Dispose()
         ResizeMainWindow()
     End Sub

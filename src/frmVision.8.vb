@@ -11,7 +11,7 @@ Partial Public Class frmVision
     Private Sub StartDataCollection()
         ' With an external GPS and no fix, Yes opens the configuration and aborts, No switches to
         ' the internal GPS and continues, and Cancel aborts.
-        If SAM.GPSReceiver = SAM.GPSSource.[External] AndAlso CInt(Sam.GPS.Status) < CInt(GPSStatus.Fix2D) Then
+        If SAM.GPSReceiver = SAM.GPSSource.[External] AndAlso Sam.GPS.Status < GPSStatus.Fix2D Then
             Dim yesno As MsgBoxResult = MsgBox("GPS is set to EXTERNAL, and you do not have a GPS fix." & vbCrLf & vbCrLf & "Use the GPS Configuration dialog found under the Settings menu to verify or correct your GPS receiver settings." & vbCrLf & vbCrLf & "Select 'Yes' to open the GPS configuration dialog." & vbCrLf & vbCrLf & "Select 'No' to turn off external GPS.", CType(MsgBoxStyle.Information + MsgBoxStyle.YesNoCancel, MsgBoxStyle), SAM.AppName)
             If yesno = MsgBoxResult.Yes Then
                 Me.GPSConfigurationToolStripMenuItem.PerformClick()
@@ -64,9 +64,8 @@ Partial Public Class frmVision
                     Return
                 End If
             ElseIf SAM.ConnectionMode = SAM.ConnectionTypes.Ethernet Then
-                Dim sIP As String = SAM.ConnectionIP
                 Dim addr As Net.IPAddress = Nothing
-                If Not Net.IPAddress.TryParse(sIP, addr) Then
+                If Not Net.IPAddress.TryParse(SAM.ConnectionIP, addr) Then
                     sMsg = "An Rendalor spectrum analyzer is not detected." & vbCrLf
                     sMsg &= vbCrLf & "You are trying to connection via Ethernet."
                     sMsg &= vbCrLf & "Please verify the IP address of the spectrum analyzer."
