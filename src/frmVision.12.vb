@@ -12,7 +12,7 @@ Partial Public Class frmVision
     Inherits System.Windows.Forms.Form
 
     Private Sub SetDrawWindow()
-        'This routine draws lines, targets, search areas, etc. on the subwindow called newform.
+        'This routine draws lines, targets, search areas, etc. on the subwindow called OverlayForm.
         'Tnis code also prints to the drawing surface, defined as PrintSurface1 as a Graphics variable.
 
         'Sub is called every time
@@ -38,10 +38,10 @@ Partial Public Class frmVision
         Dim Size1 As Size
         Dim Panel1Offset As Point
 
-        ' Full-screen trace mode hides newform, and map loading leaves it as it is. In both cases
+        ' Full-screen trace mode hides OverlayForm, and map loading leaves it as it is. In both cases
         ' nothing is drawn.
         If (FullScreenTraceMode OrElse LoadingMaps) Then
-            newform.Visible = Not FullScreenTraceMode
+            OverlayForm.Visible = Not FullScreenTraceMode
             Exit Sub
         End If
 
@@ -56,7 +56,7 @@ Partial Public Class frmVision
         MyPen = New Pen(Color.Black, 1) 'Create Pen
         MyBrush = New SolidBrush(Color.Black)
         MyFont = New Font("Arial", CSng(MenuFontSize), FontStyle.Bold)
-        Dim DrawImage1 As New System.Drawing.Bitmap(newform.Width, newform.Height)
+        Dim DrawImage1 As New System.Drawing.Bitmap(OverlayForm.Width, OverlayForm.Height)
         Dim PrintSurface1 As Graphics = Graphics.FromImage(DrawImage1)
 
         'Erase the Drawing Surface
@@ -68,20 +68,20 @@ Partial Public Class frmVision
 
         'Area that the user peers through
         'PosLat and PosLng in degrees
-        LookIn = New RectangleF(CSng(PosLng - HalfGridWidth / MetersPerDegreeLng), _
+        SearchGridBounds = New RectangleF(CSng(PosLng - HalfGridWidth / MetersPerDegreeLng), _
         CSng(PosLat - HalfGridWidth / MetersPerDegreeLat), _
         CSng(2 * HalfGridWidth / MetersPerDegreeLng), _
          CSng(2 * HalfGridWidth / MetersPerDegreeLat))
 
         'Draw Border - Search Rectangle for scanning imagery
-        Dim MapRectL As Double = LookIn.Left
-        ' LookIn is in degrees, centred on the maximum-power point and 2 * HalfGridWidth metres
+        Dim MapRectL As Double = SearchGridBounds.Left
+        ' SearchGridBounds is in degrees, centred on the maximum-power point and 2 * HalfGridWidth metres
         ' wide. With 500 m and 80000 m per degree of longitude, it spans 0.0125 degrees.
-        Dim MapRectT As Double = LookIn.Top
+        Dim MapRectT As Double = SearchGridBounds.Top
         ' The conversion overwrites both arguments with pixels, and it takes latitude first.
         ConvertLatLngDecimal2Pixels(MapRectT, MapRectL) 'MapRectT and MapRectL are converted from degrees to pixels
-        Dim MapRectR As Double = LookIn.Right
-        Dim MapRectB As Double = LookIn.Bottom
+        Dim MapRectR As Double = SearchGridBounds.Right
+        Dim MapRectB As Double = SearchGridBounds.Bottom
         ConvertLatLngDecimal2Pixels(MapRectB, MapRectR) 'MapRectB and MapRectR are converted from degrees to pixels
         ' Pixel Y grows downward while latitude grows north, so the converted corners may come out
         ' reversed. Sorting them keeps the widths and heights below positive.
@@ -147,13 +147,13 @@ Partial Public Class frmVision
 
                             '2. Gather 
                             PrintSurface2 = Graphics.FromImage(drawRaster1)
-                            ' The area on newform is filled white first, and then the screen
+                            ' The area on OverlayForm is filled white first, and then the screen
                             ' pixels at that place are copied into the raster. The heat cells are
                             ' painted over that copy.
-                            Dim ScreenUpperLeftCorner As Point = newform.PointToScreen(Panel1Offset)
+                            Dim ScreenUpperLeftCorner As Point = OverlayForm.PointToScreen(Panel1Offset)
                             ScreenUpperLeftCorner.X = CInt(ScreenMultiplier * ScreenUpperLeftCorner.X)
                             ScreenUpperLeftCorner.Y = CInt(ScreenMultiplier * ScreenUpperLeftCorner.Y)
-                            Using FormSurface As Graphics = newform.CreateGraphics()
+                            Using FormSurface As Graphics = OverlayForm.CreateGraphics()
                                 FormSurface.FillRectangle(Brushes.White, Panel1Offset.X - 1, Panel1Offset.Y - 1, PrintArea.Width, PrintArea.Height)
                             End Using
                             PrintSurface2.CopyFromScreen(ScreenUpperLeftCorner.X, ScreenUpperLeftCorner.Y, 0, 0, drawRaster1.Size)
@@ -286,7 +286,7 @@ Partial Public Class frmVision
                         'Convert latitude and longitude values from degrees to pixels
                         ConvertLatLngDecimal2Pixels(PosLat, PosLng)
 
-                        If LookIn.Top <> LookIn.Bottom Then
+                        If SearchGridBounds.Top <> SearchGridBounds.Bottom Then
                             If ShowTemperatureGrid Then
                                 Dim ScreenMultiplier As Single
                                 ScreenMultiplier = CSng(SystemDPI / PrintSurface1.DpiX)
@@ -317,10 +317,10 @@ Partial Public Class frmVision
 
                                         '2. Gather 
                                         PrintSurface2 = Graphics.FromImage(drawRaster1)
-                                        Dim ScreenUpperLeftCorner As Point = newform.PointToScreen(Panel1Offset)
+                                        Dim ScreenUpperLeftCorner As Point = OverlayForm.PointToScreen(Panel1Offset)
                                         ScreenUpperLeftCorner.X = CInt(ScreenMultiplier * ScreenUpperLeftCorner.X)
                                         ScreenUpperLeftCorner.Y = CInt(ScreenMultiplier * ScreenUpperLeftCorner.Y)
-                                        Using FormSurface As Graphics = newform.CreateGraphics()
+                                        Using FormSurface As Graphics = OverlayForm.CreateGraphics()
                                             FormSurface.FillRectangle(Brushes.White, Panel1Offset.X - 1, Panel1Offset.Y - 1, PrintArea.Width, PrintArea.Height)
                                         End Using
                                         PrintSurface2.CopyFromScreen(ScreenUpperLeftCorner.X, ScreenUpperLeftCorner.Y, 0, 0, drawRaster1.Size)
@@ -379,7 +379,7 @@ Partial Public Class frmVision
                                 ' Here EstimatedRadius is compared with the form width, so it is
                                 ' treated as pixels. The circle is skipped when it is not positive
                                 ' or is at least half the form width.
-                                If (Displayed_Radius < newform.Width \ 2) AndAlso (Displayed_Radius > 0) Then
+                                If (Displayed_Radius < OverlayForm.Width \ 2) AndAlso (Displayed_Radius > 0) Then
                                     LngPixels = CInt(PosLng) - Displayed_Radius
                                     LatPixels = CInt(PosLat) - Displayed_Radius
                                     MyBrush.Color = CircleColor1
@@ -389,10 +389,10 @@ Partial Public Class frmVision
                                     Dim drawRaster1 As New Bitmap(CInt(ScreenMultiplier * Size1.Width), CInt(ScreenMultiplier * Size1.Height))
                                     Dim PrintSurface2 As Graphics = Graphics.FromImage(drawRaster1)
                                     Panel1Offset = New Point(LngPixels, LatPixels)
-                                    Dim ScreenUpperLeftCorner As Point = newform.PointToScreen(Panel1Offset)
+                                    Dim ScreenUpperLeftCorner As Point = OverlayForm.PointToScreen(Panel1Offset)
                                     ScreenUpperLeftCorner.X = CInt(ScreenMultiplier * ScreenUpperLeftCorner.X)
                                     ScreenUpperLeftCorner.Y = CInt(ScreenMultiplier * ScreenUpperLeftCorner.Y)
-                                    Using FormSurface As Graphics = newform.CreateGraphics()
+                                    Using FormSurface As Graphics = OverlayForm.CreateGraphics()
                                         FormSurface.FillRectangle(Brushes.White, Panel1Offset.X - 1, Panel1Offset.Y - 1, Size1.Width, Size1.Height)
                                     End Using
                                     Dim PrintArea As New Size(CInt(ScreenMultiplier * Size1.Width), CInt(ScreenMultiplier * Size1.Height))
@@ -463,12 +463,12 @@ Partial Public Class frmVision
                         ' Forward draws one arrow along Arrow1Angle, LeftRight draws two at plus
                         ' and minus 90 degrees, and Back draws one at 180 degrees. None draws
                         ' nothing.
-                        If ArrowBack <> Direction.None Then
+                        If ArrowDirection <> Direction.None Then
                             PosLat = MobileLatitude * 180 / System.Math.PI
                             PosLng = MobileLongitude * 180 / System.Math.PI
                             ConvertLatLngDecimal2Pixels(PosLat, PosLng)
                             ArrowPen.EndCap = System.Drawing.Drawing2D.LineCap.ArrowAnchor
-                            If ArrowBack = Direction.Forward Then
+                            If ArrowDirection = Direction.Forward Then
                                 ' The arrow tail starts OperationalRadius px from the vehicle,
                                 ' which is half the diagonal of the icon. A 32 x 32 icon gives
                                 ' CInt(45.75 / 2) = 23. The arrow head sits 50 px out. Pixel Y
@@ -479,7 +479,7 @@ Partial Public Class frmVision
                                 XMaxPower = CInt(PosLng) + CInt(50 * Math.Cos(Arrow1Angle))
                                 YMaxPower = CInt(PosLat) + CInt(50 * Math.Sin(Arrow1Angle))
                                 PrintSurface1.DrawLine(ArrowPen, LngPixels, LatPixels, XMaxPower, YMaxPower)
-                            ElseIf ArrowBack = Direction.LeftRight Then
+                            ElseIf ArrowDirection = Direction.LeftRight Then
                                 LngPixels = CInt(PosLng) + CInt(OperationalRadius * Math.Cos(Arrow1Angle + (Math.PI / 2)))
                                 LatPixels = CInt(PosLat) + CInt(OperationalRadius * Math.Sin(Arrow1Angle + (Math.PI / 2)))
                                 XMaxPower = CInt(PosLng) + CInt(50 * Math.Cos(Arrow1Angle + (Math.PI / 2)))
@@ -490,7 +490,7 @@ Partial Public Class frmVision
                                 XMaxPower = CInt(PosLng) + CInt(50 * Math.Cos(Arrow1Angle - (Math.PI / 2)))
                                 YMaxPower = CInt(PosLat) + CInt(50 * Math.Sin(Arrow1Angle - (Math.PI / 2)))
                                 PrintSurface1.DrawLine(ArrowPen, LngPixels, LatPixels, XMaxPower, YMaxPower)
-                            ElseIf ArrowBack = Direction.Back Then
+                            ElseIf ArrowDirection = Direction.Back Then
                                 LngPixels = CInt(PosLng) + CInt(OperationalRadius * Math.Cos(Arrow1Angle + (Math.PI)))
                                 LatPixels = CInt(PosLat) + CInt(OperationalRadius * Math.Sin(Arrow1Angle + (Math.PI)))
                                 XMaxPower = CInt(PosLng) + CInt(50 * Math.Cos(Arrow1Angle + (Math.PI)))
@@ -705,7 +705,7 @@ Partial Public Class frmVision
                         ' farther from the origin than the form's height or width are also
                         ' skipped.
                         If (PowerLevel <> 0) And _
-                        (Math.Abs(PosLat) < newform.Height) And (Math.Abs(PosLng) < newform.Width) Then
+                        (Math.Abs(PosLat) < OverlayForm.Height) And (Math.Abs(PosLng) < OverlayForm.Width) Then
                             ' The power is scaled to 0..255 within MinPower..MaxPower and then
                             ' clamped, so BreadColors must hold 256 entries.
                             BreadColor1 = CInt(255.0! * ((PowerLevel - MinPower) / (MaxPower - MinPower)))
@@ -826,9 +826,9 @@ Partial Public Class frmVision
             If IsNothing(Panel1Offset) OrElse IsNothing(Size1) Then
                 'Nothing to draw
             Else
-                ' The finished overlay is copied to newform in one DrawImage, and any failure is
+                ' The finished overlay is copied to OverlayForm in one DrawImage, and any failure is
                 ' only written to the console.
-                Using FormSurface As Graphics = newform.CreateGraphics()
+                Using FormSurface As Graphics = OverlayForm.CreateGraphics()
                     FormSurface.DrawImage(DrawImage1, 0, 0)
                 End Using
             End If

@@ -157,10 +157,10 @@ Partial Public Class frmVision
 
             ' Keeps the overlay form over the visible map control in screen coordinates; any
             ' exception leaves it unmoved.
-            newform.Left = capturePoint.X
-            newform.Top = capturePoint.Y
-            newform.Height = MapRect.Height
-            newform.Width = MapRect.Width
+            OverlayForm.Left = capturePoint.X
+            OverlayForm.Top = capturePoint.Y
+            OverlayForm.Height = MapRect.Height
+            OverlayForm.Width = MapRect.Width
         Catch exp As Exception
         End Try
     End Sub
@@ -170,7 +170,7 @@ Partial Public Class frmVision
         tmrUpdateBars = New System.Windows.Forms.Timer()
         ' VB array sizes are upper bounds: (2) gives three entries, (255) gives 256, and (-1)
         ' gives an empty array.
-        DataSet = New MyPoints(2) {}
+        FixedProbePoints = New MyPoints(2) {}
         TracesHost = "127.0.0.1"
         TracesPort = 9501
         FixedProbe = New ProbeInfo(2) {}
@@ -204,7 +204,7 @@ Partial Public Class frmVision
         LicenseNumber = "00000000"
         MywaveOut = New NAudio.Wave.WaveOut()
         osc = New SineWaveOscillator(44100)
-        newform = New TheForm()
+        OverlayForm = New TheForm()
         bSkipRedraw = False
         WarningMessage = ""
         BreakPause = False
@@ -216,7 +216,7 @@ Partial Public Class frmVision
         DataCaptureInterval = 50
         FullScreenInterval = 200
         synth = New System.Speech.Synthesis.SpeechSynthesizer()
-        TestingString = "Voice prompts are on."
+        VoicePromptsOnPhrase = "Voice prompts are on."
         MapFiles = ""
         ImageMapFile = ""
         LogFileLoaded = False
@@ -245,7 +245,7 @@ Partial Public Class frmVision
         boolLogWhileStopped = False
         PlayAudioTones = False
         FullScreenTraceMode = False
-        PowerMaxi = 0
+        MaxPowerIndex = 0
         ShowCrossHairs = True
         ShowTemperatureGrid = True
         ShowLevelAdjustment = False
@@ -262,7 +262,7 @@ Partial Public Class frmVision
         TestTime = Date.MinValue
         PauseTime = Date.MinValue
         Arrow1Angle = -1.0
-        ArrowBack = Direction.None
+        ArrowDirection = Direction.None
         SelectionLeft = -1
         SelectionRight = -1
         MapSource = MapSources.OpenSource

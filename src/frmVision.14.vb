@@ -270,7 +270,7 @@ Partial Public Class frmVision
     End Sub
 
     Private Sub easyGISMap_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles easyGISMap.MouseDown
-        Using FormGraphics As Graphics = newform.CreateGraphics
+        Using FormGraphics As Graphics = OverlayForm.CreateGraphics
             FormGraphics.Clear(Color.White)
         End Using
     End Sub
@@ -336,7 +336,7 @@ Partial Public Class frmVision
     Private WithEvents VolumeTimer As System.Windows.Forms.Timer
 
     Private Sub SpeakerToolStripLabel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SpeakerToolStripLabel.Click
-        If boolSpeak Then SpeakIt(TestingString)
+        If boolSpeak Then SpeakIt(VoicePromptsOnPhrase)
         Dim VolLeft, VolRight As UShort
         GetVolume(VolLeft, VolRight)
         ' Integer division maps the 0..65535 channel volume onto 0..10, e.g. 32768 \ 6553 = 5 and
@@ -465,7 +465,7 @@ Partial Public Class frmVision
         Dim DpiGraphics As Graphics = Me.CreateGraphics
         Dim ScaleFactor As Single = SystemDPI / DpiGraphics.DpiX
         DpiGraphics.Dispose()
-        Dim CaptureSize As Size = New Size(CInt(newform.Width * ScaleFactor), CInt((newform.Height + pnlSetup.Height) * ScaleFactor))
+        Dim CaptureSize As Size = New Size(CInt(OverlayForm.Width * ScaleFactor), CInt((OverlayForm.Height + pnlSetup.Height) * ScaleFactor))
         Dim capture As New Bitmap(CaptureSize.Width, CaptureSize.Height)
         Dim UL As Point = Me.PointToScreen(New Point(pnlSetup.Left, pnlSetup.Top))
         UL.X = CInt(ScaleFactor * UL.X)
@@ -577,7 +577,7 @@ Partial Public Class frmVision
         ' Data polling uses its own interval while in full screen and is restored to
         ' DataCaptureInterval on stop.
         TimerGetData.Interval = FullScreenInterval
-        newform.Visible = False
+        OverlayForm.Visible = False
     End Sub
 
     Private Sub StopFullScreenTrace()
@@ -588,7 +588,7 @@ Partial Public Class frmVision
         wbMap.Visible = (MapSource = MapSources.Google Or MapSource = MapSources.Baidu)
         MapFileViewer.Visible = (MapSource = MapSources.ImageFile)
         TimerGetData.Interval = DataCaptureInterval
-        newform.Visible = True
+        OverlayForm.Visible = True
     End Sub
 
     Private Sub RuralToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RuralToolStripMenuItem.Click, UrbanToolStripMenuItem.Click, TurnSensitivityOffToolStripMenuItem.Click, SuburbanToolStripMenuItem.Click, SemiruralToolStripMenuItem.Click, SemiurbanToolStripMenuItem.Click

@@ -282,19 +282,19 @@ Partial Public Class frmVision
         Dim Gridn As Integer = 100
         Dim i, j As Integer
 
-        Dim Xmin As Integer = DataSet(0).PositionX
-        Dim Xmax As Integer = DataSet(0).PositionX
-        Dim Ymin As Integer = DataSet(0).PositionY
-        Dim Ymax As Integer = DataSet(0).PositionY
+        Dim Xmin As Integer = FixedProbePoints(0).PositionX
+        Dim Xmax As Integer = FixedProbePoints(0).PositionX
+        Dim Ymin As Integer = FixedProbePoints(0).PositionY
+        Dim Ymax As Integer = FixedProbePoints(0).PositionY
 
-        If Xmin > DataSet(1).PositionX Then Xmin = DataSet(1).PositionX
-        If Xmin > DataSet(2).PositionX Then Xmin = DataSet(2).PositionX
-        If Xmax < DataSet(1).PositionX Then Xmax = DataSet(1).PositionX
-        If Xmax < DataSet(2).PositionX Then Xmax = DataSet(2).PositionX
-        If Ymin > DataSet(1).PositionY Then Ymin = DataSet(1).PositionY
-        If Ymin > DataSet(2).PositionY Then Ymin = DataSet(2).PositionY
-        If Ymax < DataSet(1).PositionY Then Ymax = DataSet(1).PositionY
-        If Ymax < DataSet(2).PositionY Then Ymax = DataSet(2).PositionY
+        If Xmin > FixedProbePoints(1).PositionX Then Xmin = FixedProbePoints(1).PositionX
+        If Xmin > FixedProbePoints(2).PositionX Then Xmin = FixedProbePoints(2).PositionX
+        If Xmax < FixedProbePoints(1).PositionX Then Xmax = FixedProbePoints(1).PositionX
+        If Xmax < FixedProbePoints(2).PositionX Then Xmax = FixedProbePoints(2).PositionX
+        If Ymin > FixedProbePoints(1).PositionY Then Ymin = FixedProbePoints(1).PositionY
+        If Ymin > FixedProbePoints(2).PositionY Then Ymin = FixedProbePoints(2).PositionY
+        If Ymax < FixedProbePoints(1).PositionY Then Ymax = FixedProbePoints(1).PositionY
+        If Ymax < FixedProbePoints(2).PositionY Then Ymax = FixedProbePoints(2).PositionY
 
         ' Pads the box by a fifth of its extent on each side. For example, X from 100 to 400 gives
         ' DX = 60, so the grid spans 40 to 460 with GridDX = 4.2.
@@ -322,17 +322,17 @@ Partial Public Class frmVision
                 Grid(i, j) = 0.0
                 ' A grid point that lands exactly on probe 0 gives D = 0 and an infinite score, so
                 ' it can never be the minimum.
-                D = (DataSet(0).PositionX - (Xmin + i * GridDX)) ^ 2 + (DataSet(0).PositionY - (Ymin + j * DY)) ^ 2
-                D1 = (DataSet(1).PositionX - (Xmin + i * GridDX)) ^ 2 + (DataSet(1).PositionY - (Ymin + j * DY)) ^ 2
-                D2 = (DataSet(2).PositionX - (Xmin + i * GridDX)) ^ 2 + (DataSet(2).PositionY - (Ymin + j * DY)) ^ 2
+                D = (FixedProbePoints(0).PositionX - (Xmin + i * GridDX)) ^ 2 + (FixedProbePoints(0).PositionY - (Ymin + j * DY)) ^ 2
+                D1 = (FixedProbePoints(1).PositionX - (Xmin + i * GridDX)) ^ 2 + (FixedProbePoints(1).PositionY - (Ymin + j * DY)) ^ 2
+                D2 = (FixedProbePoints(2).PositionX - (Xmin + i * GridDX)) ^ 2 + (FixedProbePoints(2).PositionY - (Ymin + j * DY)) ^ 2
 
                 ' Each term compares a measured power ratio with a squared-distance ratio. D, D1
                 ' and D2 are squared distances, so under a power-law path loss d^-n the two sides
                 ' agree when Alpha equals 5·n. For example, with n = 2 and Alpha = 10, a 6 dB
                 ' difference expects D1/D ≈ 3.98.
-                Grid(i, j) += (10 ^ ((DataSet(0).Power - DataSet(1).Power) / Alpha) - (D1 / D)) ^ 2
-                Grid(i, j) += (10 ^ ((DataSet(0).Power - DataSet(2).Power) / Alpha) - (D2 / D)) ^ 2
-                Grid(i, j) += (10 ^ ((DataSet(1).Power - DataSet(2).Power) / Alpha) - (D2 / D1)) ^ 2
+                Grid(i, j) += (10 ^ ((FixedProbePoints(0).Power - FixedProbePoints(1).Power) / Alpha) - (D1 / D)) ^ 2
+                Grid(i, j) += (10 ^ ((FixedProbePoints(0).Power - FixedProbePoints(2).Power) / Alpha) - (D2 / D)) ^ 2
+                Grid(i, j) += (10 ^ ((FixedProbePoints(1).Power - FixedProbePoints(2).Power) / Alpha) - (D2 / D1)) ^ 2
                 Grid(i, j) = Sqrt(Grid(i, j) / 3.0)
 
                 If Grid(i, j) > MaxGridD Then MaxGridD = Grid(i, j)

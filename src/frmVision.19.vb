@@ -306,7 +306,7 @@ Partial Public Class frmVision
         End If
     End Sub
 
-    Private Sub newform_Resize(sender As Object, e As System.EventArgs) Handles newform.Resize
+    Private Sub OverlayForm_Resize(sender As Object, e As System.EventArgs) Handles OverlayForm.Resize
         SetStyle(ControlStyles.DoubleBuffer Or ControlStyles.AllPaintingInWmPaint Or ControlStyles.UserPaint, True)
     End Sub
 

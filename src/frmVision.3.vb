@@ -6,7 +6,7 @@ Partial Public Class frmVision
 
     Private WithEvents tmrUpdateBars As System.Windows.Forms.Timer
 
-    Private WithEvents newform As TheForm
+    Private WithEvents OverlayForm As TheForm
     Private WithEvents TDOA As frmTDOA
     Private WithEvents m_MruList As MRUList
 

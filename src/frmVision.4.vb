@@ -21,7 +21,7 @@ Partial Public Class frmVision
 
 #Region "Form Load and Close"
 
-    Friend Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Friend Sub frmVision_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Quotes are stripped so that a quoted path passed on the command line can be tested with
         ' File.Exists.
         Dim strCommand As String = Command().Replace("""", "")
@@ -69,8 +69,8 @@ Partial Public Class frmVision
 
         ' These hold the map centre as loaded from settings. It is written back after the calls
         ' below, so any change those calls make to it is undone.
-        Dim AmericasCityX As Double = MapLongitude
-        Dim AmericasCityY As Double = MapLatitiude
+        Dim SavedMapLongitude As Double = MapLongitude
+        Dim SavedMapLatitude As Double = MapLatitiude
 
         If ShowVisionMenus Then
             VisionMonitorSettingsToolStripMenuItem.Visible = True
@@ -92,8 +92,8 @@ Partial Public Class frmVision
         If Not Directory.Exists(DataFolder) Then Directory.CreateDirectory(DataFolder)
         If Not Directory.Exists(Path.GetDirectoryName(atcFile)) Then Directory.CreateDirectory(Path.GetDirectoryName(atcFile))
 
-        MapLongitude = AmericasCityX
-        MapLatitiude = AmericasCityY
+        MapLongitude = SavedMapLongitude
+        MapLatitiude = SavedMapLatitude
 
         Dim HTML As String = ""
 
@@ -127,8 +127,8 @@ Partial Public Class frmVision
         SetOperationMode(Modes.None)
         SetPowerMode()
         AddHandler LostUSB, AddressOf USBGone
-        MapLongitude = AmericasCityX
-        MapLatitiude = AmericasCityY
+        MapLongitude = SavedMapLongitude
+        MapLatitiude = SavedMapLatitude
         OSMZoom = dOSMZoom
 
         Try
@@ -146,11 +146,11 @@ Partial Public Class frmVision
 
         pnlPower.BackColor = Color.Black
         Me.DoubleBuffered = True
-        newform.FormBorderStyle = FormBorderStyle.FixedToolWindow
-        newform.BackColor = Color.White  ' First -> Transparency background color
-        newform.TransparencyKey = Color.White ' Second -> Specify your desired color
-        newform.ShowInTaskbar = False
-        newform.FormBorderStyle = FormBorderStyle.None
+        OverlayForm.FormBorderStyle = FormBorderStyle.FixedToolWindow
+        OverlayForm.BackColor = Color.White  ' First -> Transparency background color
+        OverlayForm.TransparencyKey = Color.White ' Second -> Specify your desired color
+        OverlayForm.ShowInTaskbar = False
+        OverlayForm.FormBorderStyle = FormBorderStyle.None
         If MapSource = MapSources.Google OrElse MapSource = MapSources.Baidu Then
             easyGISMap.Visible = False
             MapFileViewer.Visible = False
@@ -162,11 +162,11 @@ Partial Public Class frmVision
                 LoadOSMMaps(MapFiles)
                 ' The saved centre is used only when both values are below 180 in magnitude.
                 ' Otherwise the centre and zoom are taken from the loaded map.
-                If Math.Abs(AmericasCityX) < 180 And Math.Abs(AmericasCityY) < 180 Then
+                If Math.Abs(SavedMapLongitude) < 180 And Math.Abs(SavedMapLatitude) < 180 Then
                     easyGISMap.ZoomLevel = OSMZoom
-                    easyGISMap.CentrePoint2D = New PointD(AmericasCityX, AmericasCityY)
-                    MapLongitude = AmericasCityX
-                    MapLatitiude = AmericasCityY
+                    easyGISMap.CentrePoint2D = New PointD(SavedMapLongitude, SavedMapLatitude)
+                    MapLongitude = SavedMapLongitude
+                    MapLatitiude = SavedMapLatitude
                 Else
                     OSMZoom = easyGISMap.ZoomLevel
                     Dim p As PointD = easyGISMap.CentrePoint2D
@@ -185,18 +185,18 @@ Partial Public Class frmVision
             MapFileViewer.Visible = True
         End If
         Sam.No_Sleep()
-        Dim exStyle As User32Wrappers.WS_EX = User32Wrappers.GetWindowLong(newform.Handle, User32Wrappers.GWL.ExStyle)
+        Dim exStyle As User32Wrappers.WS_EX = User32Wrappers.GetWindowLong(OverlayForm.Handle, User32Wrappers.GWL.ExStyle)
         ' A layered window with WS_EX_TRANSPARENT lets mouse input fall through to the map
         ' beneath. TransparencyKey makes its white pixels invisible.
         exStyle = exStyle Or User32Wrappers.WS_EX.LAYERED Or User32Wrappers.WS_EX.TRANSPARENT
-        User32Wrappers.SetWindowLong(newform.Handle, User32Wrappers.GWL.ExStyle, exStyle)
+        User32Wrappers.SetWindowLong(OverlayForm.Handle, User32Wrappers.GWL.ExStyle, exStyle)
         ' Owning the overlay keeps it above the main form and minimises it along with the form.
-        newform.Owner = Me
+        OverlayForm.Owner = Me
         m_MruList.Init(Sam.AppName, RecentSettingsToolStripMenuItem, 10)
         TimerCheck4Unit.Start()
         AddHandler GPSSatellites, AddressOf UpdateSatelliteCount
         RemoveNetworkLicenses(True)
-        newform.Show()
+        OverlayForm.Show()
         ResizeMainWindow()
         ' The /USB switch is removed and whatever remains is treated as a log file path. The whole
         ' string is upper-cased, which Windows path lookup ignores.
@@ -638,7 +638,7 @@ Partial Public Class frmVision
             Case "DragStart"
                 ' White is the overlay's TransparencyKey, so clearing to white makes the whole
                 ' overlay see-through while the map is dragged.
-                Using FormGraphics As Graphics = newform.CreateGraphics
+                Using FormGraphics As Graphics = OverlayForm.CreateGraphics
                     FormGraphics.Clear(Color.White)
                 End Using
             Case "DragEnd"
@@ -655,11 +655,11 @@ Partial Public Class frmVision
         ' Small sine and cosine terms plus fixed offsets shift a point into Baidu's coordinate
         ' system. BD2GoogleCoordinates applies the same terms in reverse, which only approximately
         ' undoes this. X is longitude and Y is latitude.
-        Dim X As Double = Math.Sqrt(Longitude * Longitude + Latitude * Latitude) + 0.00002 * Math.Sin(Latitude * x_pi)
+        Dim Z As Double = Math.Sqrt(Longitude * Longitude + Latitude * Latitude) + 0.00002 * Math.Sin(Latitude * x_pi)
         Dim theta As Double = Math.Atan2(Latitude, Longitude) + 0.000003 * Math.Cos(Longitude * x_pi)
         Dim BDPoint As PointD
-        BDPoint.X = X * Math.Cos(theta) + 0.0065
-        BDPoint.Y = X * Math.Sin(theta) + 0.006
+        BDPoint.X = Z * Math.Cos(theta) + 0.0065
+        BDPoint.Y = Z * Math.Sin(theta) + 0.006
         ' The result is narrowed to Single, which keeps about seven significant digits of each
         ' coordinate.
         Google2BaiduCoordinates = New PointF(CSng(BDPoint.X), CSng(BDPoint.Y))

@@ -51,196 +51,196 @@ Partial Public Class frmVision
     ''' doubled for Visual Basic.
     ''' </summary>
     Private Shared Function GetGoogleMap() As String
-        Dim a As String = ""
-        a += "<!DOCTYPE html>" & vbCrLf
-        a += "<style>" & vbCrLf
-        a += "  .infomsg {display:none;}" & vbCrLf
-        a += "</style>" & vbCrLf
-        a += "  <html>" & vbCrLf
-        a += "  <head>" & vbCrLf
+        Dim html As String = ""
+        html += "<!DOCTYPE html>" & vbCrLf
+        html += "<style>" & vbCrLf
+        html += "  .infomsg {display:none;}" & vbCrLf
+        html += "</style>" & vbCrLf
+        html += "  <html>" & vbCrLf
+        html += "  <head>" & vbCrLf
         ' Asks the hosted browser for its newest document mode instead of the older mode the
         ' WebBrowser control uses by default.
-        a += "    <meta http-equiv=""X-UA-Compatible"" content=""IE=edge""/>" & vbCrLf
-        a += "    <meta name=""viewport"" content=""initial-scale=1.0, user-scalable=no"" />" & vbCrLf
-        a += "    <script type=""text/javascript""" & vbCrLf
-        a += "      src=""http://maps.googleapis.com/maps/api/js?key=YOUR_GOOGLE_MAPS_API_KEY&sensor=false"">" & vbCrLf
-        a += "    </script>" & vbCrLf
-        a += "    <script type=""text/javascript""" & vbCrLf
-        a += "      src=""https://maps.googleapis.com/maps/api/js?libraries=geometry&key=YOUR_GOOGLE_MAPS_API_KEY&sensor=false"">" & vbCrLf
-        a += "    </script>" & vbCrLf
-        a += "    <style type=""text/css"">" & vbCrLf
-        a += "      html { height: 100% }" & vbCrLf
-        a += "      body { height: 100%; margin: 0; padding: 0 }" & vbCrLf
-        a += "      #map_canvas { height: 100% }" & vbCrLf
-        a += "    </style>" & vbCrLf
-        a += "    <script type=""text/javascript"">" & vbCrLf
-        a += "      var map;" & vbCrLf
-        a += "      var probes = [];" & vbCrLf
-        a += "      var pinColor = 'CCFFCC';" & vbCrLf
+        html += "    <meta http-equiv=""X-UA-Compatible"" content=""IE=edge""/>" & vbCrLf
+        html += "    <meta name=""viewport"" content=""initial-scale=1.0, user-scalable=no"" />" & vbCrLf
+        html += "    <script type=""text/javascript""" & vbCrLf
+        html += "      src=""http://maps.googleapis.com/maps/api/js?key=YOUR_GOOGLE_MAPS_API_KEY&sensor=false"">" & vbCrLf
+        html += "    </script>" & vbCrLf
+        html += "    <script type=""text/javascript""" & vbCrLf
+        html += "      src=""https://maps.googleapis.com/maps/api/js?libraries=geometry&key=YOUR_GOOGLE_MAPS_API_KEY&sensor=false"">" & vbCrLf
+        html += "    </script>" & vbCrLf
+        html += "    <style type=""text/css"">" & vbCrLf
+        html += "      html { height: 100% }" & vbCrLf
+        html += "      body { height: 100%; margin: 0; padding: 0 }" & vbCrLf
+        html += "      #map_canvas { height: 100% }" & vbCrLf
+        html += "    </style>" & vbCrLf
+        html += "    <script type=""text/javascript"">" & vbCrLf
+        html += "      var map;" & vbCrLf
+        html += "      var probes = [];" & vbCrLf
+        html += "      var pinColor = 'CCFFCC';" & vbCrLf
         ' Returning true from window.onerror suppresses script errors inside the page itself.
-        a += "      function silentErrorHandler() {return true;}" & vbCrLf
-        a += "      window.onerror=silentErrorHandler;" & vbCrLf
-        a += "      function initialize() {" & vbCrLf
-        a += "        var myOptions = {" & vbCrLf
-        a += "          center: new google.maps.LatLng(40.15, -95.85)," & vbCrLf
-        a += "          zoom: 4," & vbCrLf
-        a += "          mapTypeControl: true," & vbCrLf
-        a += "          rotateControl: false," & vbCrLf
-        a += "          panControl: false," & vbCrLf
-        a += "          scaleControl: true," & vbCrLf
-        a += "          zoomControl: true," & vbCrLf
-        a += "          streetViewControl: true," & vbCrLf
-        a += "          disableDoubleClickZoom: true," & vbCrLf
-        a += "          mapTypeId: google.maps.MapTypeId.ROADMAP" & vbCrLf
-        a += "        };" & vbCrLf
-        a += "        map = new google.maps.Map(document.getElementById('map_canvas'), myOptions);" & vbCrLf
-        a += "        google.maps.event.addListener(map, 'dragstart', function() {" & vbCrLf
-        a += "          var myZoom = map.getZoom();" & vbCrLf
+        html += "      function silentErrorHandler() {return true;}" & vbCrLf
+        html += "      window.onerror=silentErrorHandler;" & vbCrLf
+        html += "      function initialize() {" & vbCrLf
+        html += "        var myOptions = {" & vbCrLf
+        html += "          center: new google.maps.LatLng(40.15, -95.85)," & vbCrLf
+        html += "          zoom: 4," & vbCrLf
+        html += "          mapTypeControl: true," & vbCrLf
+        html += "          rotateControl: false," & vbCrLf
+        html += "          panControl: false," & vbCrLf
+        html += "          scaleControl: true," & vbCrLf
+        html += "          zoomControl: true," & vbCrLf
+        html += "          streetViewControl: true," & vbCrLf
+        html += "          disableDoubleClickZoom: true," & vbCrLf
+        html += "          mapTypeId: google.maps.MapTypeId.ROADMAP" & vbCrLf
+        html += "        };" & vbCrLf
+        html += "        map = new google.maps.Map(document.getElementById('map_canvas'), myOptions);" & vbCrLf
+        html += "        google.maps.event.addListener(map, 'dragstart', function() {" & vbCrLf
+        html += "          var myZoom = map.getZoom();" & vbCrLf
         ' window.external calls go to the form's scripting object; the first argument names the
         ' message ("Zoom", "Bounds", "ProbeClick").
-        a += "          window.external.wbCallback(""Zoom"", myZoom.toString()); });" & vbCrLf
-        a += "        google.maps.event.addListener(map, 'center_changed', function() {" & vbCrLf
-        a += "          var myBounds = map.getBounds();" & vbCrLf
+        html += "          window.external.wbCallback(""Zoom"", myZoom.toString()); });" & vbCrLf
+        html += "        google.maps.event.addListener(map, 'center_changed', function() {" & vbCrLf
+        html += "          var myBounds = map.getBounds();" & vbCrLf
         ' Sends LatLngBounds.toString(), which is the form "((lat, lng), (lat, lng))". The Baidu
         ' page sends a plain comma list under the same "Bounds" name.
-        a += "          window.external.wbCallback(""Bounds"", myBounds.toString()); });" & vbCrLf
-        a += "        google.maps.event.addListener(map, 'zoom_changed', function() {" & vbCrLf
-        a += "          var myBounds = map.getBounds();" & vbCrLf
-        a += "          window.external.wbCallback(""Bounds"", myBounds.toString());" & vbCrLf
-        a += "          var myZoom = map.getZoom();" & vbCrLf
-        a += "          window.external.wbCallback(""Zoom"", myZoom.toString()); });" & vbCrLf
-        a += "      }" & vbCrLf
-        a += "      google.maps.event.addDomListener(window, 'load', initialize);" & vbCrLf
-        a += "      function PanMap(lati, long, zoom) {" & vbCrLf
-        a += "        map.panTo(new google.maps.LatLng(lati,long));" & vbCrLf
+        html += "          window.external.wbCallback(""Bounds"", myBounds.toString()); });" & vbCrLf
+        html += "        google.maps.event.addListener(map, 'zoom_changed', function() {" & vbCrLf
+        html += "          var myBounds = map.getBounds();" & vbCrLf
+        html += "          window.external.wbCallback(""Bounds"", myBounds.toString());" & vbCrLf
+        html += "          var myZoom = map.getZoom();" & vbCrLf
+        html += "          window.external.wbCallback(""Zoom"", myZoom.toString()); });" & vbCrLf
+        html += "      }" & vbCrLf
+        html += "      google.maps.event.addDomListener(window, 'load', initialize);" & vbCrLf
+        html += "      function PanMap(lati, long, zoom) {" & vbCrLf
+        html += "        map.panTo(new google.maps.LatLng(lati,long));" & vbCrLf
         ' A zoom of -1 pans without changing the zoom level.
-        a += "        if (zoom != -1) map.setZoom(zoom); }" & vbCrLf
-        a += "      function ZoomMap(zoom) {" & vbCrLf
-        a += "        map.setZoom(zoom);" & vbCrLf
-        a += "        var myBounds = map.getBounds();" & vbCrLf
-        a += "        window.external.wbCallback(""Bounds"", myBounds.toString());}" & vbCrLf
-        a += "      function getMapBounds() {" & vbCrLf
-        a += "        var myBounds = map.getBounds();" & vbCrLf
-        a += "        window.external.wbCallback(""Bounds"", myBounds.toString());" & vbCrLf
-        a += "      }" & vbCrLf
-        a += "      function addProbe(lati, long, text, type) {" & vbCrLf
-        a += "        var location = new google.maps.LatLng(lati,long);" & vbCrLf
-        a += "        var probesize = new google.maps.Size(16, 16);" & vbCrLf
-        a += "        var probeanchor = new google.maps.Point(8, 8);" & vbCrLf
-        a += "        var pinIcon;" & vbCrLf
+        html += "        if (zoom != -1) map.setZoom(zoom); }" & vbCrLf
+        html += "      function ZoomMap(zoom) {" & vbCrLf
+        html += "        map.setZoom(zoom);" & vbCrLf
+        html += "        var myBounds = map.getBounds();" & vbCrLf
+        html += "        window.external.wbCallback(""Bounds"", myBounds.toString());}" & vbCrLf
+        html += "      function getMapBounds() {" & vbCrLf
+        html += "        var myBounds = map.getBounds();" & vbCrLf
+        html += "        window.external.wbCallback(""Bounds"", myBounds.toString());" & vbCrLf
+        html += "      }" & vbCrLf
+        html += "      function addProbe(lati, long, text, type) {" & vbCrLf
+        html += "        var location = new google.maps.LatLng(lati,long);" & vbCrLf
+        html += "        var probesize = new google.maps.Size(16, 16);" & vbCrLf
+        html += "        var probeanchor = new google.maps.Point(8, 8);" & vbCrLf
+        html += "        var pinIcon;" & vbCrLf
         ' Types 1 to 5 pick an icon; any other type leaves pinIcon undefined, so the marker uses
         ' the default pin.
-        a += "        if (type == 1)" & vbCrLf
-        a += "          pinIcon = new google.maps.MarkerImage('http://maps.google.com/mapfiles/kml/paddle/1-lv.png', null, null, probeanchor, probesize);" & vbCrLf
-        a += "        else if (type == 2) " & vbCrLf
-        a += "          pinIcon = new google.maps.MarkerImage('http://maps.google.com/mapfiles/kml/paddle/2-lv.png', null, null, probeanchor, probesize);" & vbCrLf
-        a += "        else if (type == 3)" & vbCrLf
-        a += "          pinIcon = new google.maps.MarkerImage('http://maps.google.com/mapfiles/kml/paddle/3-lv.png', null, null, probeanchor, probesize);" & vbCrLf
-        a += "        else if (type == 4)" & vbCrLf
-        a += "          pinIcon = new google.maps.MarkerImage('http://maps.google.com/mapfiles/kml/paddle/ylw-stars-lv.png', null, null, probeanchor, probesize);" & vbCrLf
-        a += "        else if (type == 5)" & vbCrLf
-        a += "          pinIcon = new google.maps.MarkerImage('http://maps.google.com/mapfiles/kml/paddle/grn-stars-lv.png', null, null, probeanchor, probesize);" & vbCrLf
-        a += "        var probe = new google.maps.Marker({" & vbCrLf
-        a += "          position: location," & vbCrLf
-        a += "          map: map," & vbCrLf
-        a += "          icon: pinIcon," & vbCrLf
-        a += "          title: text" & vbCrLf
-        a += "        });" & vbCrLf
+        html += "        if (type == 1)" & vbCrLf
+        html += "          pinIcon = new google.maps.MarkerImage('http://maps.google.com/mapfiles/kml/paddle/1-lv.png', null, null, probeanchor, probesize);" & vbCrLf
+        html += "        else if (type == 2) " & vbCrLf
+        html += "          pinIcon = new google.maps.MarkerImage('http://maps.google.com/mapfiles/kml/paddle/2-lv.png', null, null, probeanchor, probesize);" & vbCrLf
+        html += "        else if (type == 3)" & vbCrLf
+        html += "          pinIcon = new google.maps.MarkerImage('http://maps.google.com/mapfiles/kml/paddle/3-lv.png', null, null, probeanchor, probesize);" & vbCrLf
+        html += "        else if (type == 4)" & vbCrLf
+        html += "          pinIcon = new google.maps.MarkerImage('http://maps.google.com/mapfiles/kml/paddle/ylw-stars-lv.png', null, null, probeanchor, probesize);" & vbCrLf
+        html += "        else if (type == 5)" & vbCrLf
+        html += "          pinIcon = new google.maps.MarkerImage('http://maps.google.com/mapfiles/kml/paddle/grn-stars-lv.png', null, null, probeanchor, probesize);" & vbCrLf
+        html += "        var probe = new google.maps.Marker({" & vbCrLf
+        html += "          position: location," & vbCrLf
+        html += "          map: map," & vbCrLf
+        html += "          icon: pinIcon," & vbCrLf
+        html += "          title: text" & vbCrLf
+        html += "        });" & vbCrLf
         ' The click sends the marker title, so the title text is what identifies the probe to the
         ' host.
-        a += "        google.maps.event.addListener(probe, 'click', function(e) {window.external.wbCallback(""ProbeClick"", this.getTitle()); });" & vbCrLf
-        a += "        probes.push(probe);" & vbCrLf
-        a += "      }" & vbCrLf
-        a += "      function deleteProbes() {" & vbCrLf
-        a += "        for (var i = 0; i < probes.length; i++) { probes[i].setMap(null); }" & vbCrLf
-        a += "        probes = [];" & vbCrLf
-        a += "        for (var i = 0; i < plines.length; i++) { plines[i].setMap(null); }" & vbCrLf
-        a += "        plines = [];" & vbCrLf
-        a += "        for (var i = 0; i < arcs.length; i++) { arcs[i].setMap(null); }" & vbCrLf
-        a += "        arcs = [];" & vbCrLf
-        a += "      }" & vbCrLf
-        a += "    </script>" & vbCrLf
-        a += "  </head>" & vbCrLf
-        a += "  <body>" & vbCrLf
-        a += "    <div id=""map_canvas""></div>" & vbCrLf
-        a += "  </body>" & vbCrLf
-        a += "</html>"
-        Return a
+        html += "        google.maps.event.addListener(probe, 'click', function(e) {window.external.wbCallback(""ProbeClick"", this.getTitle()); });" & vbCrLf
+        html += "        probes.push(probe);" & vbCrLf
+        html += "      }" & vbCrLf
+        html += "      function deleteProbes() {" & vbCrLf
+        html += "        for (var i = 0; i < probes.length; i++) { probes[i].setMap(null); }" & vbCrLf
+        html += "        probes = [];" & vbCrLf
+        html += "        for (var i = 0; i < plines.length; i++) { plines[i].setMap(null); }" & vbCrLf
+        html += "        plines = [];" & vbCrLf
+        html += "        for (var i = 0; i < arcs.length; i++) { arcs[i].setMap(null); }" & vbCrLf
+        html += "        arcs = [];" & vbCrLf
+        html += "      }" & vbCrLf
+        html += "    </script>" & vbCrLf
+        html += "  </head>" & vbCrLf
+        html += "  <body>" & vbCrLf
+        html += "    <div id=""map_canvas""></div>" & vbCrLf
+        html += "  </body>" & vbCrLf
+        html += "</html>"
+        Return html
     End Function
 
     Friend Function GetBaiduMap() As String
-        Dim a As String = ""
-        a += "<!DOCTYPE html>" & vbCrLf
-        a += "<html>" & vbCrLf
-        a += "<head>" & vbCrLf
-        a += vbTab & "<meta http-equiv=""Content-Type"" content=""text/html; charset=utf-8""/>" & vbCrLf
-        a += vbTab & "<meta name=""viewport"" content=""initial-scale=1.0, user-scalable=no""/>" & vbCrLf
-        a += vbTab & "<style type=""text/css"">" & vbCrLf
-        a += vbTab & "body, html,#allmap {width: 100%;height: 100%;overflow: hidden;margin:0;}" & vbCrLf
-        a += vbTab & "</style>" & vbCrLf
-        a += vbTab & "<script type=""text/javascript"" src=""http://api.map.baidu.com/api?v=2.0&ak=YOUR_BAIDU_MAP_AK""></script>" & vbCrLf
-        a += "</head>" & vbCrLf
-        a += "<body>" & vbCrLf
-        a += vbTab & "<div id=""allmap""></div>" & vbCrLf
-        a += "</body>" & vbCrLf
-        a += "</html>" & vbCrLf
+        Dim html As String = ""
+        html += "<!DOCTYPE html>" & vbCrLf
+        html += "<html>" & vbCrLf
+        html += "<head>" & vbCrLf
+        html += vbTab & "<meta http-equiv=""Content-Type"" content=""text/html; charset=utf-8""/>" & vbCrLf
+        html += vbTab & "<meta name=""viewport"" content=""initial-scale=1.0, user-scalable=no""/>" & vbCrLf
+        html += vbTab & "<style type=""text/css"">" & vbCrLf
+        html += vbTab & "body, html,#allmap {width: 100%;height: 100%;overflow: hidden;margin:0;}" & vbCrLf
+        html += vbTab & "</style>" & vbCrLf
+        html += vbTab & "<script type=""text/javascript"" src=""http://api.map.baidu.com/api?v=2.0&ak=YOUR_BAIDU_MAP_AK""></script>" & vbCrLf
+        html += "</head>" & vbCrLf
+        html += "<body>" & vbCrLf
+        html += vbTab & "<div id=""allmap""></div>" & vbCrLf
+        html += "</body>" & vbCrLf
+        html += "</html>" & vbCrLf
         ' The script follows the markup so the "allmap" element already exists when BMap.Map looks
         ' it up.
-        a += "<script type=""text/javascript"">" & vbCrLf
-        a += vbTab & "var map = new BMap.Map(""allmap"");" & vbCrLf
+        html += "<script type=""text/javascript"">" & vbCrLf
+        html += vbTab & "var map = new BMap.Map(""allmap"");" & vbCrLf
         ' Baidu points take longitude first. The system decimal separator is replaced with "." so
         ' locales that use a comma still produce valid script numbers. Zoom is capped at 14 when
         ' the page is built.
-        a += vbTab & "map.centerAndZoom(new BMap.Point(" & Sam.MapLongitude.ToString("F6").Replace(Sam.SystemDot, ".") & _
+        html += vbTab & "map.centerAndZoom(new BMap.Point(" & Sam.MapLongitude.ToString("F6").Replace(Sam.SystemDot, ".") & _
           ", " & Sam.MapLatitiude.ToString("F6").Replace(Sam.SystemDot, ".") & "), " & _
           Math.Min(MapZoomLevel, 14).ToString & ");" & vbCrLf
-        a += vbTab & "map.addControl(new BMap.MapTypeControl());" & vbCrLf
-        a += vbTab & "map.enableScrollWheelZoom(true);" & vbCrLf
+        html += vbTab & "map.addControl(new BMap.MapTypeControl());" & vbCrLf
+        html += vbTab & "map.enableScrollWheelZoom(true);" & vbCrLf
         ' Bounds are sent as "swLat,swLng,neLat,neLng", for example "39.9,116.3,40.0,116.5".
-        a += vbTab & "map.addEventListener(""zoomend"", function(){" & vbCrLf
-        a += "    window.external.wbCallback(""Zoom"", this.getZoom().toString());" & vbCrLf
-        a += "    var myBounds = this.getBounds().getSouthWest().lat.toString();" & vbCrLf
-        a += "    myBounds += ',' + this.getBounds().getSouthWest().lng.toString();" & vbCrLf
-        a += "    myBounds += ',' + this.getBounds().getNorthEast().lat.toString();" & vbCrLf
-        a += "    myBounds += ',' + this.getBounds().getNorthEast().lng.toString();" & vbCrLf
-        a += "    window.external.wbCallback(""Bounds"", myBounds)});" & vbCrLf
+        html += vbTab & "map.addEventListener(""zoomend"", function(){" & vbCrLf
+        html += "    window.external.wbCallback(""Zoom"", this.getZoom().toString());" & vbCrLf
+        html += "    var myBounds = this.getBounds().getSouthWest().lat.toString();" & vbCrLf
+        html += "    myBounds += ',' + this.getBounds().getSouthWest().lng.toString();" & vbCrLf
+        html += "    myBounds += ',' + this.getBounds().getNorthEast().lat.toString();" & vbCrLf
+        html += "    myBounds += ',' + this.getBounds().getNorthEast().lng.toString();" & vbCrLf
+        html += "    window.external.wbCallback(""Bounds"", myBounds)});" & vbCrLf
         ' Only the Baidu page reports "DragStart" and "DragEnd"; the Google page sends "Zoom" when
         ' a drag starts.
-        a += "  map.addEventListener(""movestart"", function() {" & vbCrLf
-        a += "    window.external.wbCallback(""DragStart"", """")});" & vbCrLf
-        a += "  map.addEventListener(""moveend"", function() {" & vbCrLf
-        a += "    var myBounds = this.getBounds().getSouthWest().lat.toString();" & vbCrLf
-        a += "    myBounds += ',' + this.getBounds().getSouthWest().lng.toString();" & vbCrLf
-        a += "    myBounds += ',' + this.getBounds().getNorthEast().lat.toString();" & vbCrLf
-        a += "    myBounds += ',' + this.getBounds().getNorthEast().lng.toString();" & vbCrLf
-        a += "    window.external.wbCallback(""Bounds"", myBounds);" & vbCrLf
-        a += "    window.external.wbCallback(""DragEnd"", """")});" & vbCrLf
-        a += "  function FitBounds(lat1, lng1, lat2, lng2) {" & vbCrLf
+        html += "  map.addEventListener(""movestart"", function() {" & vbCrLf
+        html += "    window.external.wbCallback(""DragStart"", """")});" & vbCrLf
+        html += "  map.addEventListener(""moveend"", function() {" & vbCrLf
+        html += "    var myBounds = this.getBounds().getSouthWest().lat.toString();" & vbCrLf
+        html += "    myBounds += ',' + this.getBounds().getSouthWest().lng.toString();" & vbCrLf
+        html += "    myBounds += ',' + this.getBounds().getNorthEast().lat.toString();" & vbCrLf
+        html += "    myBounds += ',' + this.getBounds().getNorthEast().lng.toString();" & vbCrLf
+        html += "    window.external.wbCallback(""Bounds"", myBounds);" & vbCrLf
+        html += "    window.external.wbCallback(""DragEnd"", """")});" & vbCrLf
+        html += "  function FitBounds(lat1, lng1, lat2, lng2) {" & vbCrLf
         ' These statements are joined without line breaks, which is valid because each one ends
         ' with a semicolon.
-        a += "    var pt1 = new BMap.Point(lng1, lat1);" &
+        html += "    var pt1 = new BMap.Point(lng1, lat1);" &
              "    var pt2 = new BMap.Point(lng2, lat2);" &
              "    var pts = [pt1, pt2];" &
              "    map.setViewport(pts);"
-        a += "  }" & vbCrLf
-        a += "  function PanMap(lati, long, zoom) {" & vbCrLf
-        a += "    map.panTo(new BMap.Point(long,lati));" & vbCrLf
-        a += "    if (zoom != -1) {" & vbCrLf
-        a += "      map.setZoom(zoom);" & vbCrLf
-        a += "    }" & vbCrLf
-        a += "  }" & vbCrLf
-        a += "  function ZoomMap(zoom) {" & vbCrLf
-        a += "    map.setZoom(zoom);" & vbCrLf
-        a += "  }" & vbCrLf
-        a += "  function getMapBounds() {" & vbCrLf
-        a += "    var myBounds = map.getBounds().getSouthWest().lat.toString();" & vbCrLf
-        a += "    myBounds += ',' + map.getBounds().getSouthWest().lng.toString();" & vbCrLf
-        a += "    myBounds += ',' + map.getBounds().getNorthEast().lat.toString();" & vbCrLf
-        a += "    myBounds += ',' + map.getBounds().getNorthEast().lng.toString();" & vbCrLf
-        a += "    window.external.wbCallback(""Bounds"", myBounds);" & vbCrLf
-        a += "  }" & vbCrLf
-        a += "</script>"
-        Return a
+        html += "  }" & vbCrLf
+        html += "  function PanMap(lati, long, zoom) {" & vbCrLf
+        html += "    map.panTo(new BMap.Point(long,lati));" & vbCrLf
+        html += "    if (zoom != -1) {" & vbCrLf
+        html += "      map.setZoom(zoom);" & vbCrLf
+        html += "    }" & vbCrLf
+        html += "  }" & vbCrLf
+        html += "  function ZoomMap(zoom) {" & vbCrLf
+        html += "    map.setZoom(zoom);" & vbCrLf
+        html += "  }" & vbCrLf
+        html += "  function getMapBounds() {" & vbCrLf
+        html += "    var myBounds = map.getBounds().getSouthWest().lat.toString();" & vbCrLf
+        html += "    myBounds += ',' + map.getBounds().getSouthWest().lng.toString();" & vbCrLf
+        html += "    myBounds += ',' + map.getBounds().getNorthEast().lat.toString();" & vbCrLf
+        html += "    myBounds += ',' + map.getBounds().getNorthEast().lng.toString();" & vbCrLf
+        html += "    window.external.wbCallback(""Bounds"", myBounds);" & vbCrLf
+        html += "  }" & vbCrLf
+        html += "</script>"
+        Return html
     End Function
 
     ''' <summary>
@@ -296,8 +296,8 @@ Partial Public Class frmVision
                 ' estimate.
                 If (PointCounter >= MinPointsForDirection) AndAlso
                     CheckForLocalMaxima() Then
-                    FindBestRandPositionFromPower()
-                    ArrowBack = Direction.None
+                    FindBestPositionFromPower()
+                    ArrowDirection = Direction.None
                     GoodEstimate = True
                 Else
                     Lines = Nothing
@@ -336,32 +336,32 @@ Partial Public Class frmVision
             wbMap.Document.InvokeScript("getMapBounds", args)
             Application.DoEvents()
 
-            Dim strPwr() As String
+            Dim LocationFields() As String
             ' Load powers, latitudes and longitudes from trace data:
             Dim lb As Double = TraceCenter - TraceSpan / 2
             Dim ub As Double = TraceCenter + TraceSpan / 2
             ' Probe 1:
-            DataSet(0).Power = ExtractPowerFromTraceData(FixedProbe(0).Trace, FreqXmitterMHz, lb, ub)
-            DataSet(0).PositionX = GetXFromLong(FixedProbe(0).Longitude, False)
-            DataSet(0).PositionY = GetYFromLat(FixedProbe(0).Latitude, False)
+            FixedProbePoints(0).Power = ExtractPowerFromTraceData(FixedProbe(0).Trace, FreqXmitterMHz, lb, ub)
+            FixedProbePoints(0).PositionX = GetXFromLong(FixedProbe(0).Longitude, False)
+            FixedProbePoints(0).PositionY = GetYFromLat(FixedProbe(0).Latitude, False)
             ' Probe 2:
-            DataSet(1).Power = ExtractPowerFromTraceData(FixedProbe(1).Trace, FreqXmitterMHz, lb, ub)
-            DataSet(1).PositionX = GetXFromLong(FixedProbe(1).Longitude, False)
-            DataSet(1).PositionY = GetYFromLat(FixedProbe(1).Latitude, False)
+            FixedProbePoints(1).Power = ExtractPowerFromTraceData(FixedProbe(1).Trace, FreqXmitterMHz, lb, ub)
+            FixedProbePoints(1).PositionX = GetXFromLong(FixedProbe(1).Longitude, False)
+            FixedProbePoints(1).PositionY = GetYFromLat(FixedProbe(1).Latitude, False)
             ' Probe 3:
-            DataSet(2).Power = ExtractPowerFromTraceData(FixedProbe(2).Trace, FreqXmitterMHz, lb, ub)
-            DataSet(2).PositionX = GetXFromLong(FixedProbe(2).Longitude, False)
-            DataSet(2).PositionY = GetYFromLat(FixedProbe(2).Latitude, False)
+            FixedProbePoints(2).Power = ExtractPowerFromTraceData(FixedProbe(2).Trace, FreqXmitterMHz, lb, ub)
+            FixedProbePoints(2).PositionX = GetXFromLong(FixedProbe(2).Longitude, False)
+            FixedProbePoints(2).PositionY = GetYFromLat(FixedProbe(2).Latitude, False)
 
             GetMetersPerPixel()
-            strPwr = LocateByGridSearch().Split(",")
-            ' The search result is expected as "a,b". Any other shape leaves FixedProbeSource
+            LocationFields = LocateByGridSearch().Split(",")
+            ' The search result is expected as "lat,lng". Any other shape leaves FixedProbeSource
             ' unchanged.
-            If strPwr.Length = 2 Then
-                lng = rVal(strPwr(0))
-                lat = rVal(strPwr(1))
-                FixedProbeSource.Latitude = lng
-                FixedProbeSource.Longitude = lat
+            If LocationFields.Length = 2 Then
+                lat = rVal(LocationFields(0))
+                lng = rVal(LocationFields(1))
+                FixedProbeSource.Latitude = lat
+                FixedProbeSource.Longitude = lng
                 FixedProbeSource.Power = 1
             End If
         End If
@@ -466,7 +466,7 @@ Partial Public Class frmVision
         End With
         LogFileLoaded = False
         UnSavedData = False
-        Using FormGraphics As Graphics = newform.CreateGraphics
+        Using FormGraphics As Graphics = OverlayForm.CreateGraphics
             FormGraphics.Clear(Color.White)
         End Using
         MinPower = -100 'dBm

@@ -58,7 +58,7 @@ Partial Public Class frmVision
                     'Draw bars
                     Dim powerAmount As Single
                     Xpos = 2
-                    Dim nextX As Integer
+                    Dim BarWidth As Integer
                     ' Pixels per reading, capped at 10. Example: width 408 with 100 readings gives
                     ' 4; with 20 readings it would be 20, capped to 10.
                     Dim DataWidth As Single = (pnlPower.Width - 8) / PointCounter
@@ -79,8 +79,8 @@ Partial Public Class frmVision
                         ' Bar width is the distance to the next bar's left edge less one pixel,
                         ' and at least 1. Example: DataWidth 4 and i = 3 give Xpos 13 and width 17
                         ' - 13 - 1 = 3.
-                        nextX = (i + 1) * DataWidth + 1 - Xpos - 1
-                        If nextX < 1 Then nextX = 1
+                        BarWidth = (i + 1) * DataWidth + 1 - Xpos - 1
+                        If BarWidth < 1 Then BarWidth = 1
                         ' MaxY tracks the topmost bar inside the selection, or over all bars
                         ' without one. The value 1000 means no bar was seen and suppresses the
                         ' peak line below.
@@ -100,7 +100,7 @@ Partial Public Class frmVision
                                 If MeasPoints(i).PerpLine Then PowerBrushNormal.Color = Color.SlateGray
                             End If
                         End If
-                        TargetGraphics.FillRectangle(PowerBrushNormal, Xpos, Ypos, nextX, pnlPower.Height - 2 - Ypos)
+                        TargetGraphics.FillRectangle(PowerBrushNormal, Xpos, Ypos, BarWidth, pnlPower.Height - 2 - Ypos)
                     Next i
 
                     If PointSelector > -1 Then
@@ -141,7 +141,7 @@ Partial Public Class frmVision
                     MaxPowerNum = 0
                     Dim Power As Single
                     Xpos = 2
-                    Dim nextX As Integer
+                    Dim BarWidth As Integer
                     Dim DataWidth As Single = (pnlPower.Width - 8) / PointCounter
                     If DataWidth > 10 Then DataWidth = 10
 
@@ -189,9 +189,9 @@ Partial Public Class frmVision
                         End If
                         Ypos = pnlPower.Height * (1 - ((Power - MinPower) / (MaxPower - MinPower)))
                         Xpos = i * DataWidth + 1
-                        nextX = (i + 1) * DataWidth + 1 - Xpos - 1
-                        If nextX < 1 Then nextX = 1
-                        TargetGraphics.FillRectangle(PowerBrushNormal, Xpos, Ypos, nextX, pnlPower.Height - 2 - Ypos)
+                        BarWidth = (i + 1) * DataWidth + 1 - Xpos - 1
+                        If BarWidth < 1 Then BarWidth = 1
+                        TargetGraphics.FillRectangle(PowerBrushNormal, Xpos, Ypos, BarWidth, pnlPower.Height - 2 - Ypos)
                     Next i
 
                     If PointSelector > -1 Then
@@ -204,7 +204,7 @@ Partial Public Class frmVision
                     'Draw bars
                     Dim Power As Single
                     Xpos = 2
-                    Dim nextX As Integer
+                    Dim BarWidth As Integer
                     Dim DataWidth As Single = (pnlPower.Width - 8) / PointCounter
                     If DataWidth > 10 Then DataWidth = 10
 
@@ -215,8 +215,8 @@ Partial Public Class frmVision
                         If MaxPower <> MinPower Then
                             Ypos = pnlPower.Height * (1 - ((Power - MinPower) / (MaxPower - MinPower)))
                             Xpos = i * DataWidth + 1
-                            nextX = (i + 1) * DataWidth + 1 - Xpos - 1
-                            If nextX < 1 Then nextX = 1
+                            BarWidth = (i + 1) * DataWidth + 1 - Xpos - 1
+                            If BarWidth < 1 Then BarWidth = 1
                             ' The marker test compares RawPwr with the threshold, while bar height
                             ' uses Power.
                             If MeasPoints(i).RawPwr >= SpectrumClearingThreshold Then
@@ -237,7 +237,7 @@ Partial Public Class frmVision
                                     MeasPoints(i).Marker = False
                                 End If
                             End If
-                            TargetGraphics.FillRectangle(PowerBrushNormal, Xpos, Ypos, nextX, pnlPower.Height - 2 - Ypos)
+                            TargetGraphics.FillRectangle(PowerBrushNormal, Xpos, Ypos, BarWidth, pnlPower.Height - 2 - Ypos)
                         End If
                         'Draw threshold
                         Ypos = pnlPower.Height * (1 - ((SpectrumClearingThreshold - MinPower) / (MaxPower - MinPower)))
@@ -575,42 +575,42 @@ Partial Public Class frmVision
         If DataWidth > 10 Then DataWidth = 10
 
         'Highlight location on map
-        Dim SensorNumR As Integer = (X - 2 - (DataWidth / 2)) / DataWidth
+        Dim BarIndex As Integer = (X - 2 - (DataWidth / 2)) / DataWidth
         If PointSelector > PointCounter - 1 Then PointSelector = PointCounter - 1
         If PointSelector < 0 Then PointSelector = 0
-        SensorNumR = Min(PointCounter - 1, SensorNumR)
-        SensorNumR = Max(0, SensorNumR)
+        BarIndex = Min(PointCounter - 1, BarIndex)
+        BarIndex = Max(0, BarIndex)
 
         ' KeepPointer ignores X and keeps the current PointSelector, clamped to the data.
         If KeepPointer Then
-            SensorNumR = Min(PointCounter - 1, PointSelector)
+            BarIndex = Min(PointCounter - 1, PointSelector)
         Else
             'If dealing with different array sizes, maintain record of position
-            PointSelector = SensorNumR
+            PointSelector = BarIndex
         End If
 
-        MobileLatitude = MeasPoints(SensorNumR).LatRad
-        MobileLongitude = MeasPoints(SensorNumR).LngRad
+        MobileLatitude = MeasPoints(BarIndex).LatRad
+        MobileLongitude = MeasPoints(BarIndex).LngRad
 
         If CenterMap2Vehicle(True, 0.025F) Then GetMapBounds()
 
         lblGPSLocation.Tag = MeasPoints(PointSelector).GPSMobile
         If boolGPSinDecimal Then
-            lblGPSLocation.Text = MeasPoints(SensorNumR).LatDeg.ToString("F6") & "; " & MeasPoints(SensorNumR).LngDeg.ToString("F6")
+            lblGPSLocation.Text = MeasPoints(BarIndex).LatDeg.ToString("F6") & "; " & MeasPoints(BarIndex).LngDeg.ToString("F6")
         Else
             lblGPSLocation.Text = CType(lblGPSLocation.Tag, String)
         End If
 
-        lblPower.Text = MeasPoints(SensorNumR).Power.ToString("0.0 " & Sam.PwrUnits)
-        lblSelectionIndex.Text = (SensorNumR).ToString
+        lblPower.Text = MeasPoints(BarIndex).Power.ToString("0.0 " & Sam.PwrUnits)
+        lblSelectionIndex.Text = (BarIndex).ToString
 
         ' This also rewrites lblSelectionIndex as the 1-based PointSelector.
         UpdatePowerBars()
         If PowerMode = 1 Then
-            If Not IsNothing(MeasPoints(SensorNumR).Image) Then
-                pnlTrace.BackgroundImage = MeasPoints(SensorNumR).Image
+            If Not IsNothing(MeasPoints(BarIndex).Image) Then
+                pnlTrace.BackgroundImage = MeasPoints(BarIndex).Image
                 If FullScreenTraceMode Then
-                    pctrFullScreenTrace.BackgroundImage = Sam.DrawTrace(MeasPoints(SensorNumR).TraceData,
+                    pctrFullScreenTrace.BackgroundImage = Sam.DrawTrace(MeasPoints(BarIndex).TraceData,
                                                                         pctrFullScreenTrace.Width,
                                                                         pctrFullScreenTrace.Height,
                                                                         True, True, "", False)
@@ -621,16 +621,16 @@ Partial Public Class frmVision
         End If
 
         ' Readings at or below -200 leave the gauge, label and tone unchanged.
-        If MeasPoints(SensorNumR).RawPwr > -200 Then
+        If MeasPoints(BarIndex).RawPwr > -200 Then
             ' Gauge height is the power's share of the scale, kept between 1 pixel and the panel
             ' height.
-            Dim position As Integer = pnlPowerNow.Height * ((MeasPoints(SensorNumR).Power - MinPower) / (MaxPower - MinPower))
+            Dim position As Integer = pnlPowerNow.Height * ((MeasPoints(BarIndex).Power - MinPower) / (MaxPower - MinPower))
             If position < 1 Then position = 1
             If position > pnlPowerNow.ClientSize.Height Then position = pnlPowerNow.ClientSize.Height
             lblPowerBar.Height = position
-            lblPowerBar.Text = MeasPoints(SensorNumR).Power.ToString("0 " & Sam.PwrUnits)
+            lblPowerBar.Text = MeasPoints(BarIndex).Power.ToString("0 " & Sam.PwrUnits)
             If ShowColorInPowerGraph Then
-                Dim ColorNum As Integer = 255 * (MeasPoints(SensorNumR).Power - MinPower) / (MaxPower - MinPower)
+                Dim ColorNum As Integer = 255 * (MeasPoints(BarIndex).Power - MinPower) / (MaxPower - MinPower)
                 If ColorNum < 0 Then
                     ColorNum = 0
                 ElseIf ColorNum > 255 Then
@@ -650,7 +650,7 @@ Partial Public Class frmVision
                 lblPowerBar.ForeColor = System.Drawing.Color.Black
             End If
             lblPower.Text = lblPowerBar.Text
-            If PlayAudioTones Then osc.Frequency = GetNote(MeasPoints(SensorNumR).Power)
+            If PlayAudioTones Then osc.Frequency = GetNote(MeasPoints(BarIndex).Power)
             StatusStrip1.Refresh()
             lblPowerBar.Refresh()
             pnlPowerNow.Refresh()

@@ -92,7 +92,7 @@ Partial Public Class frmVision
 
     ''' <summary>
     ''' Chooses which logged points feed the circle fit and records the strongest point,
-    ''' PowerBarMax and PowerMaxi.
+    ''' PowerBarMax and MaxPowerIndex.
     ''' </summary>
     Friend Sub GetLines2Use()
         Dim PVal As Single
@@ -106,7 +106,7 @@ Partial Public Class frmVision
             ' Find max and min power values
             PowerBarMax = -200
             Dim MinPwr As Single = 200
-            Dim TempLines As Integer = 0
+            Dim LineCount As Integer = 0
 
             Dim SearchBegin As Integer
             Dim SearchEnd As Integer
@@ -140,7 +140,7 @@ Partial Public Class frmVision
                 If PVal <> 0 AndAlso PVal <> -200 Then
                     If PVal > PowerBarMax Then
                         PowerBarMax = PVal
-                        PowerMaxi = n
+                        MaxPowerIndex = n
                     End If
                     If PVal < MinPwr Then MinPwr = PVal
                 End If
@@ -162,12 +162,12 @@ Partial Public Class frmVision
             For n As Integer = SearchBegin To SearchEnd
                 PVal = MeasPoints(n).Power
                 If PVal <> 0 AndAlso PVal <> -200 And PVal > PowerBarMax - MaxPowerOffset4Calc Then
-                    Lines(TempLines) = n
+                    Lines(LineCount) = n
                     ' Scales power to 0..1 between MinPwr and PowerBarMax. If every usable
                     ' reading has the same power the divisor is 0 and the values are NaN, so
                     ' thinning never drops them and ends only through the give-up counter.
-                    LinePower(TempLines) = (MeasPoints(n).Power - MinPwr) / (PowerBarMax - MinPwr)
-                    TempLines += 1
+                    LinePower(LineCount) = (MeasPoints(n).Power - MinPwr) / (PowerBarMax - MinPwr)
+                    LineCount += 1
                 End If
             Next n
 
@@ -177,46 +177,46 @@ Partial Public Class frmVision
 
             ' We don't need a monsterous data set. Use a random model to reduce the count
             ' to improve data rendering and processing speed.
-            Dim TempCount As Integer = 0
+            Dim MissesInARow As Integer = 0
             Dim RNDNum As Integer = 0
             ' Picks a random slot and drops it with probability 1 - LinePower, so weak points
             ' go first. The last live entry is moved into the hole, so order is not kept.
-            ' Gives up after 2 * TempLines picks in a row that drop nothing.
-            Do While TempLines > MaxCount
-                RNDNum = Int(Rnd() * TempLines)
+            ' Gives up after 2 * LineCount picks in a row that drop nothing.
+            Do While LineCount > MaxCount
+                RNDNum = Int(Rnd() * LineCount)
                 If RNDNum < LinePower.Length AndAlso LinePower(RNDNum) < Rnd() Then
                     ' Reduce our count until we meet our budget
-                    LinePower(RNDNum) = LinePower(TempLines - 1)
-                    Lines(RNDNum) = Lines(TempLines - 1)
-                    TempLines -= 1
-                    TempCount = 0
+                    LinePower(RNDNum) = LinePower(LineCount - 1)
+                    Lines(RNDNum) = Lines(LineCount - 1)
+                    LineCount -= 1
+                    MissesInARow = 0
                 Else
-                    TempCount += 1
-                    If TempCount > TempLines * 2 Then
+                    MissesInARow += 1
+                    If MissesInARow > LineCount * 2 Then
                         Exit Do
                     End If
                 End If
             Loop
             ' With no usable points this leaves Lines empty, and the circle fit then sees no
             ' data.
-            ReDim Preserve Lines(TempLines - 1)
+            ReDim Preserve Lines(LineCount - 1)
 
-            ' PowerMaxi keeps its previous value when no reading qualified, so only its range
+            ' MaxPowerIndex keeps its previous value when no reading qualified, so only its range
             ' is checked here.
-            If PowerMaxi < MeasPoints.Count Then
-                MaxPwrLatitude = MeasPoints(PowerMaxi).LatDeg
-                MaxPwrLongitude = MeasPoints(PowerMaxi).LngDeg
+            If MaxPowerIndex < MeasPoints.Count Then
+                MaxPwrLatitude = MeasPoints(MaxPowerIndex).LatDeg
+                MaxPwrLongitude = MeasPoints(MaxPowerIndex).LngDeg
             End If
 
         End If
     End Sub
 
-    Friend Function CalculatePoint2Circles(ByVal Point As Integer, Optional ByVal Draw As Boolean = False) As Single
+    Friend Function CalculatePoint2Circles(ByVal CircleScale As Integer, Optional ByVal Draw As Boolean = False) As Single
         Dim PVal As Single
         Dim SigMin As Double
         Dim Powers() As Single
-        Dim Xpos() As Double
-        Dim Ypos() As Double
+        Dim NorthOffset() As Double
+        Dim EastOffset() As Double
         Dim Circle() As Single
 
         Dim SearchBegin As Integer
@@ -226,8 +226,8 @@ Partial Public Class frmVision
         ' Fewer than 50 logged points returns 0 and leaves the estimate untouched.
         If PointCounter >= 50 Then
             ReDim Powers(PointCounter - 1)
-            ReDim Xpos(PointCounter - 1)
-            ReDim Ypos(PointCounter - 1)
+            ReDim NorthOffset(PointCounter - 1)
+            ReDim EastOffset(PointCounter - 1)
             ReDim Circle(PointCounter - 1)
 
             Dim p As Integer = 0
@@ -267,13 +267,13 @@ Partial Public Class frmVision
                         Peak = Lines(n)
                     End If
                     ' Offsets are in meters from the strongest point found by GetLines2Use,
-                    ' with latitude in Xpos and longitude in Ypos.
-                    Xpos(p) = (MeasPoints(Lines(n)).LatDeg - lat0) * MetersPerDegreeLat
-                    Ypos(p) = (MeasPoints(Lines(n)).LngDeg - lon0) * MetersPerDegreeLng
+                    ' with latitude in NorthOffset and longitude in EastOffset.
+                    NorthOffset(p) = (MeasPoints(Lines(n)).LatDeg - lat0) * MetersPerDegreeLat
+                    EastOffset(p) = (MeasPoints(Lines(n)).LngDeg - lon0) * MetersPerDegreeLng
                     ' Each point becomes a circle whose radius shrinks as power rises, scaled
-                    ' by Point. With Alpha 40, Point 100 and -60 dBm the radius is 5 * 10^1.5,
+                    ' by CircleScale. With Alpha 40, CircleScale 100 and -60 dBm the radius is 5 * 10^1.5,
                     ' about 158 m; at -40 dBm it is 50 m.
-                    Circle(p) = CSng((Point / 20) * (10 ^ (-PVal / Alpha)))
+                    Circle(p) = CSng((CircleScale / 20) * (10 ^ (-PVal / Alpha)))
                     p += 1
                 End If
             Next n
@@ -307,8 +307,8 @@ Partial Public Class frmVision
                     Sig = 0
                     Count = 0
                     For k = 0 To p - 1
-                        Dim a As Double = Sqrt((dy - Xpos(k)) ^ 2 + (dx - Ypos(k)) ^ 2)
-                        Sig += (a - Circle(k)) ^ 2
+                        Dim DistanceToCell As Double = Sqrt((dy - NorthOffset(k)) ^ 2 + (dx - EastOffset(k)) ^ 2)
+                        Sig += (DistanceToCell - Circle(k)) ^ 2
                         Count += 1
                     Next k
                     ' Every cell uses the same p points. If no point passed the GPS check, p
@@ -339,7 +339,7 @@ Partial Public Class frmVision
                 ' Calculate Latitude range
                 Dim hgt As Double = (2 * HalfGridWidth) / MetersPerDegreeLat
 
-                LookIn = New RectangleF(x0, y0, wid, hgt)
+                SearchGridBounds = New RectangleF(x0, y0, wid, hgt)
 
                 If EstimatedLatitude <> -1 And Connected = True Then
                     ' Estimates are in radians. While connected they are smoothed, each fix
@@ -427,33 +427,33 @@ Partial Public Class frmVision
     End Function
 
     ''' <summary>
-    ''' Searches for the circle scale Point between 1 and 400 that gives the lowest residual.
+    ''' Searches for the circle scale between 1 and 400 that gives the lowest residual.
     ''' Whichever end has the higher residual moves toward the other, and the step shrinks 100,
     ''' 75, 56, 42 and so on down to 1. The final call with Draw True recomputes the grid at the
     ''' chosen scale and publishes the estimate.
     ''' </summary>
-    Friend Sub FindBestRandPositionFromPower()
-        Dim i1 As Integer = 100
-        Dim j1 As Integer = 1
-        Dim j2 As Integer = 400
-        Dim Sig1 As Single = CalculatePoint2Circles(j1)
-        Dim Sig2 As Single = CalculatePoint2Circles(j2)
+    Friend Sub FindBestPositionFromPower()
+        Dim StepSize As Integer = 100
+        Dim LowScale As Integer = 1
+        Dim HighScale As Integer = 400
+        Dim LowResidual As Single = CalculatePoint2Circles(LowScale)
+        Dim HighResidual As Single = CalculatePoint2Circles(HighScale)
 
-        Do While j1 <> j2
-            If Sig2 > Sig1 Then
-                j2 -= i1
-                Sig2 = CalculatePoint2Circles(j2)
+        Do While LowScale <> HighScale
+            If HighResidual > LowResidual Then
+                HighScale -= StepSize
+                HighResidual = CalculatePoint2Circles(HighScale)
             Else
-                j1 += i1
-                Sig1 = CalculatePoint2Circles(j1)
+                LowScale += StepSize
+                LowResidual = CalculatePoint2Circles(LowScale)
             End If
-            If i1 > 2 Then
-                i1 = CInt(i1 * 0.75)
+            If StepSize > 2 Then
+                StepSize = CInt(StepSize * 0.75)
             Else
-                i1 = 1
+                StepSize = 1
             End If
         Loop
-        Call CalculatePoint2Circles(j1, True)
+        Call CalculatePoint2Circles(LowScale, True)
 
     End Sub
 
@@ -468,9 +468,8 @@ Partial Public Class frmVision
         ' With fewer than 20 points nothing changes and the function returns False.
         If PointCounter >= 20 Then
             ' Calculate the maximum detection level as drown by user.
-            Dim Present As Single = (4 + 3 * PeakDetectThreshold) * (1 - Sensitivity / 10)
+            Dim PeakMargin As Single = (4 + 3 * PeakDetectThreshold) * (1 - Sensitivity / 10)
 
-            Dim watch As Integer
             Dim lowleft As Integer = 0
             Dim lowright As Integer = 0
             Dim i As Integer
@@ -487,25 +486,24 @@ Partial Public Class frmVision
             low = Math.Max(low, 3)
             high = Math.Min(high, MeasPoints.Count - 4)
 
-            ' A point is a peak when it stands more than Present above the lowest reading on
+            ' A point is a peak when it stands more than PeakMargin above the lowest reading on
             ' each side within the window.
             For j As Integer = low To high
-                watch = j
                 lowleft = low
-                For i = lowleft To watch - 1
+                For i = lowleft To j - 1
                     If MeasPoints(i).Power < MeasPoints(lowleft).Power Then
                         lowleft = i
                     End If
                 Next i
-                lowright = watch
-                For i = (watch + 1) To high
+                lowright = j
+                For i = (j + 1) To high
                     If MeasPoints(i).Power < MeasPoints(lowright).Power Then
                         lowright = i
                     End If
                 Next i
 
                 ' Add member to group if any criteria satisfied
-                PeakFound = (MeasPoints(watch).Power > (MeasPoints(lowleft).Power + Present)) And (MeasPoints(watch).Power > (MeasPoints(lowright).Power + Present))
+                PeakFound = (MeasPoints(j).Power > (MeasPoints(lowleft).Power + PeakMargin)) And (MeasPoints(j).Power > (MeasPoints(lowright).Power + PeakMargin))
 
                 If PeakFound Then Exit For
             Next
@@ -534,9 +532,9 @@ Partial Public Class frmVision
                 Next i
 
                 If StayDirForward = True Then
-                    ArrowBack = Direction.Forward
+                    ArrowDirection = Direction.Forward
                 ElseIf StayDirBack = True Then
-                    ArrowBack = Direction.Back
+                    ArrowDirection = Direction.Back
                 Else
 
                     ' Slope of the last seven readings against step number 1 to 7, measured
@@ -548,7 +546,7 @@ Partial Public Class frmVision
                         Ord += 1
                     Next
                     If SumDom = 0 Then
-                        ArrowBack = Direction.None
+                        ArrowDirection = Direction.None
                         Return False
                     End If
                     Dim m As Double = SumNum / SumDom
@@ -563,40 +561,40 @@ Partial Public Class frmVision
                     Dim FrontThr As Single = 0.25     ' Representa slope above which we have a front
                     Dim BackThr As Single = 0.1     ' Represents slope above which we have a front
 
-                    ' ArrowBack still holds the result of the previous call, which gives
+                    ' ArrowDirection still holds the result of the previous call, which gives
                     ' hysteresis. Flipping straight between Forward and Back needs |m| above
                     ' 0.25, while dropping to LeftRight happens at 0.1.
-                    If ArrowBack = Direction.LeftRight Then
+                    If ArrowDirection = Direction.LeftRight Then
                         If m > FrontThr Then
-                            ArrowBack = Direction.Forward
+                            ArrowDirection = Direction.Forward
                         ElseIf m < -FrontThr Then
-                            ArrowBack = Direction.Back
+                            ArrowDirection = Direction.Back
                         Else
-                            ArrowBack = Direction.LeftRight
+                            ArrowDirection = Direction.LeftRight
                         End If
-                    ElseIf ArrowBack = Direction.Back Then
+                    ElseIf ArrowDirection = Direction.Back Then
                         If m > FrontThr Then
-                            ArrowBack = Direction.Forward
+                            ArrowDirection = Direction.Forward
                         ElseIf m > -BackThr Then
-                            ArrowBack = Direction.LeftRight
+                            ArrowDirection = Direction.LeftRight
                         Else
-                            ArrowBack = Direction.Back
+                            ArrowDirection = Direction.Back
                         End If
-                    ElseIf ArrowBack = Direction.Forward Then
+                    ElseIf ArrowDirection = Direction.Forward Then
                         If m < -FrontThr Then
-                            ArrowBack = Direction.Back
+                            ArrowDirection = Direction.Back
                         ElseIf m < BackThr Then
-                            ArrowBack = Direction.LeftRight
+                            ArrowDirection = Direction.LeftRight
                         Else
-                            ArrowBack = Direction.Forward
+                            ArrowDirection = Direction.Forward
                         End If
                     Else    ' Forget any directions. Default to LeftRight with no trsnd. Set it straight
                         If m < -BackThr Then
-                            ArrowBack = Direction.Back
+                            ArrowDirection = Direction.Back
                         ElseIf m > BackThr Then
-                            ArrowBack = Direction.Forward
+                            ArrowDirection = Direction.Forward
                         Else
-                            ArrowBack = Direction.LeftRight
+                            ArrowDirection = Direction.LeftRight
                         End If
                     End If
 
@@ -605,7 +603,7 @@ Partial Public Class frmVision
             Else
                 ' When a peak is found, or high is 8 or less, the arrow is cleared and -1
                 ' marks no angle.
-                ArrowBack = Direction.None
+                ArrowDirection = Direction.None
                 Arrow1Angle = -1
             End If
 

@@ -284,49 +284,49 @@ Partial Public Class frmVision
 
     Private Sub GetNextValueNormalTrace()
         ' Static, so the cycle position carries across pause and resume.
-        Static CountAudioSamples As Integer = 1
-        Dim RetVal2 As Boolean = False, sTraceData As String = ""
+        Static TickPhase As Integer = 1
+        Dim GotReading As Boolean = False, sTraceData As String = ""
         ' Cycles 2, 3, 0, 1 from the start value of 1, so outside TracePower only the tick landing
         ' on 1 stores a point. At a 150 ms interval that is one stored point every 600 ms, while
         ' the other ticks only refresh the display.
-        CountAudioSamples = (CountAudioSamples + 1) Mod 4
+        TickPhase = (TickPhase + 1) Mod 4
         If FullScreenTraceMode Then
             sTraceData = SAM.GetTracesFromUnit()
             pctrFullScreenTrace.BackgroundImage = SAM.DrawTrace(sTraceData, pctrFullScreenTrace.Width, pctrFullScreenTrace.Height, True, True, "", False)
             pnlTrace.BackgroundImage = SAM.DrawTrace(sTraceData, pnlTrace.ClientSize.Width, pnlTrace.ClientSize.Height, False, True, "", False)
             Return
         End If
-        If CountAudioSamples = 1 Then
-            RetVal2 = DisplayDataPoint()
+        If TickPhase = 1 Then
+            GotReading = DisplayDataPoint()
             WarningMessage = ""
-            If RetVal2 Then
+            If GotReading Then
                 Call StoreDataPoint()
             End If
-        ElseIf CountAudioSamples = 2 AndAlso PowerMode = 1 Then
+        ElseIf TickPhase = 2 AndAlso PowerMode = 1 Then
             sTraceData = SAM.GetTracesFromUnit()
             pnlTrace.Tag = sTraceData
             pnlTrace.BackgroundImage = SAM.DrawTrace(sTraceData, pnlTrace.ClientSize.Width, pnlTrace.ClientSize.Height, False, True, "", False)
-            RetVal2 = DisplayDataPoint()
+            GotReading = DisplayDataPoint()
             If PowerMode = 1 Then
-                If RetVal2 Then
+                If GotReading Then
                     Call StoreDataPoint()
                 End If
-                CountAudioSamples = 0
+                TickPhase = 0
             Else
-                CountAudioSamples += 1
+                TickPhase += 1
             End If
         Else
-            RetVal2 = DisplayDataPoint()
+            GotReading = DisplayDataPoint()
         End If
     End Sub
 
     Private Sub GetNextValueMinMaxTrace()
         ' Initialized on the first call only, so the first hold period is measured from that call.
-        Static Sampling As DateTime = Now
+        Static HoldPeriodStart As DateTime = Now
         Dim sTraceData As String = ""
         ' Within the hold period, readings are only displayed. Once MinMaxHoldTime whole seconds
         ' have passed, a single point is stored, the trace mode is reset and the period restarts.
-        If DateDiff(DateInterval.Second, Sampling, Now) < MinMaxHoldTime Then
+        If DateDiff(DateInterval.Second, HoldPeriodStart, Now) < MinMaxHoldTime Then
             If FullScreenTraceMode Then
                 sTraceData = SAM.GetTracesFromUnit()
                 If sTraceData.Length > 0 Then
@@ -354,15 +354,15 @@ Partial Public Class frmVision
             ' Nothing is stored while the full-screen trace is shown.
             If Not FullScreenTraceMode Then Call StoreDataPoint()
             Call SetTraceMode()
-            Sampling = Now
+            HoldPeriodStart = Now
         End If
     End Sub
 
     Private Function DisplayDataPoint() As Boolean
         Static CountNoReply As Integer = 0
-        Dim RetVal2 As Boolean = False
+        Dim GotReading As Boolean = False
         ' Returns False without touching controls once the form is disposed.
-        If Me.IsDisposed Then Return RetVal2
+        If Me.IsDisposed Then Return GotReading
         If Sam.CurrentPlatform = SAM.SupportedPlatforms.Raptor Then
             lblAntennaName.Text = "Antenna: " & SAM.SendSCPI(":FSTRength:ANTenna?", False, 1000, False)
         End If
@@ -392,7 +392,7 @@ Partial Public Class frmVision
             ' Called before the range check, so out-of-range values, including -200, reach it too.
             Call GetMaxPowerPoint(CSng(PwrValue))
             If PwrValue > -200 AndAlso PwrValue < 50 Then
-                RetVal2 = True
+                GotReading = True
                 ' Squelch colors are yellow below the limit and green at or above it.
                 If boolSquelchData AndAlso PwrValue < SquelchLimit Then
                     lblPower.BackColor = Color.Yellow
@@ -416,10 +416,10 @@ Partial Public Class frmVision
                     ' Two thresholds give hysteresis. The text turns white below 160 and black
                     ' above 200, and keeps its color in between, so it does not flicker near one
                     ' threshold.
-                    Dim sum As Integer = Math.Max(Math.Max(lblPowerBar.BackColor.R, lblPowerBar.BackColor.G), lblPowerBar.BackColor.B)
-                    If sum < 160 AndAlso lblPowerBar.ForeColor = Color.Black Then
+                    Dim Brightness As Integer = Math.Max(Math.Max(lblPowerBar.BackColor.R, lblPowerBar.BackColor.G), lblPowerBar.BackColor.B)
+                    If Brightness < 160 AndAlso lblPowerBar.ForeColor = Color.Black Then
                         lblPowerBar.ForeColor = Color.White
-                    ElseIf sum > 200 AndAlso lblPowerBar.ForeColor = Color.White Then
+                    ElseIf Brightness > 200 AndAlso lblPowerBar.ForeColor = Color.White Then
                         lblPowerBar.ForeColor = Color.Black
                     End If
                 Else
@@ -430,10 +430,10 @@ Partial Public Class frmVision
                     ' Bar height scales with power between MinPower and MaxPower. For example, a
                     ' 200 px panel and -60 in a -100 to -20 range gives 100 px. The result is
                     ' clamped to at least 1 px and to the client height.
-                    Dim intPower As Integer = CInt(pnlPowerNow.Height * ((PwrValue - MinPower) / (MaxPower - MinPower)))
-                    If intPower < 1 Then intPower = 1
-                    If intPower > pnlPowerNow.ClientSize.Height Then intPower = pnlPowerNow.ClientSize.Height
-                    lblPowerBar.Height = intPower
+                    Dim BarHeight As Integer = CInt(pnlPowerNow.Height * ((PwrValue - MinPower) / (MaxPower - MinPower)))
+                    If BarHeight < 1 Then BarHeight = 1
+                    If BarHeight > pnlPowerNow.ClientSize.Height Then BarHeight = pnlPowerNow.ClientSize.Height
+                    lblPowerBar.Height = BarHeight
                     lblPowerBar.Text = PwrValue.ToString("F2") & SAM.PwrUnits
                     If PlayAudioTones AndAlso OperationMode <> Modes.SpectrumClearing Then
                         ' Tone rises 5 Hz per dB. For example, -120 gives 80 Hz, -60 gives 380 Hz
@@ -454,7 +454,7 @@ Partial Public Class frmVision
                 MsgBox("No response from the Spectrum Analyzer!" & vbCrLf & vbCrLf & "Please verify the analyzer is connected and operational.", MsgBoxStyle.Critical, "No Resposne")
             End If
         End If
-        Return RetVal2
+        Return GotReading
     End Function
 
 End Class

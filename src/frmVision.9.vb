@@ -22,33 +22,33 @@ Partial Public Class frmVision
 #Region "Routine captures live data"
 
     Private Sub StoreDataPoint()
-        Dim GPSx As String = ""
+        Dim GpsReply As String = ""
         If Sam.GPSReceiver = Sam.GPSSource.Internal Then
-            GPSx = Sam.SendSCPI("fetch:gps?", True, 1000, False)
+            GpsReply = Sam.SendSCPI("fetch:gps?", True, 1000, False)
         Else
             ' Builds the same comma-separated shape as the internal receiver's reply so both
             ' sources share the parsing below.
-            If Not IsNothing(Sam.GPS) AndAlso Not IsNothing(Sam.GPS.CurrentTime) Then GPSx = "GOOD FIX," & Sam.GPS.CurrentTime.ToString & "," & Sam.GPS.Latitude_Degrees & "," & Sam.GPS.Longitude_Degrees
+            If Not IsNothing(Sam.GPS) AndAlso Not IsNothing(Sam.GPS.CurrentTime) Then GpsReply = "GOOD FIX," & Sam.GPS.CurrentTime.ToString & "," & Sam.GPS.Latitude_Degrees & "," & Sam.GPS.Longitude_Degrees
         End If
-        If GPSx.Length > 0 Then
-            If GPSx.Contains("NO FIX") Then
+        If GpsReply.Length > 0 Then
+            If GpsReply.Contains("NO FIX") Then
                 lblGPSLocation.Text = "No GPS fix"
                 lblGPSLocation.BackColor = Color.LightPink
             Else
                 Dim GpsString As String = ""
-                Dim vec() As String = GPSx.Split(",")
-                If vec.Length > 1 Then
+                Dim GpsFields() As String = GpsReply.Split(",")
+                If GpsFields.Length > 1 Then
                     ' Latitude and longitude are always the last two fields, whatever comes before
                     ' them. The '.' is swapped for the system decimal separator so TryParse also
                     ' works under locales that use a comma.
-                    If Double.TryParse(vec(vec.Length - 2).Replace(".", Sam.SystemDot), MobileLatitude) Then
+                    If Double.TryParse(GpsFields(GpsFields.Length - 2).Replace(".", Sam.SystemDot), MobileLatitude) Then
                         ' For an external receiver and these two platforms, the fields are read as
                         ' degrees and converted here. Other internal receivers are taken as
                         ' already in radians. Everything downstream, including the display at 127,
                         ' assumes radians.
                         If Sam.GPSReceiver = Sam.GPSSource.External OrElse Sam.CurrentPlatform = Sam.SupportedPlatforms.SleepyHollow OrElse Sam.CurrentPlatform = Sam.SupportedPlatforms.Raptor Then MobileLatitude *= Math.PI / 180
                         GpsString = Sam.DegreesMinutesSecondsFromDecimal(MobileLatitude, 2, True)
-                        If Double.TryParse(vec(vec.Length - 1).Replace(".", Sam.SystemDot), MobileLongitude) Then
+                        If Double.TryParse(GpsFields(GpsFields.Length - 1).Replace(".", Sam.SystemDot), MobileLongitude) Then
                             If Sam.GPSReceiver = Sam.GPSSource.External OrElse Sam.CurrentPlatform = Sam.SupportedPlatforms.SleepyHollow OrElse Sam.CurrentPlatform = Sam.SupportedPlatforms.Raptor Then MobileLongitude *= Math.PI / 180
                             GpsString &= "; " & Sam.DegreesMinutesSecondsFromDecimal(MobileLongitude, 1, True)
                         End If
@@ -434,12 +434,12 @@ Partial Public Class frmVision
 
     Friend Sub SpeakDirection2Source(Optional Index As Integer = -1)
         If PointCounter > 20 AndAlso OperationMode = Modes.SingleEmitter Then
-            ' A set ArrowBack overrides the computed direction.
-            If Me.ArrowBack = Direction.LeftRight Then
+            ' A set ArrowDirection overrides the computed direction.
+            If Me.ArrowDirection = Direction.LeftRight Then
                 SpeakIt("No change.")
-            ElseIf Me.ArrowBack = Direction.Back Then
+            ElseIf Me.ArrowDirection = Direction.Back Then
                 SpeakIt("Back.")
-            ElseIf Me.ArrowBack = Direction.Forward Then
+            ElseIf Me.ArrowDirection = Direction.Forward Then
                 SpeakIt("Forward.")
             Else
                 If Index < 0 Then Index = PointCounter - 1
@@ -450,36 +450,36 @@ Partial Public Class frmVision
                 Dim yo = MeasPoints(Index - 1).LatRad
                 Dim x = MeasPoints(Index).LngRad
                 Dim y = MeasPoints(Index).LatRad
-                Dim Motion As Double = Math.Atan2(y - yo, x - xo) * 180 / Math.PI
+                Dim MoveHeading As Double = Math.Atan2(y - yo, x - xo) * 180 / Math.PI
                 xo = x
                 yo = y
                 x = EstimatedLongitude
                 y = EstimatedLatitude
-                Dim Calc As Double = Math.Atan2(y - yo, x - xo) * 180 / Math.PI
+                Dim EmitterBearing As Double = Math.Atan2(y - yo, x - xo) * 180 / Math.PI
                 ' Steering angle is the heading of the last move minus the bearing to the
                 ' estimated emitter, wrapped into -180..180. Driving north (90) with the emitter
-                ' east (0) gives 90, which is "Right." Motion 170 and Calc -170 give 340, which
+                ' east (0) gives 90, which is "Right." MoveHeading 170 and EmitterBearing -170 give 340, which
                 ' wraps to -20, which is "Forward."
-                Dim Direction As Double = Motion - Calc
-                If Direction < -180 Then Direction += 360
-                If Direction > 180 Then Direction -= 360
+                Dim SteeringAngle As Double = MoveHeading - EmitterBearing
+                If SteeringAngle < -180 Then SteeringAngle += 360
+                If SteeringAngle > 180 Then SteeringAngle -= 360
                 ' Eight 45-degree sectors centred on straight ahead. A value exactly on a boundary
                 ' falls into the sector nearer to forward.
-                If Direction >= -22.5 And Direction < 22.5 Then
+                If SteeringAngle >= -22.5 And SteeringAngle < 22.5 Then
                     SpeakIt("Forward.")
-                ElseIf Direction < -22.5 And Direction >= -67.5 Then
+                ElseIf SteeringAngle < -22.5 And SteeringAngle >= -67.5 Then
                     SpeakIt("Ahead left.")
-                ElseIf Direction < -67.5 And Direction >= -112.5 Then
+                ElseIf SteeringAngle < -67.5 And SteeringAngle >= -112.5 Then
                     SpeakIt("Left.")
-                ElseIf Direction < -112.5 And Direction >= -157.5 Then
+                ElseIf SteeringAngle < -112.5 And SteeringAngle >= -157.5 Then
                     SpeakIt("Back left.")
-                ElseIf Direction < -157.5 Or Direction >= 157.5 Then
+                ElseIf SteeringAngle < -157.5 Or SteeringAngle >= 157.5 Then
                     SpeakIt("Back")
-                ElseIf Direction < 157.5 And Direction >= 112.5 Then
+                ElseIf SteeringAngle < 157.5 And SteeringAngle >= 112.5 Then
                     SpeakIt("Back right.")
-                ElseIf Direction < 112.5 And Direction >= 67.5 Then
+                ElseIf SteeringAngle < 112.5 And SteeringAngle >= 67.5 Then
                     SpeakIt("Right.")
-                ElseIf Direction < 67.5 And Direction >= 22.5 Then
+                ElseIf SteeringAngle < 67.5 And SteeringAngle >= 22.5 Then
                     SpeakIt("Ahead right.")
                 End If
             End If
@@ -518,7 +518,7 @@ Partial Public Class frmVision
             ' boolSpeak must be set before SpeakIt, which stays silent while it is False.
             boolSpeak = True
             SpeakerToolStripLabel.Enabled = (OperationMode = Modes.SingleEmitter)
-            SpeakIt(TestingString)
+            SpeakIt(VoicePromptsOnPhrase)
         Else
             TimerSpeech.Stop()
             boolSpeak = False

@@ -40,7 +40,7 @@ Partial Public Class frmVision
     ''' Array used to store data values for monitor power graphs [x] and count points [2] and [3]
     ''' </summary>
     ''' <remarks></remarks>
-    Dim DataSet() As MyPoints
+    Dim FixedProbePoints() As MyPoints
 
     Private TracesHost As String
     ''' <summary>
@@ -142,7 +142,7 @@ Partial Public Class frmVision
     Dim synth As System.Speech.Synthesis.SpeechSynthesizer
 
 
-    Dim TestingString As String
+    Dim VoicePromptsOnPhrase As String
     Dim MapFiles As String
     ''' <summary>
     ''' Tag for the map file
@@ -249,12 +249,12 @@ Partial Public Class frmVision
     Dim FullScreenTraceMode As Boolean
 
 
-    Dim PowerMaxi As Integer
+    Dim MaxPowerIndex As Integer
     ''' <summary>
     ''' Rectangle to locate the point for the center of the Picture
     ''' </summary>
     ''' <remarks></remarks>
-    Dim LookIn As RectangleF
+    Dim SearchGridBounds As RectangleF
     Dim ShowCrossHairs As Boolean
     Dim ShowTemperatureGrid As Boolean
     Dim ShowLevelAdjustment As Boolean
@@ -308,7 +308,7 @@ Partial Public Class frmVision
     ''' <remarks></remarks>
     Friend TotalTime, TestTime, PauseTime As Date
     Friend Arrow1Angle As Double
-    Friend ArrowBack As Direction
+    Friend ArrowDirection As Direction
 
     Dim SelectionLeft As Integer
     Dim SelectionRight As Integer

@@ -7,7 +7,7 @@ Public Class StartTests
     <Fact>
     Public Sub MainWindowLoadsToTheEndAndClosingSavesTheSettings()
         Dim main As frmVision = Ui.StartMainWindow()
-        ' The last lines of Form1_Load ran: the recent-settings list, the unit and update timers, the
+        ' The last lines of frmVision_Load ran: the recent-settings list, the unit and update timers, the
         ' hidden licence-server menus.
         Assert.NotNull(Ui.Field(main, "m_MruList"))
         Assert.True(main.TimerCheck4Unit.Enabled)

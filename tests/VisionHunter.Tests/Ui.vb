@@ -27,7 +27,7 @@ Friend Module Ui
     End Sub
 
     ''' <summary>
-    ''' The main window as My.Application starts it (its default instance), shown so Form1_Load runs.
+    ''' The main window as My.Application starts it (its default instance), shown so frmVision_Load runs.
     ''' Each starts at the same place on the screen (the position it loads from the registry).
     ''' </summary>
     Function StartMainWindow() As VisionHunter.frmVision

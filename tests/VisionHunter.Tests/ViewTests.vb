@@ -277,7 +277,7 @@ Public Class ViewTests
 
     ' The map overlay's pixels as shown on the screen, once two captures in a row agree.
     Private Shared Function Overlay(main As frmVision) As Byte()
-        Dim overlayForm As Form = Ui.Field(main, "newform")
+        Dim overlayForm As Form = Ui.Field(main, "OverlayForm")
         Dim last, shown As Byte()
         Ui.WaitFor(Function()
                        last = shown
