@@ -88,7 +88,7 @@ Module Sam
 #Region "  Platform info   "
 
     Friend CurrentPlatform As SupportedPlatforms = SupportedPlatforms.None
-    Friend Option0017 As Boolean = False
+    Friend UseSecureConnection As Boolean = False
 
     Friend Enum SupportedPlatforms
         None
@@ -522,7 +522,7 @@ Module Sam
     End Function
 
     Public Function SendSCPI4BytesEthernet(ByVal Cmd As String, ByVal URL As String) As Byte()
-        If CurrentPlatform = SupportedPlatforms.Raptor AndAlso Option0017 Then
+        If CurrentPlatform = SupportedPlatforms.Raptor AndAlso UseSecureConnection Then
             Return SendSCPI4BytesSecure(Cmd, URL)
         End If
 
@@ -1685,7 +1685,7 @@ Module Sam
         If IsNothing(URL) Then Return ""
 
         If CurrentPlatform = SupportedPlatforms.Raptor OrElse CurrentPlatform = SupportedPlatforms.None Then
-            If Option0017 Then
+            If UseSecureConnection Then
                 Return SendSCPIByIPSecure(Cmd, URL, Wait4Reply, Timeout)
             End If
         End If

@@ -281,7 +281,7 @@ Partial Public Class frmVision
                 recognizer = New SpeechRecognizer
                 ' Grammars are unloaded first so only the grammar loaded next is active.
                 recognizer.UnloadAllGrammars()
-                recognizer.LoadGrammar(CreateSampleGrammar)
+                recognizer.LoadGrammar(CreateButtonCommandGrammar)
                 AddHandler recognizer.SpeechRecognized, AddressOf WhatWasSaid
             Catch ex As Exception
                 ' If speech recognition cannot start, captions still show and the recognizer stays
@@ -332,15 +332,15 @@ Partial Public Class frmVision
     ''' <summary>
     ''' This grammar accepts exactly "Press Run", "Press Pause", "Press Clear" or "Press Trace".
     ''' </summary>
-    Friend Function CreateSampleGrammar() As Grammar
+    Friend Function CreateButtonCommandGrammar() As Grammar
         ' Create a Choices instance.
-        Dim programs As New Choices(New String() {"Run", "Pause", "Clear", "Trace"})
+        Dim commands As New Choices(New String() {"Run", "Pause", "Clear", "Trace"})
 
         ' Create a GrammarBuilder instance.
         Dim gramBuilder As New GrammarBuilder("Press")
 
         ' Add a Choices object to the GrammarBuilder instance.
-        gramBuilder.Append(programs)
+        gramBuilder.Append(commands)
 
         ' Create a Grammar instance.
         Dim g As New Grammar(gramBuilder)
@@ -694,25 +694,25 @@ Partial Public Class frmVision
                     ' Trace data is split on "|" and only segments longer than 100 characters are
                     ' kept. A leading "#" segment loses its first 6 characters. Each value is cut
                     ' to one decimal place, so "-87.4361" becomes "-87.4".
-                    Dim X() As String = MeasPoints(indx).TraceData.Split("|"c)
+                    Dim Segments() As String = MeasPoints(indx).TraceData.Split("|"c)
                     Dim AllData As String = ""
-                    For jndx As Integer = 0 To X.Length - 1
-                        If X(jndx).Length > 100 Then
+                    For jndx As Integer = 0 To Segments.Length - 1
+                        If Segments(jndx).Length > 100 Then
                             If jndx > 0 Then AllData &= "|"
-                            Dim Y() As String
-                            If X(jndx).StartsWith("#") Then
-                                Y = X(jndx).Substring(6).Split(","c)
+                            Dim Values() As String
+                            If Segments(jndx).StartsWith("#") Then
+                                Values = Segments(jndx).Substring(6).Split(","c)
                             Else
-                                Y = X(jndx).Split(","c)
+                                Values = Segments(jndx).Split(","c)
                             End If
-                            AllData &= If(Y(0).IndexOf(".") < 0, Y(0), Y(0).Substring(0, Math.Min(Y(0).IndexOf(".") + 2, Y(0).Length)))
-                            For indx2 As Integer = 1 To Y.Length - 1
+                            AllData &= If(Values(0).IndexOf(".") < 0, Values(0), Values(0).Substring(0, Math.Min(Values(0).IndexOf(".") + 2, Values(0).Length)))
+                            For indx2 As Integer = 1 To Values.Length - 1
                                 ' Values with no "." after the first character are dropped. A
                                 ' value that fails to cut ends the rest of that segment.
-                                If Y(indx2).IndexOf("."c) > 0 Then
+                                If Values(indx2).IndexOf("."c) > 0 Then
 
                                     Try
-                                        AllData &= "," & Y(indx2).Substring(0, Math.Min(Y(indx2).IndexOf(".") + 2, Y(indx2).Length))
+                                        AllData &= "," & Values(indx2).Substring(0, Math.Min(Values(indx2).IndexOf(".") + 2, Values(indx2).Length))
                                     Catch ex As Exception
                                         ' bad data
                                         Exit For

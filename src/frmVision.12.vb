@@ -25,18 +25,18 @@ Partial Public Class frmVision
         Dim PosLng As Double
         Dim LatPixels As Integer ' Y-value
         Dim LngPixels As Integer ' X-value
-        Dim XMaxPower As Long
-        Dim YMaxPower As Long
+        Dim PixelX As Long
+        Dim PixelY As Long
         Dim Count1 As Integer
         Dim Count2 As Integer
         Dim PenWidth As Integer
         Dim PixelWidth As Integer
-        Dim OperationalRadius As Integer
+        Dim IconRadius As Integer
         Dim MyPen As Pen 'Draws outlines
         Dim MyBrush As SolidBrush 'Draws inside surfaces
         Dim MyFont As Font
         Dim Size1 As Size
-        Dim Panel1Offset As Point
+        Dim RasterOffset As Point
 
         ' Full-screen trace mode hides OverlayForm, and map loading leaves it as it is. In both cases
         ' nothing is drawn.
@@ -110,7 +110,7 @@ Partial Public Class frmVision
                     'The above prevents the "Height and width must be greater than 1" every time
                     'the program is run.  Unclear why this happens.  Please remember this solution 
                     '10/31/2015
-                    OperationalRadius = CInt((Math.Sqrt(ImageList1.Images(0).Width ^ 2 _
+                    IconRadius = CInt((Math.Sqrt(ImageList1.Images(0).Width ^ 2 _
                                       + ImageList1.Images(0).Height ^ 2) + 0.5) / 2)
 
                     If (OperationMode = Modes.SurveyDriving) AndAlso (PointCounter > 35) Then
@@ -131,7 +131,7 @@ Partial Public Class frmVision
                             If (Size1.Height < 4000) AndAlso (Size1.Width < 4000) Then
                                 PrintArea = Size1
                                 drawRaster1 = New Bitmap(CInt(ScreenMultiplier * Size1.Width), CInt(ScreenMultiplier * Size1.Height))
-                                Panel1Offset = New Point(CInt(MapRectL), CInt(MapRectT))
+                                RasterOffset = New Point(CInt(MapRectL), CInt(MapRectT))
                             Else
                                 ' No side may exceed 4000 px. A larger area is shrunk with its
                                 ' aspect ratio kept and then centred. For example, 6000 x 3000
@@ -142,7 +142,7 @@ Partial Public Class frmVision
                                     PrintArea = New Size(CInt(Size1.Width / Size1.Height * 4000), 4000)
                                 End If
                                 drawRaster1 = New Bitmap(CInt(ScreenMultiplier * PrintArea.Width), CInt(ScreenMultiplier * PrintArea.Height))
-                                Panel1Offset = New Point(CInt(MapRectL + (Size1.Width - PrintArea.Width) / 2), CInt(MapRectT + (Size1.Height - PrintArea.Height) / 2))
+                                RasterOffset = New Point(CInt(MapRectL + (Size1.Width - PrintArea.Width) / 2), CInt(MapRectT + (Size1.Height - PrintArea.Height) / 2))
                             End If
 
                             '2. Gather 
@@ -150,11 +150,11 @@ Partial Public Class frmVision
                             ' The area on OverlayForm is filled white first, and then the screen
                             ' pixels at that place are copied into the raster. The heat cells are
                             ' painted over that copy.
-                            Dim ScreenUpperLeftCorner As Point = OverlayForm.PointToScreen(Panel1Offset)
+                            Dim ScreenUpperLeftCorner As Point = OverlayForm.PointToScreen(RasterOffset)
                             ScreenUpperLeftCorner.X = CInt(ScreenMultiplier * ScreenUpperLeftCorner.X)
                             ScreenUpperLeftCorner.Y = CInt(ScreenMultiplier * ScreenUpperLeftCorner.Y)
                             Using FormSurface As Graphics = OverlayForm.CreateGraphics()
-                                FormSurface.FillRectangle(Brushes.White, Panel1Offset.X - 1, Panel1Offset.Y - 1, PrintArea.Width, PrintArea.Height)
+                                FormSurface.FillRectangle(Brushes.White, RasterOffset.X - 1, RasterOffset.Y - 1, PrintArea.Width, PrintArea.Height)
                             End Using
                             PrintSurface2.CopyFromScreen(ScreenUpperLeftCorner.X, ScreenUpperLeftCorner.Y, 0, 0, drawRaster1.Size)
 
@@ -211,14 +211,14 @@ Partial Public Class frmVision
                             '4. Paint New Points
                             Dim PixelHeight As Integer = 0
                             For Count1 = 0 To 50
-                                PointX = CInt((ScreenMultiplier * (MapRectL - Panel1Offset.X + _
+                                PointX = CInt((ScreenMultiplier * (MapRectL - RasterOffset.X + _
                                         (Count1 - 0.5) * xgrid)))
-                                PixelWidth = CInt((ScreenMultiplier * (MapRectL - Panel1Offset.X + _
+                                PixelWidth = CInt((ScreenMultiplier * (MapRectL - RasterOffset.X + _
                                         (Count1 + 0.5) * xgrid)) - PointX)
                                 ' PixelHeight starts at the bottom edge of the first row. Each
                                 ' cell's height is the previous cell's top minus this cell's top,
                                 ' so rows stack upward without gaps.
-                                PixelHeight = CInt((ScreenMultiplier * (MapRectB - Panel1Offset.Y + 0.5 * ygrid)))
+                                PixelHeight = CInt((ScreenMultiplier * (MapRectB - RasterOffset.Y + 0.5 * ygrid)))
                                 For Count2 = 0 To 50
                                     ' This rescales each cell sum to 0..155 with a fourth root, so
                                     ' the strongest cell gets 0 and a cell at SigMax/16 gets 155 *
@@ -227,7 +227,7 @@ Partial Public Class frmVision
                                     ' after this loop, and the temperature grid branch reads them
                                     ' as GridColors indexes on later redraws.
                                     Sigs(Count1, Count2) = CSng(155 * (1 - If(SigMax > 0, Math.Max(Sigs(Count1, Count2) / SigMax, 0), 0) ^ 0.25))
-                                    PointY = CInt((ScreenMultiplier * (MapRectB - Panel1Offset.Y - _
+                                    PointY = CInt((ScreenMultiplier * (MapRectB - RasterOffset.Y - _
                                               (Count2 + 0.5) * ygrid)))
                                     PixelHeight = CInt((PixelHeight - PointY))
 
@@ -247,7 +247,7 @@ Partial Public Class frmVision
                                 Next
                             Next
 
-                            PrintSurface1.DrawImage(drawRaster1, Panel1Offset.X, Panel1Offset.Y, _
+                            PrintSurface1.DrawImage(drawRaster1, RasterOffset.X, RasterOffset.Y, _
                                                      PrintArea.Width, PrintArea.Height)
                             PrintSurface2.Dispose()
                             drawRaster1.Dispose() 'Remove Bitmap from memory
@@ -304,7 +304,7 @@ Partial Public Class frmVision
                                         If (Size1.Height < 4000) AndAlso (Size1.Width < 4000) Then
                                             PrintArea = Size1
                                             drawRaster1 = New Bitmap(CInt(ScreenMultiplier * Size1.Width), CInt(ScreenMultiplier * Size1.Height))
-                                            Panel1Offset = New Point(CInt(MapRectL), CInt(MapRectT))
+                                            RasterOffset = New Point(CInt(MapRectL), CInt(MapRectT))
                                         Else
                                             If Size1.Width > Size1.Height Then
                                                 PrintArea = New Size(4000, CInt(Size1.Height / Size1.Width * 4000))
@@ -312,16 +312,16 @@ Partial Public Class frmVision
                                                 PrintArea = New Size(CInt(Size1.Width / Size1.Height * 4000), 4000)
                                             End If
                                             drawRaster1 = New Bitmap(CInt(ScreenMultiplier * PrintArea.Width), CInt(ScreenMultiplier * PrintArea.Height))
-                                            Panel1Offset = New Point(CInt(MapRectL + (Size1.Width - PrintArea.Width) / 2), CInt(MapRectT + (Size1.Height - PrintArea.Height) / 2))
+                                            RasterOffset = New Point(CInt(MapRectL + (Size1.Width - PrintArea.Width) / 2), CInt(MapRectT + (Size1.Height - PrintArea.Height) / 2))
                                         End If
 
                                         '2. Gather 
                                         PrintSurface2 = Graphics.FromImage(drawRaster1)
-                                        Dim ScreenUpperLeftCorner As Point = OverlayForm.PointToScreen(Panel1Offset)
+                                        Dim ScreenUpperLeftCorner As Point = OverlayForm.PointToScreen(RasterOffset)
                                         ScreenUpperLeftCorner.X = CInt(ScreenMultiplier * ScreenUpperLeftCorner.X)
                                         ScreenUpperLeftCorner.Y = CInt(ScreenMultiplier * ScreenUpperLeftCorner.Y)
                                         Using FormSurface As Graphics = OverlayForm.CreateGraphics()
-                                            FormSurface.FillRectangle(Brushes.White, Panel1Offset.X - 1, Panel1Offset.Y - 1, PrintArea.Width, PrintArea.Height)
+                                            FormSurface.FillRectangle(Brushes.White, RasterOffset.X - 1, RasterOffset.Y - 1, PrintArea.Width, PrintArea.Height)
                                         End Using
                                         PrintSurface2.CopyFromScreen(ScreenUpperLeftCorner.X, ScreenUpperLeftCorner.Y, 0, 0, drawRaster1.Size)
 
@@ -332,13 +332,13 @@ Partial Public Class frmVision
                                         '4. Paint New Points
                                         Dim PixelHeight As Integer = 0
                                         For Count1 = 0 To 50
-                                            LngPixels = CInt((ScreenMultiplier * (MapRectL - Panel1Offset.X + _
+                                            LngPixels = CInt((ScreenMultiplier * (MapRectL - RasterOffset.X + _
                                                                 (Count1 - 0.5) * xgrid)))
-                                            PixelWidth = CInt((ScreenMultiplier * (MapRectL - Panel1Offset.X + _
+                                            PixelWidth = CInt((ScreenMultiplier * (MapRectL - RasterOffset.X + _
                                                                     (Count1 + 0.5) * xgrid)) - LngPixels)
-                                            PixelHeight = CInt((ScreenMultiplier * (MapRectB - Panel1Offset.Y + 0.5 * ygrid)))
+                                            PixelHeight = CInt((ScreenMultiplier * (MapRectB - RasterOffset.Y + 0.5 * ygrid)))
                                             For Count2 = 0 To 50
-                                                LatPixels = CInt((ScreenMultiplier * (MapRectB - Panel1Offset.Y - _
+                                                LatPixels = CInt((ScreenMultiplier * (MapRectB - RasterOffset.Y - _
                                                                   (Count2 + 0.5) * ygrid)))
                                                 PixelHeight = PixelHeight - LatPixels
 
@@ -359,7 +359,7 @@ Partial Public Class frmVision
                                             Next
                                         Next
 
-                                        PrintSurface1.DrawImage(drawRaster1, Panel1Offset.X, Panel1Offset.Y, _
+                                        PrintSurface1.DrawImage(drawRaster1, RasterOffset.X, RasterOffset.Y, _
                                                                  PrintArea.Width, PrintArea.Height)
                                         PrintSurface2.Dispose()
                                         drawRaster1.Dispose()
@@ -388,12 +388,12 @@ Partial Public Class frmVision
                                     Size1 = New Size(2 * Displayed_Radius + 1, 2 * Displayed_Radius + 1)
                                     Dim drawRaster1 As New Bitmap(CInt(ScreenMultiplier * Size1.Width), CInt(ScreenMultiplier * Size1.Height))
                                     Dim PrintSurface2 As Graphics = Graphics.FromImage(drawRaster1)
-                                    Panel1Offset = New Point(LngPixels, LatPixels)
-                                    Dim ScreenUpperLeftCorner As Point = OverlayForm.PointToScreen(Panel1Offset)
+                                    RasterOffset = New Point(LngPixels, LatPixels)
+                                    Dim ScreenUpperLeftCorner As Point = OverlayForm.PointToScreen(RasterOffset)
                                     ScreenUpperLeftCorner.X = CInt(ScreenMultiplier * ScreenUpperLeftCorner.X)
                                     ScreenUpperLeftCorner.Y = CInt(ScreenMultiplier * ScreenUpperLeftCorner.Y)
                                     Using FormSurface As Graphics = OverlayForm.CreateGraphics()
-                                        FormSurface.FillRectangle(Brushes.White, Panel1Offset.X - 1, Panel1Offset.Y - 1, Size1.Width, Size1.Height)
+                                        FormSurface.FillRectangle(Brushes.White, RasterOffset.X - 1, RasterOffset.Y - 1, Size1.Width, Size1.Height)
                                     End Using
                                     Dim PrintArea As New Size(CInt(ScreenMultiplier * Size1.Width), CInt(ScreenMultiplier * Size1.Height))
                                     If (PrintArea.Height < 4000) AndAlso (PrintArea.Width < 4000) Then
@@ -449,7 +449,7 @@ Partial Public Class frmVision
                                             End If
                                         Next
                                         MyBrush2.Dispose()
-                                        PrintSurface1.DrawImage(drawRaster1, Panel1Offset.X, Panel1Offset.Y, Size1.Width, Size1.Height)
+                                        PrintSurface1.DrawImage(drawRaster1, RasterOffset.X, RasterOffset.Y, Size1.Width, Size1.Height)
                                     End If
                                     PrintSurface2.Dispose()
                                     drawRaster1.Dispose()
@@ -469,33 +469,33 @@ Partial Public Class frmVision
                             ConvertLatLngDecimal2Pixels(PosLat, PosLng)
                             ArrowPen.EndCap = System.Drawing.Drawing2D.LineCap.ArrowAnchor
                             If ArrowDirection = Direction.Forward Then
-                                ' The arrow tail starts OperationalRadius px from the vehicle,
+                                ' The arrow tail starts IconRadius px from the vehicle,
                                 ' which is half the diagonal of the icon. A 32 x 32 icon gives
                                 ' CInt(45.75 / 2) = 23. The arrow head sits 50 px out. Pixel Y
                                 ' grows downward, so a larger Arrow1Angle turns clockwise on
                                 ' screen.
-                                LngPixels = CInt(PosLng) + CInt(OperationalRadius * Math.Cos(Arrow1Angle))
-                                LatPixels = CInt(PosLat) + CInt(OperationalRadius * Math.Sin(Arrow1Angle))
-                                XMaxPower = CInt(PosLng) + CInt(50 * Math.Cos(Arrow1Angle))
-                                YMaxPower = CInt(PosLat) + CInt(50 * Math.Sin(Arrow1Angle))
-                                PrintSurface1.DrawLine(ArrowPen, LngPixels, LatPixels, XMaxPower, YMaxPower)
+                                LngPixels = CInt(PosLng) + CInt(IconRadius * Math.Cos(Arrow1Angle))
+                                LatPixels = CInt(PosLat) + CInt(IconRadius * Math.Sin(Arrow1Angle))
+                                PixelX = CInt(PosLng) + CInt(50 * Math.Cos(Arrow1Angle))
+                                PixelY = CInt(PosLat) + CInt(50 * Math.Sin(Arrow1Angle))
+                                PrintSurface1.DrawLine(ArrowPen, LngPixels, LatPixels, PixelX, PixelY)
                             ElseIf ArrowDirection = Direction.LeftRight Then
-                                LngPixels = CInt(PosLng) + CInt(OperationalRadius * Math.Cos(Arrow1Angle + (Math.PI / 2)))
-                                LatPixels = CInt(PosLat) + CInt(OperationalRadius * Math.Sin(Arrow1Angle + (Math.PI / 2)))
-                                XMaxPower = CInt(PosLng) + CInt(50 * Math.Cos(Arrow1Angle + (Math.PI / 2)))
-                                YMaxPower = CInt(PosLat) + CInt(50 * Math.Sin(Arrow1Angle + (Math.PI / 2)))
-                                PrintSurface1.DrawLine(ArrowPen, LngPixels, LatPixels, XMaxPower, YMaxPower)
-                                LngPixels = CInt(PosLng) + CInt(OperationalRadius * Math.Cos(Arrow1Angle - (Math.PI / 2)))
-                                LatPixels = CInt(PosLat) + CInt(OperationalRadius * Math.Sin(Arrow1Angle - (Math.PI / 2)))
-                                XMaxPower = CInt(PosLng) + CInt(50 * Math.Cos(Arrow1Angle - (Math.PI / 2)))
-                                YMaxPower = CInt(PosLat) + CInt(50 * Math.Sin(Arrow1Angle - (Math.PI / 2)))
-                                PrintSurface1.DrawLine(ArrowPen, LngPixels, LatPixels, XMaxPower, YMaxPower)
+                                LngPixels = CInt(PosLng) + CInt(IconRadius * Math.Cos(Arrow1Angle + (Math.PI / 2)))
+                                LatPixels = CInt(PosLat) + CInt(IconRadius * Math.Sin(Arrow1Angle + (Math.PI / 2)))
+                                PixelX = CInt(PosLng) + CInt(50 * Math.Cos(Arrow1Angle + (Math.PI / 2)))
+                                PixelY = CInt(PosLat) + CInt(50 * Math.Sin(Arrow1Angle + (Math.PI / 2)))
+                                PrintSurface1.DrawLine(ArrowPen, LngPixels, LatPixels, PixelX, PixelY)
+                                LngPixels = CInt(PosLng) + CInt(IconRadius * Math.Cos(Arrow1Angle - (Math.PI / 2)))
+                                LatPixels = CInt(PosLat) + CInt(IconRadius * Math.Sin(Arrow1Angle - (Math.PI / 2)))
+                                PixelX = CInt(PosLng) + CInt(50 * Math.Cos(Arrow1Angle - (Math.PI / 2)))
+                                PixelY = CInt(PosLat) + CInt(50 * Math.Sin(Arrow1Angle - (Math.PI / 2)))
+                                PrintSurface1.DrawLine(ArrowPen, LngPixels, LatPixels, PixelX, PixelY)
                             ElseIf ArrowDirection = Direction.Back Then
-                                LngPixels = CInt(PosLng) + CInt(OperationalRadius * Math.Cos(Arrow1Angle + (Math.PI)))
-                                LatPixels = CInt(PosLat) + CInt(OperationalRadius * Math.Sin(Arrow1Angle + (Math.PI)))
-                                XMaxPower = CInt(PosLng) + CInt(50 * Math.Cos(Arrow1Angle + (Math.PI)))
-                                YMaxPower = CInt(PosLat) + CInt(50 * Math.Sin(Arrow1Angle + (Math.PI)))
-                                PrintSurface1.DrawLine(ArrowPen, LngPixels, LatPixels, XMaxPower, YMaxPower)
+                                LngPixels = CInt(PosLng) + CInt(IconRadius * Math.Cos(Arrow1Angle + (Math.PI)))
+                                LatPixels = CInt(PosLat) + CInt(IconRadius * Math.Sin(Arrow1Angle + (Math.PI)))
+                                PixelX = CInt(PosLng) + CInt(50 * Math.Cos(Arrow1Angle + (Math.PI)))
+                                PixelY = CInt(PosLat) + CInt(50 * Math.Sin(Arrow1Angle + (Math.PI)))
+                                PrintSurface1.DrawLine(ArrowPen, LngPixels, LatPixels, PixelX, PixelY)
                             End If
                         End If
 
@@ -532,15 +532,15 @@ Partial Public Class frmVision
 
             'Draw circles around Base Stations on map in FixedProbes mode
             If OperationMode = Modes.FixedProbes Then
-                Dim Player As ProbeInfo = New ProbeInfo
+                Dim Probe As ProbeInfo = New ProbeInfo
                 For CountS As Integer = 0 To lstBaseStations.Items.Count - 1
-                    Player = CType(lstBaseStations.Items.Item(CountS).Tag, ProbeInfo)
-                    If (Math.Abs(Player.Latitude) <= 90.0#) AndAlso (Math.Abs(Player.Longitude) <= 180.0#) Then 'Check Legality
-                        ConvertLatLngDecimal2Pixels(Player.Latitude, Player.Longitude)
+                    Probe = CType(lstBaseStations.Items.Item(CountS).Tag, ProbeInfo)
+                    If (Math.Abs(Probe.Latitude) <= 90.0#) AndAlso (Math.Abs(Probe.Longitude) <= 180.0#) Then 'Check Legality
+                        ConvertLatLngDecimal2Pixels(Probe.Latitude, Probe.Longitude)
                         PenWidth = 3
                         MyPen.Color = Color.Black
-                        LngPixels = CInt(Player.Longitude)
-                        LatPixels = CInt(Player.Latitude)
+                        LngPixels = CInt(Probe.Longitude)
+                        LatPixels = CInt(Probe.Latitude)
                         ' This draws two rings of radius 3 and 6 px around each base station.
                         For Count1 = 1 To 2
                             PrintSurface1.DrawEllipse(MyPen, LngPixels - PenWidth, LatPixels - PenWidth, 2 * PenWidth + 1, 2 * PenWidth + 1)
@@ -560,21 +560,21 @@ Partial Public Class frmVision
                 ' Only the first three fixed probes are drawn, and only those with a non-empty
                 ' URL. They are labelled 1 to 3.
                 For Count1 = 0 To 2
-                    Player = CType(FixedProbe(Count1), ProbeInfo)
-                    If Not IsNothing(Player.URL) AndAlso Player.URL.Length > 0 Then
-                        PosLng = Player.Longitude
-                        PosLat = Player.Latitude
+                    Probe = CType(FixedProbe(Count1), ProbeInfo)
+                    If Not IsNothing(Probe.URL) AndAlso Probe.URL.Length > 0 Then
+                        PosLng = Probe.Longitude
+                        PosLat = Probe.Latitude
                         ConvertLatLngDecimal2Pixels(PosLat, PosLng)
-                        XMaxPower = CInt(PosLng)
-                        YMaxPower = CInt(PosLat)
+                        PixelX = CInt(PosLng)
+                        PixelY = CInt(PosLat)
                         ' The pie is 100 px across and 120 degrees wide. Its start of Sector - 60
                         ' + 270 measures from north in GDI+ angles, so the pie is centred on
                         ' Sector. With Sector 90, it runs from 300 to 60 GDI+ degrees, centred due
                         ' east.
-                        PrintSurface1.DrawPie(MyPen, XMaxPower - 50, YMaxPower - 50, 100, 100, CType(CInt(FixedProbe(Count1).Sector - (30 * 2) + 270), Single), 120)
-                        PrintSurface1.FillEllipse(MyBrush, XMaxPower - PenWidth, YMaxPower - PenWidth, 2 * PenWidth + 1, 2 * PenWidth + 1)
+                        PrintSurface1.DrawPie(MyPen, PixelX - 50, PixelY - 50, 100, 100, CType(CInt(FixedProbe(Count1).Sector - (30 * 2) + 270), Single), 120)
+                        PrintSurface1.FillEllipse(MyBrush, PixelX - PenWidth, PixelY - PenWidth, 2 * PenWidth + 1, 2 * PenWidth + 1)
                         DeltaX = 4
-                        PrintSurface1.DrawString((Count1 + 1).ToString, MyFont1, MyBrush1, CInt(XMaxPower) - DeltaX, CInt(YMaxPower) - DeltaY)
+                        PrintSurface1.DrawString((Count1 + 1).ToString, MyFont1, MyBrush1, CInt(PixelX) - DeltaX, CInt(PixelY) - DeltaY)
                     End If
                 Next
 
@@ -649,14 +649,14 @@ Partial Public Class frmVision
                 ConvertLatLngDecimal2Pixels(Lat, Lng)
                 ' The pie square is 2 * HalfGridWidth metres wide in pixels. With 500 m and 2 m
                 ' per pixel, that is 500 px.
-                Dim CurrentLocation As Rectangle = New Rectangle(CInt(Lng - HalfGridWidth / MetersPerPixel), CInt(Lat - HalfGridWidth / MetersPerPixel), CInt(2 * HalfGridWidth / MetersPerPixel), CInt(2 * HalfGridWidth / MetersPerPixel))
+                Dim PieBounds As Rectangle = New Rectangle(CInt(Lng - HalfGridWidth / MetersPerPixel), CInt(Lat - HalfGridWidth / MetersPerPixel), CInt(2 * HalfGridWidth / MetersPerPixel), CInt(2 * HalfGridWidth / MetersPerPixel))
                 ' This turns a bearing from north into a GDI+ start angle. With Angle 30 and Width
                 ' 20, the result is -70, which wraps to 290.
-                Dim UpperLeft As Integer = CInt(Estimate.Angle - Estimate.Width / 2 - 90)
-                If UpperLeft < 0 Then UpperLeft += 360
-                If UpperLeft > 360 Then UpperLeft -= 360
-                If (CurrentLocation.Height > 0) And (CurrentLocation.Width > 0) Then
-                    PrintSurface1.DrawPie(MyPen, CurrentLocation, UpperLeft, CSng(Estimate.Width))
+                Dim StartAngle As Integer = CInt(Estimate.Angle - Estimate.Width / 2 - 90)
+                If StartAngle < 0 Then StartAngle += 360
+                If StartAngle > 360 Then StartAngle -= 360
+                If (PieBounds.Height > 0) And (PieBounds.Width > 0) Then
+                    PrintSurface1.DrawPie(MyPen, PieBounds, StartAngle, CSng(Estimate.Width))
                 End If
             End If
             ' Draw BreadCrumbs
@@ -823,7 +823,7 @@ Partial Public Class frmVision
         End If
 
         Try
-            If IsNothing(Panel1Offset) OrElse IsNothing(Size1) Then
+            If IsNothing(RasterOffset) OrElse IsNothing(Size1) Then
                 'Nothing to draw
             Else
                 ' The finished overlay is copied to OverlayForm in one DrawImage, and any failure is

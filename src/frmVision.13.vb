@@ -13,24 +13,24 @@ Partial Public Class frmVision
     Inherits Form
 
     'This subroutine draws the cross hairs and perpendicular bisectors on the site map
-    Private Sub DrawLinesOnControl(ByVal ctlGraphics As Graphics, ByVal a1 As Double, ByVal b1 As Double, ByVal a2 As Double, ByVal b2 As Double, _
+    Private Sub DrawLinesOnControl(ByVal ctlGraphics As Graphics, ByVal MapLeft As Double, ByVal MapTop As Double, ByVal MapRight As Double, ByVal MapBottom As Double, _
         ByVal Lat As Double, ByVal Lng As Double)
         ' Disposed at the end of the method, after all lines are drawn.
         Dim linePen As Pen = New Pen(Color.Black, 1)
 
         If ShowCrossHairs Then
             'Draw a vertical line from top to bottom
-            ctlGraphics.DrawLine(linePen, CInt(Lng), CInt(b1), CInt(Lng), CInt(b2))
+            ctlGraphics.DrawLine(linePen, CInt(Lng), CInt(MapTop), CInt(Lng), CInt(MapBottom))
         End If
 
         'Draw a horizontal line from left to right
         If ShowCrossHairs Then
-            ctlGraphics.DrawLine(linePen, CInt(a1), CInt(Lat), CInt(a2), CInt(Lat))
+            ctlGraphics.DrawLine(linePen, CInt(MapLeft), CInt(Lat), CInt(MapRight), CInt(Lat))
         End If
 
         If ShowLineEstimate Then
             Dim NumKnots As Integer = 2
-            Dim MinKnots As Integer = 5
+            Dim WindowPoints As Integer = 5
             Dim Sum_X As Double = 0
             Dim Sum_Y As Double = 0
             Dim Sum_XY As Double = 0
@@ -67,8 +67,8 @@ Partial Public Class frmVision
                     Sum_XY = 0.0
                     Sum_XX = 0.0
                     Sum_YY = 0.0
-                    ' The five-point window runs from i-2 to i+2, so MinKnots must stay equal to 2
-                    ' * NumKnots + 1; the sums are divided by MinKnots, not by a count taken from
+                    ' The five-point window runs from i-2 to i+2, so WindowPoints must stay equal to 2
+                    ' * NumKnots + 1; the sums are divided by WindowPoints, not by a count taken from
                     ' the loop.
                     For j As Integer = i - NumKnots To i + NumKnots
                         Sum_X += MeasPoints(j).LngDeg
@@ -79,7 +79,7 @@ Partial Public Class frmVision
                     Next
                     ' Least-squares slope of latitude against longitude over the five points, in
                     ' raw degrees and not in pixels.
-                    BestSlope = (MinKnots * Sum_XY - Sum_X * Sum_Y) / (MinKnots * Sum_XX - Sum_X * Sum_X)
+                    BestSlope = (WindowPoints * Sum_XY - Sum_X * Sum_Y) / (WindowPoints * Sum_XX - Sum_X * Sum_X)
                     ' The reciprocal of the fitted slope, scaled by meters per degree, so the
                     ' bisector is set across the travel direction in ground distance rather than
                     ' in raw degrees.
@@ -87,32 +87,32 @@ Partial Public Class frmVision
 
                     ' Pearson correlation from population moments of the same five points; only a
                     ' path with |r| of at least 0.975 gets a line.
-                    CorrCoef = (Sum_XY / MinKnots - (Sum_X / MinKnots) * Sum_Y / MinKnots) / _
-                                Math.Sqrt((Sum_XX / MinKnots - (Sum_X / MinKnots) ^ 2) * (Sum_YY / MinKnots - (Sum_Y / MinKnots) ^ 2))
+                    CorrCoef = (Sum_XY / WindowPoints - (Sum_X / WindowPoints) * Sum_Y / WindowPoints) / _
+                                Math.Sqrt((Sum_XX / WindowPoints - (Sum_X / WindowPoints) ^ 2) * (Sum_YY / WindowPoints - (Sum_Y / WindowPoints) ^ 2))
                     ' Lat and Lng are pixel coordinates here, so the line passes through this
                     ' point on screen even though its slope came from degrees.
                     BestIntercept = Lat - BestSlope * Lng
 
                     If Math.Abs(CorrCoef) >= 0.975 Then
                         'Find the end points of the line
-                        y1 = BestSlope * a1 + BestIntercept
-                        ' Clip the left end to the top edge b1 when the line leaves the map there.
-                        ' For example, with slope 0.5, intercept 100, a1 = 0 and b1 = 150, y1 is
+                        y1 = BestSlope * MapLeft + BestIntercept
+                        ' Clip the left end to the top edge MapTop when the line leaves the map there.
+                        ' For example, with slope 0.5, intercept 100, MapLeft = 0 and MapTop = 150, y1 is
                         ' first 100, then becomes 150 with x1 = (150 - 100) / 0.5 = 100.
-                        If y1 < b1 Then
-                            y1 = b1
-                            x1 = (b1 - BestIntercept) / BestSlope
+                        If y1 < MapTop Then
+                            y1 = MapTop
+                            x1 = (MapTop - BestIntercept) / BestSlope
                         Else
-                            x1 = a1
+                            x1 = MapLeft
                         End If
 
-                        y2 = BestSlope * a2 + BestIntercept
-                        ' The right end is clipped the same way, against the bottom edge b2.
-                        If y2 > b2 Then
-                            y2 = b2
-                            x2 = (b2 - BestIntercept) / BestSlope
+                        y2 = BestSlope * MapRight + BestIntercept
+                        ' The right end is clipped the same way, against the bottom edge MapBottom.
+                        If y2 > MapBottom Then
+                            y2 = MapBottom
+                            x2 = (MapBottom - BestIntercept) / BestSlope
                         Else
-                            x2 = a2
+                            x2 = MapRight
                         End If
 
                         'Draw the perpendicular bisector at this point
@@ -525,24 +525,24 @@ Partial Public Class frmVision
         ' empty file, and nothing is restored; nor is it for a log saved with no map.
         If sline.StartsWith("Map Source:", StringComparison.CurrentCultureIgnoreCase) AndAlso sline.Substring("Map Source:".Length).Trim.Length > 0 Then
             Dim index As Integer = "Map Source:".Length
-            Dim test As String = sline.Substring(index).Trim
-            test = test.Split(vbTab)(0)
+            Dim SavedMap As String = sline.Substring(index).Trim
+            SavedMap = SavedMap.Split(vbTab)(0)
             Dim CurrentMap As String = MapFiles.Split(vbTab)(0)     'Just get the first one
 
             ' A saved map is loaded only when no map is loaded, the saved one is in a different
             ' folder, or it is an existing image file; only the first tab-separated file is
             ' compared.
-            If CurrentMap.Length = 0 OrElse Path.GetDirectoryName(CurrentMap) <> Path.GetDirectoryName(test) OrElse _
-                (File.Exists(test) AndAlso (test.EndsWith("png") OrElse test.EndsWith("jpg") OrElse test.EndsWith("jpeg"))) Then
-                If Not Directory.Exists(Path.GetDirectoryName(test)) Then
+            If CurrentMap.Length = 0 OrElse Path.GetDirectoryName(CurrentMap) <> Path.GetDirectoryName(SavedMap) OrElse _
+                (File.Exists(SavedMap) AndAlso (SavedMap.EndsWith("png") OrElse SavedMap.EndsWith("jpg") OrElse SavedMap.EndsWith("jpeg"))) Then
+                If Not Directory.Exists(Path.GetDirectoryName(SavedMap)) Then
                     ' Re-roots a saved path whose folder no longer exists under the current user's
                     ' Documents folder when it contains the map files folder name.
-                    If test.Contains("\Rendalor MapFiles\") Then
-                        test = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & test.Substring(test.IndexOf("\Rendalor MapFiles\"))
+                    If SavedMap.Contains("\Rendalor MapFiles\") Then
+                        SavedMap = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & SavedMap.Substring(SavedMap.IndexOf("\Rendalor MapFiles\"))
                     End If
                 End If
 
-                If Directory.Exists(Path.GetDirectoryName(test)) OrElse test = "Google" OrElse test = "Baidu" Then
+                If Directory.Exists(Path.GetDirectoryName(SavedMap)) OrElse SavedMap = "Google" OrElse SavedMap = "Baidu" Then
                     ' MapFiles takes the whole tab-separated list, not only the first file tested
                     ' above. The web maps are names, not files.
                     MapFiles = sline.Substring(index).Trim
@@ -615,36 +615,36 @@ Partial Public Class frmVision
         ReadLimit = fInfo.Length
 
         If fInfo.Length > MaxRead Then
-            Dim AnnoyingForm As New frmLargeFile
+            Dim LargeFileForm As New frmLargeFile
             ' Fraction of the file that fits in MaxRead. For example, a 152,000,000-byte file
             ' gives 0.5: "first part" reads up to byte 76,000,000 and "last part" starts there.
-            AnnoyingForm.ReadPercent = MaxRead / fInfo.Length
+            LargeFileForm.ReadPercent = MaxRead / fInfo.Length
 
-            If AnnoyingForm.ShowDialog() = DialogResult.OK Then
-                If AnnoyingForm.radioLoadFirst.Checked = True Then
+            If LargeFileForm.ShowDialog() = DialogResult.OK Then
+                If LargeFileForm.radioLoadFirst.Checked = True Then
                     'Load only the first part of the data
-                    ReadLimit = CLng(fInfo.Length * AnnoyingForm.ReadPercent)
+                    ReadLimit = CLng(fInfo.Length * LargeFileForm.ReadPercent)
 
-                ElseIf AnnoyingForm.radioLoadLast.Checked = True Then
+                ElseIf LargeFileForm.radioLoadLast.Checked = True Then
                     'Load only the last part of the data
-                    Offset = CLng(fInfo.Length * (1 - AnnoyingForm.ReadPercent))
+                    Offset = CLng(fInfo.Length * (1 - LargeFileForm.ReadPercent))
 
-                ElseIf AnnoyingForm.radioSkipEven.Checked = True Then
+                ElseIf LargeFileForm.radioSkipEven.Checked = True Then
                     SkipData = True
 
-                ElseIf AnnoyingForm.radioLoadNoTraces.Checked = True Then
+                ElseIf LargeFileForm.radioLoadNoTraces.Checked = True Then
                     ReadData = False
 
                 Else
-                    AnnoyingForm.Dispose()
+                    LargeFileForm.Dispose()
                     Exit Sub
                 End If
             Else
-                AnnoyingForm.Dispose()
+                LargeFileForm.Dispose()
                 Exit Sub
             End If
 
-            AnnoyingForm.Dispose()
+            LargeFileForm.Dispose()
         End If
         System.Diagnostics.Process.GetCurrentProcess()
 

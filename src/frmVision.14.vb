@@ -179,20 +179,20 @@ Partial Public Class frmVision
             End If
         Next
         For Index = 0 To Filenames.Length - 1
-            Dim gg As String = Filenames(Index)
-            If gg.EndsWith(".shp", StringComparison.InvariantCultureIgnoreCase) Then
+            Dim ShapeFileName As String = Filenames(Index)
+            If ShapeFileName.EndsWith(".shp", StringComparison.InvariantCultureIgnoreCase) Then
                 Try
-                    If Not Directory.Exists(Path.GetDirectoryName(gg)) Then
+                    If Not Directory.Exists(Path.GetDirectoryName(ShapeFileName)) Then
                         ' Only when the stored folder is missing, the path is rebuilt under this
                         ' user's Documents folder, keeping everything from the map-files folder
                         ' name onward.
-                        If gg.Contains("\Rendalor MapFiles\") Then
-                            gg = Environment.GetFolderPath(System.Environment.SpecialFolder.MyDocuments) & gg.Substring(gg.IndexOf("\Rendalor MapFiles\"))
+                        If ShapeFileName.Contains("\Rendalor MapFiles\") Then
+                            ShapeFileName = Environment.GetFolderPath(System.Environment.SpecialFolder.MyDocuments) & ShapeFileName.Substring(ShapeFileName.IndexOf("\Rendalor MapFiles\"))
                         End If
                     End If
                     ' Index + 1 is an expression, so the ByRef increment inside AddingAShapeFile
                     ' is lost and the loop counter is not affected.
-                    If boolShowBaseStationsOnMap OrElse Not (gg.Contains("BaseStations.shp")) Then Call AddingAShapeFile(gg, Index + 1)
+                    If boolShowBaseStationsOnMap OrElse Not (ShapeFileName.Contains("BaseStations.shp")) Then Call AddingAShapeFile(ShapeFileName, Index + 1)
                 Catch ex As Exception
                     ' One bad file only sets the warning; the remaining files are still tried.
                     WarningMessage = "Failed to load one or more shape files."

@@ -193,7 +193,7 @@ Partial Public Class frmVision
   End Sub
 
   Private Sub RecallSettings(ByVal Filename As String)
-    Dim sPrefix As String
+    Dim sValue As String
     Dim sSave As String
     ' The file is read before the Try, so a missing or unreadable file throws to the caller before
     ' any setting changes.
@@ -230,11 +230,11 @@ Partial Public Class frmVision
         ElseIf sLine.StartsWith("MinMaxHold:") Then
           ' "Min" and "Max" match the enum names written at save time. Any other text falls back
           ' to Normal.
-          sPrefix = sLine.Substring("MinMaxHold:".Length).Trim
-          If sPrefix = "Min" Then
+          sValue = sLine.Substring("MinMaxHold:".Length).Trim
+          If sValue = "Min" Then
             MinMaxHold = MinMax.Min
             SetMinMaxHoldState(ImageList2.Images("MinOn.png"))
-          ElseIf sPrefix = "Max" Then
+          ElseIf sValue = "Max" Then
             MinMaxHold = MinMax.Max
             SetMinMaxHoldState(ImageList2.Images("MaxOn.png"))
           Else

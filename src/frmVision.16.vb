@@ -332,10 +332,10 @@ Partial Public Class frmVision
             ConnectionIP = srkRegKey.GetValue("ConnectionIP", ConnectionIP)
 
             ' ColorMode is stored by name. A missing or unknown name leaves it unchanged.
-            Dim str0 As String = srkRegKey.GetValue("ColorMode")
-            If str0 = CircleColors.RedGreen.ToString Then ColorMode = CircleColors.RedGreen
-            If str0 = CircleColors.BlueYellow.ToString Then ColorMode = CircleColors.BlueYellow
-            If str0 = CircleColors.WhiteBlack.ToString Then ColorMode = CircleColors.WhiteBlack
+            Dim sRegValue As String = srkRegKey.GetValue("ColorMode")
+            If sRegValue = CircleColors.RedGreen.ToString Then ColorMode = CircleColors.RedGreen
+            If sRegValue = CircleColors.BlueYellow.ToString Then ColorMode = CircleColors.BlueYellow
+            If sRegValue = CircleColors.WhiteBlack.ToString Then ColorMode = CircleColors.WhiteBlack
             CircleColor1 = Color.FromArgb(srkRegKey.GetValue("CircleColor1", CircleColor1.ToArgb))
             CircleColor2 = Color.FromArgb(srkRegKey.GetValue("CircleColor2", CircleColor2.ToArgb))
             CircleTransparency = srkRegKey.GetValue("CircleTransparency", CircleTransparency)
@@ -356,16 +356,16 @@ Partial Public Class frmVision
             GenerateColorTable()
             UpdateColorScale()
 
-            str0 = srkRegKey.GetValue("GPSReceiver", GPSReceiver)
+            sRegValue = srkRegKey.GetValue("GPSReceiver", GPSReceiver)
             ' Only "External" selects the external receiver. Any other value, including a missing
             ' entry, selects Internal.
-            If str0 = "External" Then
+            If sRegValue = "External" Then
                 GPSReceiver = GPSSource.External
             Else
                 GPSReceiver = GPSSource.Internal
             End If
 
-            Option0017 = srkRegKey.GetValue("SecureConnection", Option0017)
+            UseSecureConnection = srkRegKey.GetValue("SecureConnection", UseSecureConnection)
 
         Catch ex As Exception
             ' Any exception stops loading. Values already read stay applied, and the rest keep
@@ -443,7 +443,7 @@ Partial Public Class frmVision
         srkRegKey.SetValue("ScalelowerLimit", ScaleLowerLimit)
         srkRegKey.SetValue("ColorMap", CInt(ColorMap))
 
-        srkRegKey.SetValue("SecureConnection", Option0017)
+        srkRegKey.SetValue("SecureConnection", UseSecureConnection)
 
         srkRegKey.Close()
     End Sub
@@ -451,7 +451,7 @@ Partial Public Class frmVision
 #End Region
 
 #Region "Show Temperature Grid"
-    Private Sub TemperatureLLotToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TemperaturePlotToolStripMenuItem.Click
+    Private Sub TemperaturePlotToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TemperaturePlotToolStripMenuItem.Click
         ' The temperature grid and the estimation circle are exclusive views.
         ShowTemperatureGrid = True
         SetDrawWindow()
@@ -576,35 +576,35 @@ Partial Public Class frmVision
 
         ' and add the returned base stations to the list box
         lstBaseStations.Items.Clear()
-        Dim document(3) As Object
+        Dim ScriptArgs(3) As Object
         Dim lines() As String = BaseStationString.Split({vbCrLf}, StringSplitOptions.None)
-        Dim temp() As String
+        Dim Fields() As String
         Dim ProbeInfoBS As ProbeInfo = Nothing
         ' Existing markers are cleared before the list is rebuilt.
-        If Not IsNothing(wbMap.Document) Then wbMap.Document.InvokeScript("deleteProbes", document)
+        If Not IsNothing(wbMap.Document) Then wbMap.Document.InvokeScript("deleteProbes", ScriptArgs)
         ' The piece after the final line break is not processed.
         For row As Integer = 0 To lines.Length - 2
-            temp = lines(row).Split(",")
+            Fields = lines(row).Split(",")
             ' Only rows with four comma-separated fields (name, latitude, longitude, URL) are
             ' used.
-            If temp.Length = 4 Then
-                Dim item As ListViewItem = lstBaseStations.Items.Add(temp(0))
-                ProbeInfoBS.Name = temp(0)
+            If Fields.Length = 4 Then
+                Dim item As ListViewItem = lstBaseStations.Items.Add(Fields(0))
+                ProbeInfoBS.Name = Fields(0)
                 ' An unparsable coordinate becomes 0 in the Tag, while the map script receives the
                 ' raw text.
-                Double.TryParse(temp(1), ProbeInfoBS.Latitude)
-                Double.TryParse(temp(2), ProbeInfoBS.Longitude)
-                ProbeInfoBS.URL = temp(3)
+                Double.TryParse(Fields(1), ProbeInfoBS.Latitude)
+                Double.TryParse(Fields(2), ProbeInfoBS.Longitude)
+                ProbeInfoBS.URL = Fields(3)
                 item.Tag = ProbeInfoBS
 
                 If Not IsNothing(wbMap.Document) Then
-                    document(0) = temp(1)
-                    document(1) = temp(2)
-                    document(2) = temp(0)
-                    document(3) = "4"
+                    ScriptArgs(0) = Fields(1)
+                    ScriptArgs(1) = Fields(2)
+                    ScriptArgs(2) = Fields(0)
+                    ScriptArgs(3) = "4"
                 End If
                 ' put basestation on map
-                If Not IsNothing(wbMap.Document) Then wbMap.Document.InvokeScript("addProbe", document)
+                If Not IsNothing(wbMap.Document) Then wbMap.Document.InvokeScript("addProbe", ScriptArgs)
             End If
         Next
 

@@ -57,18 +57,18 @@ Partial Public Class frmVision
         Dim TimeChartPos As Integer = 0
         ' Splits the panel into thirds. Each unit is one pixel shorter to leave a gap. For
         ' example, a height of 300 gives tops 0, 100 and 200 with height 99.
-        Dim DV As Integer = (pnlBSTraces.ClientSize.Height - TimeChartPos) \ 3
+        Dim ThirdHeight As Integer = (pnlBSTraces.ClientSize.Height - TimeChartPos) \ 3
 
         pnlUnit1.Left = 0
         pnlUnit2.Left = 0
         pnlUnit3.Left = 0
         pnlUnit1.Top = TimeChartPos
-        pnlUnit2.Top = TimeChartPos + DV
-        pnlUnit3.Top = TimeChartPos + 2 * DV
+        pnlUnit2.Top = TimeChartPos + ThirdHeight
+        pnlUnit3.Top = TimeChartPos + 2 * ThirdHeight
 
-        pnlUnit1.Height = DV - 1
-        pnlUnit2.Height = DV - 1
-        pnlUnit3.Height = DV - 1
+        pnlUnit1.Height = ThirdHeight - 1
+        pnlUnit2.Height = ThirdHeight - 1
+        pnlUnit3.Height = ThirdHeight - 1
         pnlUnit1.Width = pnlBSTraces.ClientSize.Width
         pnlUnit2.Width = pnlBSTraces.ClientSize.Width
         pnlUnit3.Width = pnlBSTraces.ClientSize.Width
@@ -311,8 +311,8 @@ Partial Public Class frmVision
         Dim D As Double
         Dim D1 As Double
         Dim D2 As Double
-        Dim MinXInd As Integer
-        Dim MinYInd As Integer
+        Dim BestX As Integer
+        Dim BestY As Integer
         Dim Grid(,) As Double = New Double(Gridn, Gridn) {}
         Dim MaxGridD As Double = 0.0
         Dim MinGridD As Double = Double.MaxValue
@@ -339,13 +339,13 @@ Partial Public Class frmVision
                 If Grid(i, j) < MinGridD Then
                     MinGridD = Grid(i, j)
                     ' These hold pixel coordinates truncated to Integer, not grid indices.
-                    MinXInd = Xmin + i * GridDX
-                    MinYInd = Ymin + j * DY
+                    BestX = Xmin + i * GridDX
+                    BestY = Ymin + j * DY
                 End If
             Next
         Next
 
-        Return strLatLongFromPixel(MinXInd, MinYInd)
+        Return strLatLongFromPixel(BestX, BestY)
     End Function
 
     Private Sub VisionMonitorSettingsToolStripMenuItem_DropDownOpening(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VisionMonitorSettingsToolStripMenuItem.DropDownOpening
@@ -493,24 +493,24 @@ Partial Public Class frmVision
         Dim RetVal As Boolean = False
 
         ' GetUSBDevice may change sUSBDevice, so the prior value is restored before returning.
-        Dim DB As String = sUSBDevice
+        Dim SavedUSBDevice As String = sUSBDevice
         If Sam.CanTalk2Unit(True) Then
             Try
                 If sUSBDevice.Length < 4 Then
                     Sam.GetUSBDevice(False)
                 End If
-                Dim I As Long
-                Long.TryParse(Sam.SendSCPI("sens:freq:center?" + vbCrLf, True, 1000, True), I)
-                CenterFreq = I
-                Long.TryParse(Sam.SendSCPI("sens:freq:span?" + vbCrLf, True, 1000, True), I)
-                Span = I
+                Dim ReplyValue As Long
+                Long.TryParse(Sam.SendSCPI("sens:freq:center?" + vbCrLf, True, 1000, True), ReplyValue)
+                CenterFreq = ReplyValue
+                Long.TryParse(Sam.SendSCPI("sens:freq:span?" + vbCrLf, True, 1000, True), ReplyValue)
+                Span = ReplyValue
                 ' Succeeds only when a positive center frequency was read. Both values are as
                 ' returned by the unit.
                 RetVal = CenterFreq > 0
             Catch ex As Exception
             End Try
         End If
-        sUSBDevice = DB
+        sUSBDevice = SavedUSBDevice
         Return RetVal
     End Function
     Private Sub ToolStripMenuItemNormalTrace_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemNormalTrace.Click
@@ -614,7 +614,7 @@ Partial Public Class frmVision
             End Try
         Next
     End Sub
-    Private Sub SaveImageOtFileToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveImagetoFileToolStripMenuItem.Click
+    Private Sub SaveImagetoFileToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveImagetoFileToolStripMenuItem.Click
         SaveImageToFile(pnlTrace.BackgroundImage)
     End Sub
     Private Sub SaveFullTraceImageToFileToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveFullTraceImageToFileToolStripMenuItem.Click

@@ -522,8 +522,8 @@ Partial Public Class frmVision
         ' MapFiles is tab-separated, and its first entry is the county shapefile. It is
         ' reprocessed so the base-station toggle shows on the map. Nothing is redrawn if the file
         ' is missing.
-        Dim CountyFile As String = MapFiles.Split(vbTab)(0)
-        If IO.File.Exists(CountyFile) Then ProcessShpFile(CountyFile)
+        Dim FirstMapFile As String = MapFiles.Split(vbTab)(0)
+        If IO.File.Exists(FirstMapFile) Then ProcessShpFile(FirstMapFile)
     End Sub
 
     Private Sub BaseStationIconsToolStripMenuItem_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs) Handles BaseStationIconsToolStripMenuItem.DropDownOpening

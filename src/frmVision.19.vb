@@ -389,19 +389,19 @@ Partial Public Class frmVision
     End Sub
 
     Private Sub OpenMapImageFileToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles OpenMapImageFileToolStripMenuItem.Click
-        Dim MapFile As New OpenFileDialog
-        MapFile.Title = "Map File Selection"
-        MapFile.Filter = "Supported Image files|*.png;*.jpg;*.jpeg"
-        MapFile.FilterIndex = 1
-        MapFile.InitialDirectory = MapFolder
+        Dim MapFileDialog As New OpenFileDialog
+        MapFileDialog.Title = "Map File Selection"
+        MapFileDialog.Filter = "Supported Image files|*.png;*.jpg;*.jpeg"
+        MapFileDialog.FilterIndex = 1
+        MapFileDialog.InitialDirectory = MapFolder
 
-        If MapFile.ShowDialog() = Windows.Forms.DialogResult.OK Then
+        If MapFileDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' The map image viewer replaces the web map and the GIS map, which are hidden.
             MapSource = MapSources.ImageFile
             wbMap.Visible = False
             easyGISMap.Visible = False
-            ImageMapFile = MapFile.FileName
-            MapFileViewer.Filename = MapFile.FileName
+            ImageMapFile = MapFileDialog.FileName
+            MapFileViewer.Filename = MapFileDialog.FileName
             MapFileViewer.Dock = DockStyle.Fill
             MapFileViewer.Visible = True
             ' The current mode is applied again after the map source changes.
