@@ -280,9 +280,7 @@ Module Sam
 
         Dim strSecOut As String = String.Format("{0:##.00}", dblSeconds * 60) & strSeconds
 
-        Dim StrOut As String = strDegOut & " " & strMinOut & " " & strSecOut & NSEW
-
-        Return StrOut
+        Return strDegOut & " " & strMinOut & " " & strSecOut & NSEW
     End Function
 
 #Region "  String manipulation functions   "
@@ -687,10 +685,8 @@ Module Sam
 
 
     Private Sub OnReadBytes(ByVal result As System.IAsyncResult)
-        Dim b() As Byte
         Try
-            b = mbsession.EndReadByteArray(result)
-            bmpBytes = b
+            bmpBytes = mbsession.EndReadByteArray(result)
             bmpReadComplete = True
         Catch ex As Exception
 
@@ -1663,8 +1659,8 @@ Module Sam
 #End Region
 
     Public Function ExtractPowerFromTraceData(ByVal trace As String, ByVal Freq As Double, ByVal MinFreq As Double, ByVal MaxFreq As Double) As Single
-        Dim DefaultValue As Single = -200.0
-        If (Freq < MinFreq) OrElse (Freq > MaxFreq) Then Return DefaultValue
+        Dim Power As Single = -200.0
+        If (Freq < MinFreq) OrElse (Freq > MaxFreq) Then Return Power
 
         Dim PwrData() As String = trace.Split(",")
 
@@ -1672,10 +1668,10 @@ Module Sam
 
             Dim nTracePoint As Integer = CInt((PwrData.Length - 1) * (Freq - MinFreq) / (MaxFreq - MinFreq))
 
-            If nTracePoint >= 0 And nTracePoint <= PwrData.Length Then DefaultValue = rsVal(PwrData(nTracePoint), -200.0)
+            If nTracePoint >= 0 And nTracePoint <= PwrData.Length Then Power = rsVal(PwrData(nTracePoint), -200.0)
         End If
 
-        Return DefaultValue
+        Return Power
 
 
     End Function
@@ -2069,8 +2065,7 @@ Module Sam
 
     Friend Function GetVolume(ByRef volLeft As UInt16, ByRef volRight As UInt16) As Integer
         Dim vol As UInt32 = 0
-        Dim nRet As Integer = &H270F
-        nRet = waveOutGetVolume(m_hwo, vol)
+        Dim nRet As Integer = waveOutGetVolume(m_hwo, vol)
         If (nRet <> MMSYSERR_NOERROR) Then
             Return nRet
         End If
@@ -2078,21 +2073,20 @@ Module Sam
         volLeft = CType(vol And &HFFFF, UInt16)
         volRight = CType(vol >> 16, UInt16)
 
-        Return 0
+        Return MMSYSERR_NOERROR
     End Function
 
     Friend Function SetVolume(ByVal volLeft As UInt16, ByVal volRight As UInt16) As Integer
         Dim nVol As UInt32 = ((volLeft And &HFFFF) Or (CUInt(volRight) << 16))
-        Dim nRet As Integer = waveOutSetVolume(m_hwo, nVol)
-        Return nRet
+        Return waveOutSetVolume(m_hwo, nVol)
     End Function
 
     Friend Sub Mute()
         m_leftVol = 0
         m_rightVol = 0
 
-        If GetVolume(m_leftVol, m_rightVol) = 0 Then       ' MMSYSERR_NOERROR 
-            If SetVolume(MIN_VOLUME, MIN_VOLUME) <> 0 Then ' MMSYSERR_NOERROR 
+        If GetVolume(m_leftVol, m_rightVol) = MMSYSERR_NOERROR Then
+            If SetVolume(MIN_VOLUME, MIN_VOLUME) <> MMSYSERR_NOERROR Then
                 ShowMessage("Could not mute sound.", MsgBoxStyle.Information, AppName)
             End If
         Else
@@ -2102,7 +2096,7 @@ Module Sam
 
     Friend Sub UnMute()
         If (m_leftVol > MIN_VOLUME) OrElse (m_rightVol > MIN_VOLUME) Then
-            If SetVolume(m_leftVol, m_rightVol) <> 0 Then
+            If SetVolume(m_leftVol, m_rightVol) <> MMSYSERR_NOERROR Then
                 ShowMessage("Could not unmute the sound.", MsgBoxStyle.Information, AppName)
             End If
         End If
@@ -2415,17 +2409,17 @@ Module Sam
     Friend Function DegreesPerMeterLng(ByVal Latitude As Single) As Single
         Dim SemiMajorAxis As Single = 6378137.0
         Dim SemiMinorAxis As Single = 6356752.5
-        Dim FlatteningEccentricitySquared As Single = (SemiMajorAxis * SemiMajorAxis - SemiMinorAxis * SemiMinorAxis) / (SemiMajorAxis * SemiMajorAxis)
+        Dim EccentricitySquared As Single = (SemiMajorAxis * SemiMajorAxis - SemiMinorAxis * SemiMinorAxis) / (SemiMajorAxis * SemiMajorAxis)
         Dim lat As Single = Latitude * Math.PI / 180.0!
-        Dim MetersPerDegree As Double = (Math.PI * SemiMajorAxis * Math.Cos(lat)) / (180.0! * (Math.Sqrt(1.0! - FlatteningEccentricitySquared * Math.Sin(lat) ^ 2)))
+        Dim MetersPerDegree As Double = (Math.PI * SemiMajorAxis * Math.Cos(lat)) / (180.0! * (Math.Sqrt(1.0! - EccentricitySquared * Math.Sin(lat) ^ 2)))
         Return 1.0! / MetersPerDegree
 
     End Function
 
     Friend Function DistanceBetween(ByVal Lat1 As Single, ByVal Lng1 As Single, ByVal Lat2 As Single, ByVal Lng2 As Single) As Single
-        Dim LatDegrees As Single = (Lat2 - Lat1) / DegreesPerMeterLat(Lat1)
-        Dim LngDegrees As Single = (Lng2 - Lng1) / DegreesPerMeterLng(Lat1)
-        Return Math.Sqrt(LngDegrees * LngDegrees + LatDegrees * LatDegrees)
+        Dim LatMeters As Single = (Lat2 - Lat1) / DegreesPerMeterLat(Lat1)
+        Dim LngMeters As Single = (Lng2 - Lng1) / DegreesPerMeterLng(Lat1)
+        Return Math.Sqrt(LngMeters * LngMeters + LatMeters * LatMeters)
 
     End Function
 

@@ -28,9 +28,9 @@ Friend Module USBDeviceList
     ''' The port of a device name such as "Prolific USB-to-Serial Comm Port (COM4)": "COM4".
     ''' </summary>
     Friend Function ProlificComPortNumber(ByVal deviceName As String) As String
-        Dim First As Integer = deviceName.LastIndexOf("(COM")
-        If First < 0 Then Return ""
-        Return deviceName.Substring(First + 1).TrimEnd(")"c)
+        Dim PortStart As Integer = deviceName.LastIndexOf("(COM")
+        If PortStart < 0 Then Return ""
+        Return deviceName.Substring(PortStart + 1).TrimEnd(")"c)
     End Function
 
     ''' <summary>

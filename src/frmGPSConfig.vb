@@ -44,7 +44,7 @@ Public Class frmGPSConfig
     ''' This handles both radio buttons, so any change of source stops external reading. The test
     ''' button and readout are enabled only for external.
     ''' </summary>
-    Private Sub RadioButton2_CheckedChanged(sender As Object, e As EventArgs) Handles radioInternalGPS.CheckedChanged, radioExternalGPS.CheckedChanged
+    Private Sub radioGPSSource_CheckedChanged(sender As Object, e As EventArgs) Handles radioInternalGPS.CheckedChanged, radioExternalGPS.CheckedChanged
         Sam.StopExternalGPS = True
         bttnTest.Text = "Start"
         GroupBox2.Enabled = radioExternalGPS.Checked

@@ -1,6 +1,6 @@
 Public Class frmMapSelect
     Dim iMessageType As Integer = 1 'default
-    Dim DoOrDie As Boolean = False
+    Dim MapChosen As Boolean = False
 
     Private Sub frmMapSelect_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Font = New System.Drawing.Font(Me.Font.Name, MenuFontSize)
@@ -31,9 +31,9 @@ Public Class frmMapSelect
                 ListBox1.Items.Add(sMapName)
             Next
             Me.ShowDialog()
-            ' DoOrDie is true only with exactly one selection, so SelectedIndex is valid; list
+            ' MapChosen is true only with exactly one selection, so SelectedIndex is valid; list
             ' order matches vMapNames.
-            If DoOrDie Then GetMapNames = vMapNames(ListBox1.SelectedIndex)
+            If MapChosen Then GetMapNames = vMapNames(ListBox1.SelectedIndex)
         End If
 
         'now convert from ...roads.shp to a list from that folder
@@ -92,11 +92,11 @@ Public Class frmMapSelect
 
 
     Private Sub bttnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bttnOk.Click
-        DoOrDie = ListBox1.SelectedItems.Count = 1
+        MapChosen = ListBox1.SelectedItems.Count = 1
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
     Private Sub bttnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bttnCancel.Click
-        DoOrDie = False
+        MapChosen = False
         Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
 End Class

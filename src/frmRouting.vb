@@ -34,9 +34,9 @@ Public Class frmRouting
         Dim ss As String = "https://www.google.com/maps/dir/"
         If chkAddCenter.Checked Then
             ' F6 keeps six decimals, so 12.5 becomes "12.500000", joined as "lat,lng".
-            Dim lll As String = Sam.MapLatitiude.ToString("F6", Globalization.CultureInfo.InvariantCulture) & "," & Sam.MapLongitude.ToString("F6", Globalization.CultureInfo.InvariantCulture)
+            Dim Origin As String = Sam.MapLatitiude.ToString("F6", Globalization.CultureInfo.InvariantCulture) & "," & Sam.MapLongitude.ToString("F6", Globalization.CultureInfo.InvariantCulture)
             ' Only the origin is passed; the user adds destinations in the browser.
-            ss += "?api=1&origin=" & lll & "&travelmode=driving"
+            ss += "?api=1&origin=" & Origin & "&travelmode=driving"
         End If
 
         ' Opens the URL in the default web browser, as Label1 tells the user.

@@ -156,7 +156,7 @@ Partial Public Class frmSetupWizard
         updnSpectrumClearingThreshold.Enabled = radioSpectrumClearing.Checked
         chkSpectrumClearingSaveImages.Enabled = radioSpectrumClearing.Checked
     End Sub
-    Private Sub TrackBar1_Scroll(sender As System.Object, e As System.EventArgs) Handles TrackBar1.ValueChanged
+    Private Sub TrackBar1_ValueChanged(sender As System.Object, e As System.EventArgs) Handles TrackBar1.ValueChanged
         Select Case TrackBar1.Value
             Case 0 : lblSensitivity.Text = "Full Sensitivity (No Averaging)"
             Case 1 : lblSensitivity.Text = "Rural (High Sensitivity)"
@@ -166,7 +166,7 @@ Partial Public Class frmSetupWizard
             Case 5 : lblSensitivity.Text = "Dense Urban (Low Sensitivity)"
         End Select
     End Sub
-    Private Sub TrackBar2_Scroll(sender As System.Object, e As System.EventArgs) Handles TrackBar2.ValueChanged
+    Private Sub TrackBar2_ValueChanged(sender As System.Object, e As System.EventArgs) Handles TrackBar2.ValueChanged
         Select Case TrackBar2.Value
             Case 2 : lblPeakDetectThreshold.Text = "High (Usually Set To High)"
             Case 1 : lblPeakDetectThreshold.Text = "Medium (Usually Set To High)"
@@ -298,7 +298,7 @@ Partial Public Class frmSetupWizard
     Private Sub radioSPAPause_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles radioSPAPause.CheckedChanged
         If radioSPAPause.Checked Then TimerCaptureUnitScreen.Stop()
     End Sub
-    Private Sub RadioButton4_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles radioSPASetupHelp.CheckedChanged
+    Private Sub radioSPASetupHelp_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles radioSPASetupHelp.CheckedChanged
         If radioSPASetupHelp.Checked Then
             UpdateHelpText(0)
 
@@ -441,13 +441,13 @@ Partial Public Class frmSetupWizard
     ''' Wired to Click rather than CheckedChanged, so setting Checked from SetPreamp or LoadParams
     ''' does not send the command again.
     ''' </summary>
-    Private Sub radioPreampOn_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles radioPreampOn.Click
+    Private Sub radioPreampOn_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles radioPreampOn.Click
         Call SetPreamp(True)
     End Sub
     Private Sub radioPreampOff_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles radioPreampOff.MouseHover
         UpdateHelpText(8)
     End Sub
-    Private Sub radioPreampOff_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles radioPreampOff.Click
+    Private Sub radioPreampOff_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles radioPreampOff.Click
         Call SetPreamp(False)
     End Sub
     Private Sub cmboDetection_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmboDetection.MouseHover
@@ -740,12 +740,12 @@ Partial Public Class frmSetupWizard
         ' The circle uses the width for both axes and is inset 1 pixel. A 40-wide button gets a
         ' 38-pixel circle at (1,1), and any height beyond that is clipped.
         Dim Diameter As Integer = bttn.Width - 2
-        Dim Form_Path As New GraphicsPath
-        Form_Path.StartFigure()
-        Form_Path.AddArc(New Rectangle(1, 1, Diameter, Diameter), 0, 360)
-        Form_Path.CloseFigure()
+        Dim ButtonPath As New GraphicsPath
+        ButtonPath.StartFigure()
+        ButtonPath.AddArc(New Rectangle(1, 1, Diameter, Diameter), 0, 360)
+        ButtonPath.CloseFigure()
 
-        bttn.Region = New Region(Form_Path)
+        bttn.Region = New Region(ButtonPath)
     End Sub
 #End Region
 

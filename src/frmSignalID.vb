@@ -23,14 +23,14 @@ Public Class frmSignalID
         If Not File.Exists(".\SignalID\Index") Then
             Dim Files As String() = Directory.GetFiles(".\SignalID", "*.jpg")
             If Files.Length > 0 Then
-                Dim Files2 As New List(Of String)
+                Dim SortedFiles As New List(Of String)
                 For Each fileName As String In Files
-                    Files2.Add(fileName)
+                    SortedFiles.Add(fileName)
                 Next
                 ' First-run order is the sorted full paths.
-                Files2.Sort()
+                SortedFiles.Sort()
 
-                For Each fileName As String In Files2
+                For Each fileName As String In SortedFiles
                     ' GDI+ gets the full path: under Mono it does not read the "\" of a relative one.
                     Dim bmp As New Bitmap(Path.GetFullPath(fileName))
 

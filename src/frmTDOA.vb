@@ -26,58 +26,58 @@ Public Class frmTDOA
     ''' </summary>
     Private Sub frmTDOA_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Save default settings
-        Dim Parent As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\Vision\Hunter\TDOA")
-        Parent.Close()
+        Dim TdoaKey As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\Vision\Hunter\TDOA")
+        TdoaKey.Close()
 
         'Retrieve saved settings
-        Parent = Registry.CurrentUser.OpenSubKey("Software\Vision\Hunter\TDOA", False)
+        TdoaKey = Registry.CurrentUser.OpenSubKey("Software\Vision\Hunter\TDOA", False)
         ' Each default is the control's current value, so a missing entry keeps the designer
         ' setting. Probe indices run from 1 to 3.
-        TdoaControl1.ProbeHostname(1) = Parent.GetValue("Probe1URL", TdoaControl1.ProbeHostname(1))
-        TdoaControl1.ProbeHostname(2) = Parent.GetValue("Probe2URL", TdoaControl1.ProbeHostname(2))
-        TdoaControl1.ProbeHostname(3) = Parent.GetValue("Probe3URL", TdoaControl1.ProbeHostname(3))
-        TdoaControl1.ReferenceLevel(1) = Parent.GetValue("RefLevel1", TdoaControl1.ReferenceLevel(1))
-        TdoaControl1.ReferenceLevel(2) = Parent.GetValue("RefLevel2", TdoaControl1.ReferenceLevel(2))
-        TdoaControl1.ReferenceLevel(3) = Parent.GetValue("RefLevel3", TdoaControl1.ReferenceLevel(3))
-        TdoaControl1.Preamp(1) = Parent.GetValue("Preamp1", TdoaControl1.Preamp(1))
-        TdoaControl1.Preamp(2) = Parent.GetValue("Preamp2", TdoaControl1.Preamp(2))
-        TdoaControl1.Preamp(3) = Parent.GetValue("Preamp3", TdoaControl1.Preamp(3))
-        TdoaControl1.ProbeDelay(1) = Parent.GetValue("ProbeDelay1", TdoaControl1.ProbeDelay(1))
-        TdoaControl1.ProbeDelay(2) = Parent.GetValue("ProbeDelay2", TdoaControl1.ProbeDelay(2))
-        TdoaControl1.ProbeDelay(3) = Parent.GetValue("ProbeDelay3", TdoaControl1.ProbeDelay(3))
+        TdoaControl1.ProbeHostname(1) = TdoaKey.GetValue("Probe1URL", TdoaControl1.ProbeHostname(1))
+        TdoaControl1.ProbeHostname(2) = TdoaKey.GetValue("Probe2URL", TdoaControl1.ProbeHostname(2))
+        TdoaControl1.ProbeHostname(3) = TdoaKey.GetValue("Probe3URL", TdoaControl1.ProbeHostname(3))
+        TdoaControl1.ReferenceLevel(1) = TdoaKey.GetValue("RefLevel1", TdoaControl1.ReferenceLevel(1))
+        TdoaControl1.ReferenceLevel(2) = TdoaKey.GetValue("RefLevel2", TdoaControl1.ReferenceLevel(2))
+        TdoaControl1.ReferenceLevel(3) = TdoaKey.GetValue("RefLevel3", TdoaControl1.ReferenceLevel(3))
+        TdoaControl1.Preamp(1) = TdoaKey.GetValue("Preamp1", TdoaControl1.Preamp(1))
+        TdoaControl1.Preamp(2) = TdoaKey.GetValue("Preamp2", TdoaControl1.Preamp(2))
+        TdoaControl1.Preamp(3) = TdoaKey.GetValue("Preamp3", TdoaControl1.Preamp(3))
+        TdoaControl1.ProbeDelay(1) = TdoaKey.GetValue("ProbeDelay1", TdoaControl1.ProbeDelay(1))
+        TdoaControl1.ProbeDelay(2) = TdoaKey.GetValue("ProbeDelay2", TdoaControl1.ProbeDelay(2))
+        TdoaControl1.ProbeDelay(3) = TdoaKey.GetValue("ProbeDelay3", TdoaControl1.ProbeDelay(3))
         ' The value name CenterFreqeuncy must stay spelled exactly as in FormClosing, or the saved
         ' frequency is no longer found.
-        TdoaControl1.CenterFrequency = Parent.GetValue("CenterFreqeuncy", TdoaControl1.CenterFrequency)
-        TdoaControl1.CaptureBandwidth = Parent.GetValue("CaptureBandwidth", TdoaControl1.CaptureBandwidth)
+        TdoaControl1.CenterFrequency = TdoaKey.GetValue("CenterFreqeuncy", TdoaControl1.CenterFrequency)
+        TdoaControl1.CaptureBandwidth = TdoaKey.GetValue("CaptureBandwidth", TdoaControl1.CaptureBandwidth)
         ' GetValue returns Object. SetValue stores Booleans and other non-integer values as
         ' strings, so reading them back relies on implicit conversion.
-        TdoaControl1.AutoReferenceLevels = Parent.GetValue("SetRefLevels", TdoaControl1.AutoReferenceLevels)
-        TdoaControl1.WaitForPeak = Parent.GetValue("WaitForPeak", TdoaControl1.WaitForPeak)
+        TdoaControl1.AutoReferenceLevels = TdoaKey.GetValue("SetRefLevels", TdoaControl1.AutoReferenceLevels)
+        TdoaControl1.WaitForPeak = TdoaKey.GetValue("WaitForPeak", TdoaControl1.WaitForPeak)
 
-        Parent.Close()
+        TdoaKey.Close()
     End Sub
 
     Private Sub frmTDOA_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         ' Saves the current control state whatever the close reason. This relies on the key that
         ' Load created.
-        Dim Parent As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Vision\Hunter\TDOA", True)
-        Parent.SetValue("Probe1URL", TdoaControl1.ProbeHostname(1))
-        Parent.SetValue("Probe2URL", TdoaControl1.ProbeHostname(2))
-        Parent.SetValue("Probe3URL", TdoaControl1.ProbeHostname(3))
-        Parent.SetValue("RefLevel1", TdoaControl1.ReferenceLevel(1))
-        Parent.SetValue("RefLevel2", TdoaControl1.ReferenceLevel(2))
-        Parent.SetValue("RefLevel3", TdoaControl1.ReferenceLevel(3))
-        Parent.SetValue("Preamp1", TdoaControl1.Preamp(1))
-        Parent.SetValue("Preamp2", TdoaControl1.Preamp(2))
-        Parent.SetValue("Preamp3", TdoaControl1.Preamp(3))
-        Parent.SetValue("ProbeDelay1", TdoaControl1.ProbeDelay(1))
-        Parent.SetValue("ProbeDelay2", TdoaControl1.ProbeDelay(2))
-        Parent.SetValue("ProbeDelay3", TdoaControl1.ProbeDelay(3))
-        Parent.SetValue("CenterFreqeuncy", TdoaControl1.CenterFrequency)
-        Parent.SetValue("CaptureBandwidth", TdoaControl1.CaptureBandwidth)
-        Parent.SetValue("SetRefLevels", TdoaControl1.AutoReferenceLevels)
-        Parent.SetValue("WaitForPeak", TdoaControl1.WaitForPeak)
+        Dim TdoaKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Vision\Hunter\TDOA", True)
+        TdoaKey.SetValue("Probe1URL", TdoaControl1.ProbeHostname(1))
+        TdoaKey.SetValue("Probe2URL", TdoaControl1.ProbeHostname(2))
+        TdoaKey.SetValue("Probe3URL", TdoaControl1.ProbeHostname(3))
+        TdoaKey.SetValue("RefLevel1", TdoaControl1.ReferenceLevel(1))
+        TdoaKey.SetValue("RefLevel2", TdoaControl1.ReferenceLevel(2))
+        TdoaKey.SetValue("RefLevel3", TdoaControl1.ReferenceLevel(3))
+        TdoaKey.SetValue("Preamp1", TdoaControl1.Preamp(1))
+        TdoaKey.SetValue("Preamp2", TdoaControl1.Preamp(2))
+        TdoaKey.SetValue("Preamp3", TdoaControl1.Preamp(3))
+        TdoaKey.SetValue("ProbeDelay1", TdoaControl1.ProbeDelay(1))
+        TdoaKey.SetValue("ProbeDelay2", TdoaControl1.ProbeDelay(2))
+        TdoaKey.SetValue("ProbeDelay3", TdoaControl1.ProbeDelay(3))
+        TdoaKey.SetValue("CenterFreqeuncy", TdoaControl1.CenterFrequency)
+        TdoaKey.SetValue("CaptureBandwidth", TdoaControl1.CaptureBandwidth)
+        TdoaKey.SetValue("SetRefLevels", TdoaControl1.AutoReferenceLevels)
+        TdoaKey.SetValue("WaitForPeak", TdoaControl1.WaitForPeak)
     
-        Parent.Close()
+        TdoaKey.Close()
     End Sub
 End Class

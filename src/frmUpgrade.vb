@@ -116,10 +116,10 @@ Public Class frmUpgrade
 
         Try
             Registry.CurrentUser.CreateSubKey("Software\Vision\Hunter").Close()
-            Dim TimeCheck As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Vision\Hunter", False) ' read registry based on key path.
+            Dim HunterKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Vision\Hunter", False) ' read registry based on key path.
             ' retrieve the value, ("item name", if not exist create value)
-            LastCheck = TimeCheck.GetValue("LastUpdateCheck", DateSerial(Now.Year, Now.Month, Now.Day - WaitTime))
-            TimeCheck.Close()
+            LastCheck = HunterKey.GetValue("LastUpdateCheck", DateSerial(Now.Year, Now.Month, Now.Day - WaitTime))
+            HunterKey.Close()
 
             DoCheck = DateDiff(DateInterval.Day, LastCheck, Now) >= WaitTime
 
@@ -134,10 +134,10 @@ Public Class frmUpgrade
         Dim OK As Boolean = True
         Try
             Registry.CurrentUser.CreateSubKey("Software\Vision\Hunter").Close()
-            Dim TimeCheck As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Vision\Hunter", True) ' read write registry based on key path.
+            Dim HunterKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Vision\Hunter", True) ' read write registry based on key path.
             ' set the value, "item name", value to save
-            TimeCheck.SetValue("LastUpdateCheck", Now)
-            TimeCheck.Close() ' close this registry connection
+            HunterKey.SetValue("LastUpdateCheck", Now)
+            HunterKey.Close() ' close this registry connection
 
         Catch ex As Exception
             OK = False
@@ -162,23 +162,23 @@ Public Class frmUpgrade
         Me.lblInstalledVersion.Text = version1.Major & "." & version1.Minor & "." & version1.Build
 
         Dim UpdateAvailable As Boolean = False
-        Dim UpdateFile As New WebClient()
+        Dim client As New WebClient()
 
         ErrorGettingUpdate = False
 
         Try
             DownloadFile = Path.GetTempPath() & "MX280007A_Release.txt"
-            UpdateFile.DownloadFile("http://softwareupdates.example/en-us/MX280007A_Release.txt", DownloadFile)
+            client.DownloadFile("http://softwareupdates.example/en-us/MX280007A_Release.txt", DownloadFile)
 
             For Each line As String In File.ReadAllLines(DownloadFile)
                 If line.StartsWith("Current") Then
                     UpgradeFilename = line.Substring(line.IndexOf(":") + 1).Trim()
                     ' Format XX.XX.XX
-                    Dim Version() As String = UpgradeFilename.Split(".")
-                    If Version.Length > 2 Then
-                        Major = CInt(rVal(Version(0)))
-                        Minor = CInt(rVal(Version(1)))
-                        SubMinor = CInt(rVal(Version(2)))
+                    Dim VersionParts() As String = UpgradeFilename.Split(".")
+                    If VersionParts.Length > 2 Then
+                        Major = CInt(rVal(VersionParts(0)))
+                        Minor = CInt(rVal(VersionParts(1)))
+                        SubMinor = CInt(rVal(VersionParts(2)))
 
                         Me.lblReleaseVersion.Text = Major.ToString & "." & Minor.ToString & "." & SubMinor.ToString
 
