@@ -831,43 +831,43 @@ Module Sam
         Dim topdB As Single = TraceRefLevel
         Dim bottomdB As Single = TraceRefLevel - (10.0! * TraceDBperDiv)
 
-        Dim p As New Pen(Color.Yellow)
-        Dim g1 As New Pen(Color.Gray)
+        Dim TracePen As New Pen(Color.Yellow)
+        Dim GridPen As New Pen(Color.Gray)
 
-        Dim v1 As Single = 0
-        Dim v2 As Single = 999
+        Dim GridLineY As Single = 0
+        Dim y1 As Single = 999
         Dim x1 As Integer = 0
         Dim x2 As Integer
-        Dim IncX As Integer
+        Dim PlotWidth As Integer
         Dim y2 As Single
         Dim GridX As Integer
         Dim GridY As Integer
 
-        Dim mx As Integer = Height - 8
-        Dim bx As Integer = 4
-        Dim sx As Integer
+        Dim PlotHeight As Integer = Height - 8
+        Dim PlotTop As Integer = 4
+        Dim PlotLeft As Integer
 
         If Title.Length > 0 Then
-            mx -= 16
-            bx += 16
+            PlotHeight -= 16
+            PlotTop += 16
         End If
 
-        IncX = Width - 8
-        sx = 4
+        PlotWidth = Width - 8
+        PlotLeft = 4
         If boolAddLabels Then
-            mx -= 20
+            PlotHeight -= 20
         End If
 
         For GridY = 0 To 10
 
-            v1 = bx + GridY * mx \ 10
-            g.DrawLine(g1, sx, v1, sx + IncX, v1)
+            GridLineY = PlotTop + GridY * PlotHeight \ 10
+            g.DrawLine(GridPen, PlotLeft, GridLineY, PlotLeft + PlotWidth, GridLineY)
         Next
 
         For GridX = 0 To 10
 
-            x1 = sx + GridX * IncX \ 10
-            g.DrawLine(g1, x1, bx, x1, bx + mx)
+            x1 = PlotLeft + GridX * PlotWidth \ 10
+            g.DrawLine(GridPen, x1, PlotTop, x1, PlotTop + PlotHeight)
         Next
 
         Dim TraceColor() As Color = {Color.Yellow, Color.Green, Color.Turquoise}
@@ -893,20 +893,20 @@ Module Sam
                         Single.TryParse(Pparts(x), pwr(x))
                     Next
 
-                    p.Color = TraceColor(TraceNumber)
+                    TracePen.Color = TraceColor(TraceNumber)
 
                     For i = 0 To pwr.Length - 1
-                        x2 = sx + i * IncX \ (Pparts.Length - 1)
-                        y2 = bx + mx * (1 - (pwr(i) - bottomdB) / (topdB - bottomdB))
+                        x2 = PlotLeft + i * PlotWidth \ (Pparts.Length - 1)
+                        y2 = PlotTop + PlotHeight * (1 - (pwr(i) - bottomdB) / (topdB - bottomdB))
 
-                        If y2 <= bx Then y2 = bx + 1
-                        If y2 >= bx + mx Then y2 = bx + mx - 1
+                        If y2 <= PlotTop Then y2 = PlotTop + 1
+                        If y2 >= PlotTop + PlotHeight Then y2 = PlotTop + PlotHeight - 1
 
                         If i > 0 Then
-                            g.DrawLine(p, x1, v2, x2, y2)
+                            g.DrawLine(TracePen, x1, y1, x2, y2)
                         End If
 
-                        v2 = y2 : x1 = x2
+                        y1 = y2 : x1 = x2
 
                     Next
                 End If
@@ -918,31 +918,31 @@ Module Sam
             sf.Alignment = StringAlignment.Far
             sf.LineAlignment = StringAlignment.Near
             If Title.Length > 0 Then
-                g.DrawString(Title, fnt, Brushes.White, sx + 36, 2)
+                g.DrawString(Title, fnt, Brushes.White, PlotLeft + 36, 2)
                 Dim f1 As Double = TraceCenter - TraceSpan / 2.0!
                 Dim f2 As Double = TraceCenter + TraceSpan / 2.0!
                 If (FreqXmitterMHz > f1) AndAlso (FreqXmitterMHz < f2) Then
-                    g1.Color = Color.Blue
-                    g1.Width = 1.0!
-                    x1 = sx + (FreqXmitterMHz - f1) / (f2 - f1) * IncX
-                    g.DrawLine(g1, x1, bx, x1, bx + mx)
+                    GridPen.Color = Color.Blue
+                    GridPen.Width = 1.0!
+                    x1 = PlotLeft + (FreqXmitterMHz - f1) / (f2 - f1) * PlotWidth
+                    g.DrawLine(GridPen, x1, PlotTop, x1, PlotTop + PlotHeight)
                 End If
             End If
             If TraceCenter > 0 Then
-                g.DrawString("Center freq: " & TraceCenter.ToString("#0.000000 MHz"), fnt, Brushes.White, sx, bx + mx + 2)
-                g.DrawString("Span: " & TraceSpan.ToString("#0.000 MHz"), fnt, Brushes.White, sx + IncX, bx + mx + 2, sf)
+                g.DrawString("Center freq: " & TraceCenter.ToString("#0.000000 MHz"), fnt, Brushes.White, PlotLeft, PlotTop + PlotHeight + 2)
+                g.DrawString("Span: " & TraceSpan.ToString("#0.000 MHz"), fnt, Brushes.White, PlotLeft + PlotWidth, PlotTop + PlotHeight + 2, sf)
             End If
 
             If ShowPaused Then
-                g.DrawString("Measurement is Paused.  Touch or click to resume normal operation.", fnt, Brushes.White, sx, bx)
+                g.DrawString("Measurement is Paused.  Touch or click to resume normal operation.", fnt, Brushes.White, PlotLeft, PlotTop)
             End If
         End If
 
         fnt.Dispose()
 
         g.Dispose()
-        p.Dispose()
-        g1.Dispose()
+        TracePen.Dispose()
+        GridPen.Dispose()
 
         Return bmp
 
