@@ -1,5 +1,5 @@
 ' Stand-in for OsmShaper\osmshaper.exe, the outside converter that Open Source Map starts for an .osm
-' file (frmVision.13.vb ProcessOSMFile): osmshaper.exe "<file.osm>" "<map folder>". It reads the .osm
+' file (frmVision.MapSourcesAndLogLoading.vb ProcessOSMFile): osmshaper.exe "<file.osm>" "<map folder>". It reads the .osm
 ' with OsmSharp and writes each open way as a line into roads.shp in the map folder, with the two
 ' fields the program reads: "Name" (its labels) and "type" (the way's highway, railway or waterway
 ' value, which RoadTypeCustomRenderSettings colours by). Closed ways (areas) are left out; writing is
