@@ -5,7 +5,7 @@ Imports System.Array
 Imports System.Math
 Imports System.IO
 Imports System.Drawing.Imaging
-Imports ShapefileLib
+Imports EGIS.ShapeFileLib
 Imports System.Drawing.Drawing2D
 
 Partial Public Class frmVision

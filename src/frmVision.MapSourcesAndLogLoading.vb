@@ -5,7 +5,6 @@ Imports System.Runtime.InteropServices
 Imports System.Security.Permissions
 Imports EGIS.Controls
 Imports EGIS.ShapeFileLib
-Imports ArcGIS.ShapeFile
 Imports System.Management
 
 

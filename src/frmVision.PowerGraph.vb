@@ -11,7 +11,7 @@ Imports System.Speech
 Imports System.Speech.Synthesis
 Imports System.Management
 Imports System.Xml.Linq
-Imports ArcViewShapeFileDLLNET
+Imports ArcViewShapeFileDLL
 Imports Ionic.Zip
 Imports NationalInstruments.VisaNS
 Imports NAudio.Wave

@@ -2,7 +2,7 @@ Imports VisionAPI
 Imports System.IO
 Imports EGIS.ShapeFileLib
 Imports EGIS.Controls
-Imports ArcViewShapeFileDLLNET
+Imports ArcViewShapeFileDLL
 Imports System.Math
 Imports System.Data.OleDb
 Imports NationalInstruments.VisaNS

@@ -8,7 +8,7 @@ Imports System.Drawing.Drawing2D
 Imports NationalInstruments.VisaNS
 Imports EGIS.ShapeFileLib
 Imports EGIS.Controls
-Imports ArcViewShapeFileDLLNET
+Imports ArcViewShapeFileDLL
 Imports System.Management
 Imports Ionic.Zip
 Imports Ionic.BZip2

@@ -8,7 +8,7 @@ Imports System.Math
 Imports System.Drawing
 Imports System.Drawing.Drawing2D
 Imports System.Drawing.Imaging
-Imports ArcViewShapeFileDLLNET
+Imports ArcViewShapeFileDLL
 Imports NationalInstruments.VisaNS
 Imports EGIS.Controls
 Imports EGIS.ShapeFileLib
