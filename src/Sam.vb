@@ -471,7 +471,7 @@ Module Sam
     Public Function SendSCPI4BytesUSB(ByVal Cmd As String) As Byte()
         Dim Reply() As Byte = {}
         Dim Answer As String
-        Dim ansi As New ASCIIEncoding
+        Dim ascii As New ASCIIEncoding
 
         Try
             If Not Cmd.EndsWith(vbCr) Then Cmd &= vbCr
@@ -499,7 +499,7 @@ Module Sam
 
                 If bmpBytes.Length > 6 Then
                     Dim nLen As Integer = Math.Min(Math.Max(bmpBytes(1) - 48, 0), 10)
-                    Answer = ansi.GetString(bmpBytes, 2, nLen)
+                    Answer = ascii.GetString(bmpBytes, 2, nLen)
                     If IsNumeric(Answer) Then
                         Dim nTotalBytes As Integer = CInt(Val(Answer))
                         ReDim Reply(nTotalBytes - 1)
@@ -526,7 +526,7 @@ Module Sam
 
         Dim Reply() As Byte = {}
         Dim Answer As String
-        Dim ansi As New ASCIIEncoding
+        Dim ascii As New ASCIIEncoding
         Dim BytesRead As Integer = 0
 
         If IsNothing(URL) Then Return Reply
@@ -558,7 +558,7 @@ Module Sam
 
                 If BytesRead > 6 Then
                     Dim nLen As Integer = Math.Min(Math.Max(bmpBytes(1) - 48, 0), BytesRead - 2)
-                    Answer = ansi.GetString(bmpBytes, 2, nLen)
+                    Answer = ascii.GetString(bmpBytes, 2, nLen)
                     If IsNumeric(Answer) Then
                         Dim nTotalBytes As Integer = CInt(Val(Answer))
                         ' A long block may arrive in several segments, so reading goes on until
@@ -603,7 +603,7 @@ Module Sam
 
         Dim Reply() As Byte = {}
         Dim Answer As String
-        Dim ansi As New ASCIIEncoding
+        Dim ascii As New ASCIIEncoding
         Dim BytesRead As Integer = 0
 
         If IsNothing(URL) Then Return Reply
@@ -637,7 +637,7 @@ Module Sam
 
                 If BytesRead > 6 Then
                     Dim nLen As Integer = Math.Min(Math.Max(bmpBytes(1) - 48, 0), BytesRead - 2)
-                    Answer = ansi.GetString(bmpBytes, 2, nLen)
+                    Answer = ascii.GetString(bmpBytes, 2, nLen)
                     If IsNumeric(Answer) Then
                         Dim nTotalBytes As Integer = CInt(Val(Answer))
                         ReDim Reply(nTotalBytes - 1)
@@ -1917,10 +1917,10 @@ Module Sam
         Dim bmpData As System.Drawing.Imaging.BitmapData = bmp.LockBits(rect, Imaging.ImageLockMode.ReadWrite, pxf)
         ' Get the address of the first line.
         Dim ptr As IntPtr = bmpData.Scan0
-        Dim npp As Integer = bmpData.Stride * bmp.Height
-        Dim rgbValues(npp) As Byte
+        Dim byteCount As Integer = bmpData.Stride * bmp.Height
+        Dim rgbValues(byteCount) As Byte
         ' Copy the RGB values into the array.
-        System.Runtime.InteropServices.Marshal.Copy(ptr, rgbValues, 0, npp)
+        System.Runtime.InteropServices.Marshal.Copy(ptr, rgbValues, 0, byteCount)
 
         ' draw the data
 
@@ -1949,7 +1949,7 @@ Module Sam
         Next
 
         ' Copy the RGB values back to the bitmap
-        System.Runtime.InteropServices.Marshal.Copy(rgbValues, 0, ptr, npp)
+        System.Runtime.InteropServices.Marshal.Copy(rgbValues, 0, ptr, byteCount)
         ' Unlock the bits.
         bmp.UnlockBits(bmpData)
 
@@ -1976,10 +1976,10 @@ Module Sam
         Dim bmpData As System.Drawing.Imaging.BitmapData = bmp.LockBits(rect, Imaging.ImageLockMode.ReadWrite, pxf)
         ' Get the address of the first line.
         Dim ptr As IntPtr = bmpData.Scan0
-        Dim npp As Integer = bmpData.Stride * bmp.Height
-        Dim rgbValues(npp) As Byte
+        Dim byteCount As Integer = bmpData.Stride * bmp.Height
+        Dim rgbValues(byteCount) As Byte
         ' Copy the RGB values into the array.
-        System.Runtime.InteropServices.Marshal.Copy(ptr, rgbValues, 0, npp)
+        System.Runtime.InteropServices.Marshal.Copy(ptr, rgbValues, 0, byteCount)
 
         ' draw the data
 
@@ -2000,7 +2000,7 @@ Module Sam
         Next
 
         ' Copy the RGB values back to the bitmap
-        System.Runtime.InteropServices.Marshal.Copy(rgbValues, 0, ptr, npp)
+        System.Runtime.InteropServices.Marshal.Copy(rgbValues, 0, ptr, byteCount)
         ' Unlock the bits.
         bmp.UnlockBits(bmpData)
 

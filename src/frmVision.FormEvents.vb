@@ -138,10 +138,10 @@ Partial Public Class frmVision
         Catch ex As Exception
             ' The error is shown on a separate thread so form load carries on without waiting for
             ' the message to be dismissed.
-            Dim X As New Thread(Sub()
-                                    Sam.ShowMessage(ex.ToString, MsgBoxStyle.Critical, Sam.AppName)
-                                End Sub)
-            X.Start()
+            Dim MessageThread As New Thread(Sub()
+                                                Sam.ShowMessage(ex.ToString, MsgBoxStyle.Critical, Sam.AppName)
+                                            End Sub)
+            MessageThread.Start()
         End Try
 
         pnlPower.BackColor = Color.Black
@@ -565,11 +565,11 @@ Partial Public Class frmVision
         Select Case Mode
             Case "MouseMove"
                 If OperationMode = Modes.FixedProbes Then
-                    Dim LatitudeX As Double = 0.0
-                    Dim LongitudeY As Double = 0.0
+                    Dim Latitude As Double = 0.0
+                    Dim Longitude As Double = 0.0
                     Dim LatLongArray As String() = RetVal.Replace("(", "").Replace(")", "").Split(","c)
-                    If LatLongArray.Length = 2 AndAlso Double.TryParse(LatLongArray(0).Replace(".", SystemDot), LatitudeX) AndAlso Double.TryParse(LatLongArray(1).Replace(".", SystemDot), LongitudeY) Then
-                        Dim FP = FindFixedProbe(LatitudeX, LongitudeY)
+                    If LatLongArray.Length = 2 AndAlso Double.TryParse(LatLongArray(0).Replace(".", SystemDot), Latitude) AndAlso Double.TryParse(LatLongArray(1).Replace(".", SystemDot), Longitude) Then
+                        Dim FP = FindFixedProbe(Latitude, Longitude)
                         If FP > -1 Then
                             lblGPSLocation.Text = lstBaseStations.Items(FP).Text
                             ' Only the first three fixed probes are compared by name.
@@ -583,9 +583,9 @@ Partial Public Class frmVision
                         Else
                             ' The Tag always keeps the degrees-minutes-seconds text, even when the
                             ' label shows decimal degrees.
-                            lblGPSLocation.Tag = Sam.DegreesMinutesSecondsFromDecimal(LatitudeX, 2, False) & "; " & Sam.DegreesMinutesSecondsFromDecimal(LongitudeY, 1, False)
+                            lblGPSLocation.Tag = Sam.DegreesMinutesSecondsFromDecimal(Latitude, 2, False) & "; " & Sam.DegreesMinutesSecondsFromDecimal(Longitude, 1, False)
                             If boolGPSinDecimal Then
-                                lblGPSLocation.Text = LatitudeX.ToString("F6") & "; " & LongitudeY.ToString("F6")
+                                lblGPSLocation.Text = Latitude.ToString("F6") & "; " & Longitude.ToString("F6")
                             Else
                                 lblGPSLocation.Text = lblGPSLocation.Tag
                             End If
@@ -593,11 +593,11 @@ Partial Public Class frmVision
                     End If
                 End If
             Case "DblClick"
-                Dim LatitudeX As Single = 0.0!
-                Dim LongitudeY As Single = 0.0!
+                Dim Latitude As Single = 0.0!
+                Dim Longitude As Single = 0.0!
                 Dim LatLongArray As String() = RetVal.Replace("(", "").Replace(")", "").Split(","c)
-                If LatLongArray.Length = 2 AndAlso Single.TryParse(LatLongArray(0).Replace(".", SystemDot), LatitudeX) AndAlso Single.TryParse(LatLongArray(1).Replace(".", SystemDot), LongitudeY) Then
-                    Dim FP = FindFixedProbe(LatitudeX, LongitudeY)
+                If LatLongArray.Length = 2 AndAlso Single.TryParse(LatLongArray(0).Replace(".", SystemDot), Latitude) AndAlso Single.TryParse(LatLongArray(1).Replace(".", SystemDot), Longitude) Then
+                    Dim FP = FindFixedProbe(Latitude, Longitude)
                     If FP > -1 Then
                         lstBaseStations.Items(FP).Selected = True
                         CalcFixedProbeLocation()

@@ -515,7 +515,7 @@ Partial Public Class frmVision
                 ' We look back from where the power is strongest to see if can se where the field was really small.
                 Dim Ord As Integer = 1
                 Dim SumNum As Double = 0
-                Dim SumDom As Double = 0
+                Dim SumDen As Double = 0
 
                 Dim LatPrev1 As Double = MeasPoints(high - 1).LatDeg
                 Dim LngPrev1 As Double = MeasPoints(high - 1).LngDeg
@@ -538,18 +538,18 @@ Partial Public Class frmVision
                 Else
 
                     ' Slope of the last seven readings against step number 1 to 7, measured
-                    ' from the reading at high-5. SumDom is 140. Readings rising 1 dB per step
+                    ' from the reading at high-5. SumDen is 140. Readings rising 1 dB per step
                     ' give SumNum 84, so m is 0.6 and the arrow is Forward.
                     For i = high - 6 To high
                         SumNum += Ord * (MeasPoints(i).Power - MeasPoints(high - 5).Power)
-                        SumDom += Ord * Ord
+                        SumDen += Ord * Ord
                         Ord += 1
                     Next
-                    If SumDom = 0 Then
+                    If SumDen = 0 Then
                         ArrowDirection = Direction.None
                         Return False
                     End If
-                    Dim m As Double = SumNum / SumDom
+                    Dim m As Double = SumNum / SumDen
 
                     ' We quatify the arrow based on how much the traced line deviate from the flat line it
                     ' displays when facing forward or backwards. Forward is crossing the source and going away. It represents
@@ -624,10 +624,10 @@ Partial Public Class frmVision
 
         Dim i As Integer
 
-        Dim Col As Integer = PointCounter - 1
+        Dim LastIndex As Integer = PointCounter - 1
 
         ' Locate best point found so far and return the index of it
-        For i = 0 To Col
+        For i = 0 To LastIndex
             If MeasPoints(i).Power > PMax Then
                 iMax = i
                 PMax = MeasPoints(i).Power
