@@ -44,7 +44,7 @@ Partial Public Class frmVision
                     If Double.TryParse(GpsFields(GpsFields.Length - 2).Replace(".", Sam.SystemDot), MobileLatitude) Then
                         ' For an external receiver and these two platforms, the fields are read as
                         ' degrees and converted here. Other internal receivers are taken as
-                        ' already in radians. Everything downstream, including the display at 127,
+                        ' already in radians. Everything downstream, including the display below,
                         ' assumes radians.
                         If Sam.GPSReceiver = Sam.GPSSource.External OrElse Sam.CurrentPlatform = Sam.SupportedPlatforms.SleepyHollow OrElse Sam.CurrentPlatform = Sam.SupportedPlatforms.Raptor Then MobileLatitude *= Math.PI / 180
                         GpsString = Sam.DegreesMinutesSecondsFromDecimal(MobileLatitude, 2, True)
