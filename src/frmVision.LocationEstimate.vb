@@ -271,8 +271,8 @@ Partial Public Class frmVision
                     NorthOffset(p) = (MeasPoints(Lines(n)).LatDeg - lat0) * MetersPerDegreeLat
                     EastOffset(p) = (MeasPoints(Lines(n)).LngDeg - lon0) * MetersPerDegreeLng
                     ' Each point becomes a circle whose radius shrinks as power rises, scaled
-                    ' by CircleScale. With Alpha 40, CircleScale 100 and -60 dBm the radius is 5 * 10^1.5,
-                    ' about 158 m; at -40 dBm it is 50 m.
+                    ' by CircleScale. With Alpha 40, CircleScale 100 and -60 dBm the radius is
+                    ' 5 * 10^1.5, about 158 m; at -40 dBm it is 50 m.
                     Circle(p) = CSng((CircleScale / 20) * (10 ^ (-PVal / Alpha)))
                     p += 1
                 End If

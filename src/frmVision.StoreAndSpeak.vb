@@ -458,8 +458,8 @@ Partial Public Class frmVision
                 Dim EmitterBearing As Double = Math.Atan2(y - yo, x - xo) * 180 / Math.PI
                 ' Steering angle is the heading of the last move minus the bearing to the
                 ' estimated emitter, wrapped into -180..180. Driving north (90) with the emitter
-                ' east (0) gives 90, which is "Right." MoveHeading 170 and EmitterBearing -170 give 340, which
-                ' wraps to -20, which is "Forward."
+                ' east (0) gives 90, which is "Right." MoveHeading 170 and EmitterBearing -170
+                ' give 340, which wraps to -20, which is "Forward."
                 Dim SteeringAngle As Double = MoveHeading - EmitterBearing
                 If SteeringAngle < -180 Then SteeringAngle += 360
                 If SteeringAngle > 180 Then SteeringAngle -= 360
