@@ -140,7 +140,8 @@ Partial Public Class frmSetupWizard
     End Sub
     Private Sub frmSetupWizard_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         ' The box's address is the connection address only while the dialog is open; only OK keeps it.
-        If Me.DialogResult <> Windows.Forms.DialogResult.OK Then Sam.ConnectionIP = OpenedWithIP
+        ' Going back closes the other address's connection, so the next command connects to this one.
+        If Me.DialogResult <> Windows.Forms.DialogResult.OK AndAlso Sam.ConnectionIP <> OpenedWithIP Then Sam.CloseEthernetConnection() : Sam.ConnectionIP = OpenedWithIP
     End Sub
 
     Private Sub chkSquelch_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles chkSquelch.CheckedChanged
@@ -690,6 +691,7 @@ Partial Public Class frmSetupWizard
         ' shows the connection address again and the status line says why.
         Dim addr As Net.IPAddress = Nothing
         If Net.IPAddress.TryParse(txtIPAddress.Text, addr) AndAlso txtIPAddress.Text.Split(".").Length = 4 Then
+            If txtIPAddress.Text <> Sam.ConnectionIP Then Sam.CloseEthernetConnection()
             Sam.ConnectionIP = txtIPAddress.Text
         ElseIf txtIPAddress.Text <> Sam.ConnectionIP Then
             Dim sRefused As String = txtIPAddress.Text

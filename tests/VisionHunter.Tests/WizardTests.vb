@@ -51,11 +51,11 @@ Public Class WizardTests
     Public Sub ConnectionDialogKeepsAnInvalidAddressOutAndTestsTheAnalyzer()
         Dim main As frmVision = Ui.StartMainWindow()
         Dim saved As String = Sam.ConnectionIP
-        Using analyzer As New Analyzer.Simulator()
-            analyzer.Start()
+        Using analyzer As New Analyzer.Simulator(), other As New Analyzer.Simulator(New Analyzer.AnalyzerOptions With {.Address = "127.0.0.3", .Model = "MS2038C"})
+            analyzer.Start() : other.Start()
             Try
                 Sam.ConnectionIP = "10.9.8.7"
-                Dim refused, result As String
+                Dim refused, first, result As String
                 ' An address typed and left, then Cancel: the connection keeps the one it had.
                 Ui.WithDialogs(Sub() main.ConnectionModeToolStripMenuItem.PerformClick(),
                                Sub(f)
@@ -71,12 +71,17 @@ Public Class WizardTests
                                    c.txtIPAddress.Text = "300.1.2.3"
                                    c.bttnTestConnection.PerformClick()
                                    refused = c.txtIPAddress.Text & " " & Sam.ConnectionIP
+                                   ' Another address after a tested one: its own analyzer answers.
+                                   c.txtIPAddress.Text = "127.0.0.3"
+                                   c.bttnTestConnection.PerformClick()
+                                   first = c.lblTestStatus.Text
                                    c.txtIPAddress.Text = "127.0.0.2"
                                    c.bttnTestConnection.PerformClick()
                                    result = c.lblTestResult.Text & " " & c.lblTestStatus.Text
                                    c.bttnFinish.PerformClick()
                                End Sub)
                 Assert.Equal("10.9.8.7 10.9.8.7", refused)
+                Assert.StartsWith("Rendalor,MS2038C", first)
                 Assert.StartsWith("Connection OK Rendalor,MS2090A", result)
                 Assert.Equal("127.0.0.2", Sam.ConnectionIP)
             Finally
